@@ -1,0 +1,50 @@
+Partial Class Cards
+    Inherits System.Windows.Forms.PictureBox
+
+    Friend WithEvents CMTemplateTemplateRotateCW90 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CMTemplateTemplateRotateCCW90 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CMTemplateTemplateRotate180 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem38 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents CMTemplateImage As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CMTemplateImageCut As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CMTemplateImageCopy As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CMTemplateImagePaste As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem8 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents CMTemplateImageFlip As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CMTemplateImageRotateCW90 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CMTemplateImageRotateCCW90 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CMTemplateImageRotate180 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem28 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents CMTemplateImageFlipHorizontally As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CMTemplateImageFlipVertically As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CMTemplateImageShadow As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CMTemplateImageShadowNone As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem37 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents CMTemplateImageShadowTopRight As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CMTemplateImageShadowTopLeft As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CMTemplateImageShadowCenter As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CMTemplateImageShadowBottomRight As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CMTemplateImageView As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CMTemplateImageViewStretch As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CMTemplateImageViewFit As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CMTemplateImageViewCrop As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CMTemplateForeground As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem9 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents CMTemplateCrop As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CMTemplateShadow As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CMTemplateEffects As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CMTemplateEffectsNone As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CMTemplateEffects1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CMTemplateEffects2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CMTemplateEffects3 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CMTemplateColor As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CMTemplateColorNone As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CMTemplateColorCustom As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem20 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents CMTemplateColorBlack As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CMTemplateColorBlue As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CMTemplateColorGreen As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CMTemplateColorAqua As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CMTemplateColorRed As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CMTemplateColorYellow As System.Windows.Forms.ToolStripMenuItem
+End Class

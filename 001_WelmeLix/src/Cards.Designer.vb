@@ -1,0 +1,49 @@
+Partial Class Cards
+    Inherits System.Windows.Forms.PictureBox
+
+    Friend WithEvents CMTemplateAddText As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CMTemplateAddSets As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CMTemplateDelete As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CMTemplateSepDeletePage As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents CMTemplatePage As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CMTemplatePageCut As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CMTemplatePageCopy As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CMTemplatePagePaste As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem4 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents CMTemplatePageShowGrid As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CMTemplatePageShowRule As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CMTemplateTemplate As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CMTemplateTemplateCut As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CMTemplateTemplateCopy As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CMTemplateTemplatePaste As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem5 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents CMTemplateTemplateOrder As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CMTemplateTemplateOrderBringToFront As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CMTemplateTemplateOrderSendToBack As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem6 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents CMTemplateTemplateOrderBringForward As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CMTemplateTemplateOrderSendBackward As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CMTemplateTemplateFormat As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CMTemplateTemplateFormatAlign As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CMTemplateTemplateFormatAlignRights As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CMTemplateTemplateFormatAlignLefts As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem44 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents CMTemplateTemplateFormatAlignTops As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CMTemplateTemplateFormatAlignBottoms As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CMTemplateTemplateFormatAlignInPage As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CMTemplateTemplateFormatAlignInPageRights As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CMTemplateTemplateFormatAlignInPageCenters As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CMTemplateTemplateFormatAlignInPageLefts As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem45 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents CMTemplateTemplateFormatAlignInPageTops As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CMTemplateTemplateFormatAlignInPageMiddles As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CMTemplateTemplateFormatAlignInPageBottoms As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem46 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents CMTemplateTemplateFormatAlignInPageMidst As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CMTemplateTemplateFormatAlignInCenterfold As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CMTemplateTemplateFormatAlignInCenterfoldRights As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CMTemplateTemplateFormatAlignInCenterfoldCenters As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CMTemplateTemplateFormatAlignInCenterfoldLefts As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CMTemplateTemplateFormatAlignInCenterfoldTops As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
+End Class

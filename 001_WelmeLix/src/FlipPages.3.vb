@@ -1,0 +1,4 @@
+Imports MySql.Data.MySqlClient
+Partial Public Class FlipPages
+    Inherits PictureBox
+End Class

@@ -1,0 +1,51 @@
+Partial Public Class FlipPages
+    Inherits System.Windows.Forms.PictureBox
+
+    Friend WithEvents ToolStripMenuItem40 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents CMTemplateTemplateProportion2x3 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CMTemplateTemplateProportion3x2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CMTemplateTemplateProportion3x4 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CMTemplateTemplateProportion4x3 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem41 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents CMTemplateTemplateLock As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CMTemplateTemplateLockAll As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CMTemplateTemplateLockNone As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem39 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents CMTemplateTemplateLockRight As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CMTemplateTemplateLockLeft As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CMTemplateTemplateLockWidth As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CMTemplateTemplateLockTop As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CMTemplateTemplateLockBottom As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CMTemplateTemplateLockHeight As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem7 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents CMTemplateTemplateRotate As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CMTemplateTemplateRotateCW90 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CMTemplateTemplateRotateCCW90 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CMTemplateTemplateRotate180 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem38 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents CMTemplateImage As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CMTemplateImageCut As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CMTemplateImageCopy As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CMTemplateImagePaste As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem8 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents CMTemplateImageFlip As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CMTemplateImageRotateCW90 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CMTemplateImageRotateCCW90 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CMTemplateImageRotate180 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem28 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents CMTemplateImageFlipHorizontally As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CMTemplateImageFlipVertically As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CMTemplateImageShadow As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CMTemplateImageShadowNone As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem37 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents CMTemplateImageShadowTopRight As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CMTemplateImageShadowTopLeft As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CMTemplateImageShadowCenter As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CMTemplateImageShadowBottomRight As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CMTemplateImageView As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CMTemplateImageViewStretch As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CMTemplateImageViewFit As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CMTemplateImageViewCrop As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CMTemplateForeground As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem9 As System.Windows.Forms.ToolStripSeparator
+End Class

@@ -1,0 +1,56 @@
+Partial Class MainForm
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents MenuStrip1 As System.Windows.Forms.MenuStrip
+    Friend WithEvents ToolStrip1 As System.Windows.Forms.ToolStrip
+    Friend WithEvents SBar As System.Windows.Forms.StatusStrip
+    Friend WithEvents OpenFileDialog As System.Windows.Forms.OpenFileDialog
+    Friend WithEvents SaveFileDialog As System.Windows.Forms.SaveFileDialog
+    Friend WithEvents pnlTop As System.Windows.Forms.Panel
+    Friend WithEvents Panel2 As System.Windows.Forms.Panel
+    Friend WithEvents ILTLayoutDbl As WelmeLix.ImageLstTempl
+    Friend WithEvents Panel1 As System.Windows.Forms.Panel
+    Friend WithEvents ILTLayout As WelmeLix.ImageLstTempl
+    Friend WithEvents ILTEffects As WelmeLix.EffectsTable
+    Friend WithEvents ILTThumb As WelmeLix.ImageLst
+    Friend WithEvents pnlBottom As System.Windows.Forms.Panel
+    Friend WithEvents lblOpenImages As System.Windows.Forms.Label
+    Friend WithEvents MIView As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MIViewRefresh As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator6 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents MIViewLanguage As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MIViewLanguageHebrew As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MIViewLanguageEnglish As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MIViewLanguageFrench As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MIViewLanguageDeutsch As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MIViewLanguageFlemish As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MIViewLanguageChina As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MIViewLanguageTurkish As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MIViewLanguageSpanish As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MIViewLanguagePortuguese As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MIViewLanguageGreek As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MIViewLanguageItalian As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MIViewLanguageRussian As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MIWindow As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MIWindowTileHorizontally As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MIWindowTileVertically As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MIWindowCascade As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator7 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents MIWindowCloseAllWindows As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MIHelp As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MIHelpContents As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MIHelpIndex As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MIHelpSearch As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MIHelpUserGuide As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator8 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents MIHelpCalvezaHomePage As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MIHelpGeneralProductsHomePage As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator9 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents MIHelpRegisterNow As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MIHelpWhatIsNew As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator10 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents MIHelpAbout As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MIFile As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MIFileNew As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MIFileOpen As System.Windows.Forms.ToolStripMenuItem
+End Class

@@ -1,0 +1,56 @@
+Partial Class MainForm
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents MIFileClose As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents MIFileSave As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MIFileSaveAs As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MIFileSaveAll As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents MIFileAddPhotos As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MIFileClosePhotos As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MIFileCloseAllPhotos As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator3 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents MIFileExport As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MIFileProof As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MIFileImport As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator4 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents MIFileProperties As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator5 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents MIFileExit As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripStatusLabel1 As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents ToolStripStatusLabel2 As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents ToolStripStatusLabel3 As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents ToolStripStatusLabel4 As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents ToolStripStatusLabel7 As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents ToolStripStatusLabel5 As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents TBZoomNext As System.Windows.Forms.ToolStripSplitButton
+    Friend WithEvents TBZoom400 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents TBZoom200 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents TBZoom150 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents TBZoom125 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents TBZoom100 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents TBZoom75 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents TBZoom50 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents TBNew As System.Windows.Forms.ToolStripButton
+    Friend WithEvents TBOpen As System.Windows.Forms.ToolStripButton
+    Friend WithEvents TBPhotos As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator11 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents TBSave As System.Windows.Forms.ToolStripButton
+    Friend WithEvents TBSaveAll As System.Windows.Forms.ToolStripButton
+    Friend WithEvents TBSep1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents TBExport As System.Windows.Forms.ToolStripButton
+    Friend WithEvents TBProof As System.Windows.Forms.ToolStripButton
+    Friend WithEvents TBSep2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents TBPages As System.Windows.Forms.ToolStripDropDownButton
+    Friend WithEvents TBPagesInsertPage As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents TBPagesInsertPageRightPage As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents TBPagesInsertPageLeftPage As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents TBPagesInsertPageCenterfold As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem16 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents TBPagesInsertPageMultiplePages As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents TBPagesDeletePage As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents TBPagesDeletePageRightPage As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents TBPagesDeletePageLeftPage As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents TBPagesDeletePageCenterfold As System.Windows.Forms.ToolStripMenuItem
+End Class

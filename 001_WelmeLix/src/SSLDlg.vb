@@ -1,0 +1,4 @@
+Public Class SSLDlg
+
+
+End Class

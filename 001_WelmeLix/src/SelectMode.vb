@@ -1,0 +1,13 @@
+''' <summary>
+''' HolePicture is 0, so it is the value of an unset SelectMode.
+''' </summary>
+Public Enum SelectMode
+    HolePicture
+    Frame
+    Mask
+    Shape
+    Lasso
+    Delete
+    ObjectSel
+    ColorSel
+End Enum
