@@ -17,7 +17,6 @@ Imports VBTablet
 Partial Public Class Cards
     Inherits PictureBox
 
-    Public WithEvents SB As StatusStrip
 
     Private Sub m_thumbList_ThumbChangePages(ByVal page1 As String, ByVal page2 As String, ByVal isMove As Boolean) Handles m_thumbList.ThumbChangePages
         If Me.Visible = False Then Exit Sub ' wrong tab

@@ -156,7 +156,7 @@ Partial Public Class Cards
         Return pg
     End Function
 
-    Private Function GetHitControlMenu(ByRef pageIndex As Integer, ByRef index As Integer) As PageSimpleControl
+    Private Function GetHitControlMenu(ByRef pageIndex As Integer, ByRef index As Integer) As Object
         Return GetHitControl(pageIndex, index, New Rectangle, True, False)
     End Function
 

@@ -102,7 +102,7 @@ Partial Public Class Cards
     Private Sub CMTemplateImageShadowNone_Click(sender As Object, e As EventArgs) Handles CMTemplateImageShadowNone.Click
         Dim X, Y As Integer
         Application.DoEvents()
-        Dim PageSimpleControl As PageSimpleControl = Me.GetHitControlMenu(X, Y)
+        Dim PageSimpleControl As Object = Me.GetHitControlMenu(X, Y)
         ' The change goes through the active page with Y, not through the hit element itself.
         GetPageActive.SetShadowType(Y, TemplatesShadow.None)
         UndoRedo()
@@ -111,7 +111,7 @@ Partial Public Class Cards
     Private Sub CMTemplateImageShadowTopRight_Click(sender As Object, e As EventArgs) Handles CMTemplateImageShadowTopRight.Click
         Dim X, Y As Integer
         Application.DoEvents()
-        Dim PageSimpleControl As PageSimpleControl = Me.GetHitControlMenu(X, Y)
+        Dim PageSimpleControl As Object = Me.GetHitControlMenu(X, Y)
         GetPageActive.SetShadowType(Y, TemplatesShadow.TopRight)
         UndoRedo()
         Me.Invalidate()
@@ -119,7 +119,7 @@ Partial Public Class Cards
     Private Sub CMTemplateImageShadowTopLeft_Click(sender As Object, e As EventArgs) Handles CMTemplateImageShadowTopLeft.Click
         Dim X, Y As Integer
         Application.DoEvents()
-        Dim PageSimpleControl As PageSimpleControl = Me.GetHitControlMenu(X, Y)
+        Dim PageSimpleControl As Object = Me.GetHitControlMenu(X, Y)
         GetPageActive.SetShadowType(Y, TemplatesShadow.TopLeft)
         UndoRedo()
         Me.Invalidate()
@@ -127,7 +127,7 @@ Partial Public Class Cards
     Private Sub CMTemplateImageShadowCenter_Click(sender As Object, e As EventArgs) Handles CMTemplateImageShadowCenter.Click
         Dim X, Y As Integer
         Application.DoEvents()
-        Dim PageSimpleControl As PageSimpleControl = Me.GetHitControlMenu(X, Y)
+        Dim PageSimpleControl As Object = Me.GetHitControlMenu(X, Y)
         GetPageActive.SetShadowType(Y, TemplatesShadow.Center)
         UndoRedo()
         Me.Invalidate()
@@ -135,7 +135,7 @@ Partial Public Class Cards
     Private Sub CMTemplateImageShadowBottomRight_Click(sender As Object, e As EventArgs) Handles CMTemplateImageShadowBottomRight.Click
         Dim X, Y As Integer
         Application.DoEvents()
-        Dim PageSimpleControl As PageSimpleControl = Me.GetHitControlMenu(X, Y)
+        Dim PageSimpleControl As Object = Me.GetHitControlMenu(X, Y)
         GetPageActive.SetShadowType(Y, TemplatesShadow.BottomRight)
         UndoRedo()
         Me.Invalidate()
@@ -143,7 +143,7 @@ Partial Public Class Cards
     Private Sub CMTemplateImageShadowBottomLeft_Click(sender As Object, e As EventArgs) Handles CMTemplateImageShadowBottomLeft.Click
         Dim X, Y As Integer
         Application.DoEvents()
-        Dim PageSimpleControl As PageSimpleControl = Me.GetHitControlMenu(X, Y)
+        Dim PageSimpleControl As Object = Me.GetHitControlMenu(X, Y)
         GetPageActive.SetShadowType(Y, TemplatesShadow.BottomLeft)
         UndoRedo()
         Me.Invalidate()
@@ -187,7 +187,7 @@ Partial Public Class Cards
     Private Sub CMTemplateForeground_Click(sender As Object, e As EventArgs) Handles CMTemplateForeground.Click
         Dim X, Y As Integer
         Application.DoEvents()
-        Dim PageSimpleControl As PageSimpleControl = Me.GetHitControlMenu(X, Y) ' PageSimpleControl
+        Dim PageSimpleControl As Object = Me.GetHitControlMenu(X, Y) ' PageSimpleControl
         GetPageActive.SetForegroundVisible()
         Me.Invalidate()
     End Sub

@@ -4,6 +4,14 @@ Partial Public Class CardsFrm
     Inherits BaseFrm
 
     ''' <summary>
+    ''' A card window around a new Cards.
+    ''' </summary>
+    Public Sub New(ByVal s As AlbumProperty, ByRef sb As StatusStrip, ByVal templatePanel1 As Panel, ByVal templatePanel2 As Panel, ByRef thumbList As ImageLst, ByVal myLayoutList As ImageLstTempl, ByVal myLayoutListDbl As ImageLstTempl, ByVal myEffectsList As EffectsTable)
+        MyBase.New(New Cards, s, sb, templatePanel1, templatePanel2, thumbList, myLayoutList, myLayoutListDbl, myEffectsList)
+        InitializeComponent()
+    End Sub
+
+    ''' <summary>
     ''' Refreshes check marks and enabled states from the flags each time the View menu opens, so it
     ''' shows changes made elsewhere.
     ''' </summary>

@@ -151,6 +151,32 @@ Public Enum ProductTypeID As Byte
     Horz5 = 14
     Card1 = 100
     Card2 = 101
+    ' Other names of the products above. Open and New route these album formats (the New Album
+    ' wizard's six) to the album editor, and cards to the card editor.
+    Album = Horz1
+    Album2 = Horz2
+    Album3 = Vert1
+    NewProduct = Horz4
+    NewProduct2 = Horz5
+    NewProduct3 = Vert3
+    Card = Card1
+    Ppcard = Card2
+    ' Import routes every album format to the album editor.
+    Folio = Vert1
+    Twixt = Vert2
+    Window = Vert3
+    Cascade = Horz1
+    CascadeCloned = Horz2
+    WallArt = Horz3
+    CardTriptych = Horz4
+    Mounting = Horz5
+    CardClosed = Card2
+    ' The order sizes: the vertical formats and the horizontal ones.
+    NineBySix = Vert1
+    EightBySeven = Vert3
+    EightBySix = Horz1
+    NineBySeven = Horz2
+    NineBySixTablet = Horz5
 End Enum
 
 Public Structure ItemData

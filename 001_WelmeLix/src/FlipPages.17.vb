@@ -14,10 +14,6 @@ Partial Public Class FlipPages
 #Region "Variables"
 
 
-    Private Property textTB As TextToolbarForm
-    Private Property paintTB As PaintToolForm
-    Public Property SB As System.Windows.Forms.StatusStrip
-    Public Property FileName As String
 #End Region
     Private Sub FlipPages_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseMove
 
@@ -52,7 +48,7 @@ Partial Public Class FlipPages
                 Dim curPt As Point = PointToClient(MousePosition)
                 ' Elements on the page matching Item(m_curentPage) are drawn in the right half, so
                 ' their screen X shifts by half the control width.
-                Dim offset As Single = CType(IIf(p.PageIndex = Me.Item(m_curentPage), Me.Width / 2, 0), Single)
+                Dim offset As Single = CType(IIf(p.PageIndex = Me.RightPage(m_curentPage), Me.Width / 2, 0), Single)
                 ' Each page fills half the control, so this is millimetres per pixel. A 210 mm
                 ' page on an 840 px control gives 210 / 420 = 0.5.
                 Dim Xcoeff As Single = CSng(m_pageWidth / (Me.Width / 2))
@@ -163,7 +159,7 @@ Partial Public Class FlipPages
 
                 Case 10
                     If flagRuler AndAlso flagSnapRuler Then
-                        Dim offset As Single = CType(IIf(tempActive.PageIndex = Me.Item(m_curentPage), Me.Width / 2, 0), Single)
+                        Dim offset As Single = CType(IIf(tempActive.PageIndex = Me.RightPage(m_curentPage), Me.Width / 2, 0), Single)
                         Dim xp As Integer = CType(tempActive.Left / Xcoeff + offset + Xoffset, Integer)
                         Dim yp As Integer = CType(tempActive.Top / Ycoeff + Yoffset, Integer)
                         Dim wp As Integer = CType(tempActive.Width / Xcoeff, Integer)

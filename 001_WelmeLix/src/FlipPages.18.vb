@@ -194,7 +194,7 @@ Partial Public Class FlipPages
 
         Return obj
     End Function
-    Private Function GetHitControlMenu(ByRef pageIndex As Integer, ByRef index As Integer) As PageSimpleControl
+    Private Function GetHitControlMenu(ByRef pageIndex As Integer, ByRef index As Integer) As Object
         ' Uses the position stored when the context menu opened, not the current mouse, and
         ' discards the rectangle.
         Return GetHitControl(pageIndex, index, New Rectangle, True, False)

@@ -42,18 +42,10 @@ Partial Public Class FlipPages
                 _slipInDesigner = value
                 ' Assigning Nothing first leaves the field empty, so a later real value can still
                 ' be set and hooked up.
-                If _slipInDesigner IsNot Nothing Then AddHandler _slipInDesigner.DesignerRefresh, AddressOf fr
+                If _slipInDesigner IsNot Nothing Then AddHandler _slipInDesigner.DesignerRefresh, AddressOf DesignerRefresh
             End If
         End Set
     End Property
-    Public Property IsExalbImported() As Boolean
-    Public Property ImportEpanPath As String
-    Public Property IsExportBackgroundRun() As Boolean
-    Public Property IsCreatePdfBackgroundRun() As Boolean
-    Public Property IsExportSlideShowBackgroundRun() As Boolean
-    Public Property IsExportExitProgress() As Boolean
-    Public Property IsCreatePdfExitProgress() As Boolean
-    Public Property IsExportSlideShowExitProgress() As Boolean
 #End Region
 
 #Region "Construction"
@@ -130,7 +122,7 @@ Partial Public Class FlipPages
     Dim pRuler As New ImageClasses.PageRuler
     Dim indexMoveX As Integer = -1
     Dim indexMoveY As Integer = -1
-    Dim tempActive As TemplateInfo = Nothing
+    Dim tempActive As TemplateControl = Nothing
     Dim moveAction As Integer = 0  'use in function MoveControl()
 #End Region
 

@@ -110,12 +110,12 @@ Partial Public Class FlipPages
         CMTemplateOpenColor.Enabled = tempType <> PageElementsType.TextType AndAlso hitControl.Filename.Length > 0
         CMTemplateOpenCrop.Enabled = tempType <> PageElementsType.TextType AndAlso hitControl.Filename.Length > 0
         CMTemplateOpenEffects.Enabled = tempType <> PageElementsType.TextType AndAlso hitControl.Filename.Length > 0
-        CMTemplateOpenFrame.Enabled = tempType = PageElementsType.ImageType AndAlso hitControl.Filename.Length > 0
+        CMTemplateOpenFrame.Enabled = tempType = PageElementsType.TemplateType AndAlso hitControl.Filename.Length > 0
         CMTemplateOpenMask.Enabled = tempType <> PageElementsType.TextType AndAlso hitControl.Filename.Length > 0
         CMTemplateOpenRotate.Enabled = tempType <> PageElementsType.TextType AndAlso hitControl.Filename.Length > 0
         ' Split is offered only when the page already holds elements of the clicked kind: image
         ' templates for an image, foreground templates for a foreground.
-        CMTemplateOpenSplit.Enabled = (tempType = PageElementsType.ImageType AndAlso pageSide.GetPageData.TemplateCount > 0) OrElse
+        CMTemplateOpenSplit.Enabled = (tempType = PageElementsType.TemplateType AndAlso pageSide.GetPageData.TemplateCount > 0) OrElse
             (tempType = PageElementsType.ForegroundType AndAlso pageSide.GetPageData.TemplateForegroundCount > 0)
         CMTemplateOpenContainingFolder.Enabled = tempType <> PageElementsType.TextType AndAlso hitControl.Filename.Length > 0
 
@@ -123,7 +123,7 @@ Partial Public Class FlipPages
         'Option Tools
         CMTemplateToolsOpenContainingFolder.Enabled = tempType <> PageElementsType.TextType AndAlso hitControl.Filename.Length > 0
         ' Properties apply only to image and text elements, and never to the element at index 0.
-        CMTemplateToolsProperties.Enabled = (tempType = PageElementsType.ImageType OrElse tempType = PageElementsType.TextType) AndAlso hitControl.Index > 0
+        CMTemplateToolsProperties.Enabled = (tempType = PageElementsType.TemplateType OrElse tempType = PageElementsType.TextType) AndAlso hitControl.Index > 0
     End Sub
 
 
@@ -171,7 +171,7 @@ Partial Public Class FlipPages
         tempActive = Nothing
         ' Move state is cleared so a drag or resize in progress does not carry on against the
         ' restored data; -1 marks no move index.
-        moveAction = PageElements.TemplatesMove.None
+        moveAction = HT.HTMove.HTMove_NONE
         indexMoveX = -1
         indexMoveY = -1
 
@@ -216,7 +216,7 @@ Partial Public Class FlipPages
 
         'set moving flags
         tempActive = Nothing
-        moveAction = PageElements.TemplatesMove.None
+        moveAction = HT.HTMove.HTMove_NONE
         indexMoveX = -1
         indexMoveY = -1
 

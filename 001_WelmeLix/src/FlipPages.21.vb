@@ -770,5 +770,4 @@ Partial Public Class FlipPages
         Invalidate()
     End Sub
 
-    Public Property FileName As String
 End Class

@@ -64,7 +64,7 @@ Partial Public Class FlipPages
     Private Sub CMTemplateForeground_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles CMTemplateForeground.Click
         Application.DoEvents()
         Dim pictureX, pictureY As Integer
-        Dim Control As PageSimpleControl = GetHitControlMenu(pictureX, pictureY)
+        Dim Control As Object = GetHitControlMenu(pictureX, pictureY)
         GetPageActive.SetForegroundVisible()
         Invalidate()
     End Sub

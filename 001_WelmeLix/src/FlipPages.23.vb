@@ -274,7 +274,7 @@ Partial Public Class FlipPages
         _refreshTimer = New Timer With {
             .Interval = TimeSpan.FromSeconds(1.0R).TotalMilliseconds
         }
-        AddHandler _refreshTimer.Tick, AddressOf ft
+        AddHandler _refreshTimer.Tick, AddressOf RefreshTemplatesView
     End Sub
 
     Private Sub RestartRefreshTimer()

@@ -144,7 +144,7 @@ Partial Public Class FlipPages
     Public Function SaveAlbum() As Integer
 
         Cursor = System.Windows.Forms.Cursors.WaitCursor
-        If IO.Directory.Exists(projectDir) = False Then
+        If System.IO.Directory.Exists(projectDir) = False Then
             My.Computer.FileSystem.CreateDirectory(projectDir)
         End If
         If CurentRightPage > 0 AndAlso (CurentRightPage <= m_pageCount) Then
@@ -190,7 +190,7 @@ Partial Public Class FlipPages
     Public Function SaveAsAlbum(ByRef f As Form, ByVal XMLfile As String) As Integer
 
         Cursor = System.Windows.Forms.Cursors.WaitCursor
-        If IO.Directory.Exists(projectDir) = False Then
+        If System.IO.Directory.Exists(projectDir) = False Then
             My.Computer.FileSystem.CreateDirectory(projectDir)
         End If
         ' Only the file name of XMLfile is kept, so the album is always written into projectDir.

@@ -50,6 +50,11 @@ Partial Public Class FlipPages
 
     Private albumMain As AlbumProperty
     Private pagesSet As HT.HTPageSet
+    ''' <summary>
+    ''' The page and the element that Cut or Copy keeps for Paste.
+    ''' </summary>
+    Private dropPage As PageProperty
+    Private dropTemplate As TemplateProperty
 
     Private m_curentPage As Integer
     Private m_pageCount As Integer

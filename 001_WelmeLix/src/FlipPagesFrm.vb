@@ -28,6 +28,17 @@ Public Class FlipPagesFrm
     End Property
 #End Region
 
+    ''' <summary>
+    ''' An album window around a new FlipPages, whose page and edit events it passes on.
+    ''' </summary>
+    Public Sub New(ByVal s As AlbumProperty, ByRef sb As StatusStrip, ByVal templatePanel1 As Panel, ByVal templatePanel2 As Panel, ByRef thumbList As ImageLst, ByVal myLayoutList As ImageLstTempl, ByVal myLayoutListDbl As ImageLstTempl, ByVal myEffectsList As EffectsTable)
+        MyBase.New(New FlipPages, s, sb, templatePanel1, templatePanel2, thumbList, myLayoutList, myLayoutListDbl, myEffectsList)
+        InitializeComponent()
+        _flipPages = CType(ActiveObject, FlipPages)
+        AddHandler _flipPages.CurrentPageChanged, AddressOf OnCurrentPageChanged
+        AddHandler _flipPages.ImageWasEditted, AddressOf OnImageWasEditted
+    End Sub
+
 #Region " Private functions "
     ''' <summary>
     ''' Re-raised with the original sender, so listeners see the object that changed the page, not
@@ -239,10 +250,10 @@ Public Class FlipPagesFrm
     Public Sub UpdateAlbumOption(ByVal albumOption As AlbumOption)
         ' The Auto Mode Properties item appears only for Basic albums. Leaving Basic mode hides an
         ' open panel without disposing it.
-        MIViewBasicProperties.Visible = (albumOption = custom.AlbumOption.Basic)
+        MIViewBasicProperties.Visible = (albumOption = Global.WelmeLix.AlbumOption.Basic)
         ' Hide the basic property form when the album is not in basic mode
         If Not _albumBasicProp Is Nothing Then
-            If albumOption <> custom.AlbumOption.Basic Then
+            If albumOption <> Global.WelmeLix.AlbumOption.Basic Then
                 _albumBasicProp.Visible = False
             End If
 

@@ -7,6 +7,25 @@ Imports ICSharpCode.SharpZipLib.Zip
 
 Module HT
     ''' <summary>
+    ''' What a drag on a page element does: a resize from one of the handles, a move (C), a move
+    ''' of the image inside its frame (LOCATE) or a rotation (RC). The numbers are the moveAction values.
+    ''' </summary>
+    Public Enum HTMove
+        HTMove_NONE
+        HTMove_LT
+        HTMove_T
+        HTMove_RT
+        HTMove_L
+        HTMove_C
+        HTMove_R
+        HTMove_LB
+        HTMove_B
+        HTMove_RB
+        HTMove_LOCATE
+        HTMove_RC
+    End Enum
+
+    ''' <summary>
     ''' Holds album pages keyed by page number 1..N, plus the album details under "Main". Each page
     ''' keeps its background elements under keys 0..TemplateCount, and its foregrounds and text
     ''' boxes under keys 1..count.
@@ -668,7 +687,7 @@ Module HT
                     ds.Tables("Data").Rows(ipt).Item("TextString") = IIf(vId Is DBNull.Value, "", vId)
                 Else
                     vId = ds.Tables("Data").Rows(ipt).Item("ImageView")
-                    ds.Tables("Data").Rows(ipt).Item("ImageView") = IIf(vId Is DBNull.Value, TemplatesImageView.RotateCW90, vId)
+                    ds.Tables("Data").Rows(ipt).Item("ImageView") = IIf(vId Is DBNull.Value, TemplatesImageView.Crop, vId)
 
                     vId = ds.Tables("Data").Rows(ipt).Item("Flip")
                     ds.Tables("Data").Rows(ipt).Item("Flip") = IIf(vId Is DBNull.Value, 0, vId)

@@ -544,7 +544,7 @@ Partial Module ImageClasses
         'Прорисовка Штриха заливкой (выбраной области) масштабированная(Рисуем по нему)
         Private Sub SclFill()
             If Not SelectInfo Is Nothing Then
-                If SelectInfo.SelectMode = Paint.SelectMode.HolePicture Then
+                If SelectInfo.SelectMode = Global.WelmeLix.SelectMode.HolePicture Then
                     DoFillAll(SclMaskBMP)
                 Else
                     ' Filling happens only when the clicked point has a nonzero effect. The fill
@@ -590,7 +590,7 @@ Partial Module ImageClasses
 
             For j = 0 To ImgBMP.Height - 1
                 For i = 0 To ImgBMP.Width - 1
-                    If SelectInfo.SelectMode <> Paint.SelectMode.All Then
+                    If SelectInfo.SelectMode <> Global.WelmeLix.SelectMode.All Then
                         eFFect = _EffectMatrix(i, j)
                         If SelectInfo.isInverse Then
                             ' With inverse selection, effect 0.3 becomes 0.7.
@@ -598,7 +598,7 @@ Partial Module ImageClasses
                         End If
                     End If
 
-                    If SelectInfo.SelectMode = Paint.SelectMode.All OrElse eFFect > 0 Then
+                    If SelectInfo.SelectMode = Global.WelmeLix.SelectMode.All OrElse eFFect > 0 Then
                         r = mPen.Color.R
                         g = mPen.Color.G
                         b = mPen.Color.B
@@ -668,7 +668,7 @@ Partial Module ImageClasses
             If e.Button = Windows.Forms.MouseButtons.Left Then
                 ' Shift+left outside Brush mode keeps the previous point, so the stroke continues
                 ' as a straight line from where the last one ended.
-                If Not Control.ModifierKeys = Keys.Shift OrElse DrawMode = Paint.DrawingMode.Brush Then
+                If Not Control.ModifierKeys = Keys.Shift OrElse DrawMode = Global.WelmeLix.DrawingMode.Brush Then
                     prv_X = e.X
                     prv_Y = e.Y
                 End If
@@ -691,7 +691,7 @@ Partial Module ImageClasses
                 End If
 
 
-                If DrawMode = Paint.DrawingMode.Brush Then
+                If DrawMode = Global.WelmeLix.DrawingMode.Brush Then
                     'Очищаем поле прорисовки спрея
                     'Ставим одинаковый PixelFormat
                     If Not SclSprayMaskBMP Is Nothing Then

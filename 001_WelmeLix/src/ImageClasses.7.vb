@@ -135,12 +135,6 @@ Partial Module ImageClasses
         Public SmallShadowImg As Bitmap = Nothing
 
 #Region "RotateText"
-        Private WithEvents pbCornerB As PictureBox
-        Private WithEvents pbCornerL As PictureBox
-        Private WithEvents pbCornerR As PictureBox
-        Private WithEvents pbCornerBL As PictureBox
-        Private WithEvents pbCornerTR As PictureBox
-        Private WithEvents pbCornerTL As PictureBox
         Private pbCornerArray(0) As PictureBox
         Public CornWidth As Integer = 8
 

@@ -624,17 +624,17 @@ Public Class ImageLstImages
                 ' The main image is matched loosely through CheckIndex, while the added images at
                 ' 1 to GetImageCount need an exact, case-sensitive match in s.
                 If CheckIndex(fName, s) Then
-                    but.Item(0) = True
+                    but.InUse(0) = True
                 Else
-                    but.Item(0) = False
+                    but.InUse(0) = False
                 End If
 
                 For j As Integer = 1 To but.GetImageCount
                     fName = but.GetImageFileName(j)
                     If s.Contains(fName) Then
-                        but.Item(j) = True
+                        but.InUse(j) = True
                     Else
-                        but.Item(j) = False
+                        but.InUse(j) = False
                     End If
                 Next
                 'for editimages
@@ -671,10 +671,10 @@ Public Class ImageLstImages
             but = CType(buttons(i), Img)
             fName = but.GetImageFileName(0)
             If CheckIndex(fName, s) Then
-                but.Item(0) = True
+                but.InUse(0) = True
                 but.Visible = isForceVisible
             Else
-                but.Item(0) = False
+                but.InUse(0) = False
                 but.Visible = True
             End If
 
@@ -689,9 +689,9 @@ Public Class ImageLstImages
             For j As Integer = 1 To but.GetImageCount
                 fName = but.GetImageFileName(j)
                 If s.Contains(fName) Then
-                    but.Item(j) = True
+                    but.InUse(j) = True
                 Else
-                    but.Item(j) = False
+                    but.InUse(j) = False
                 End If
             Next
 
@@ -723,7 +723,7 @@ Public Class ImageLstImages
             but = CType(buttons(i), Img)
             ' The inclusive bound clears the main image flag and every added one.
             For j As Integer = 0 To but.GetImageCount
-                but.Item(j) = False
+                but.InUse(j) = False
             Next
         Next
 

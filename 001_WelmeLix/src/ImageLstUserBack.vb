@@ -114,7 +114,7 @@ Public Class ImageLstUserBack
             ' Only pictures without a LOWRES copy are converted and added, so existing thumbnails
             ' are not duplicated.
             If Not IO.File.Exists(lowResPa & FControl.Items(i)) Then
-                MakeLowResFile(pathSave & FControl.Items(i), False, , , flagAutoRotation)
+                MakeLowResFile(pathSave & FControl.Items(i), False, 1600, 800, flagAutoRotation)
                 Add(lowResPa & FControl.Items(i))
             End If
         Next i

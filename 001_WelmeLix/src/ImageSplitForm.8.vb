@@ -304,12 +304,6 @@ Partial Public Class ImageSplitForm
         Public NoProp As Boolean
         Public WithEvents pbDragBox As PictureBox
         Public WithEvents pbDragCenter As PictureBox
-        Public WithEvents pbCornerB As PictureBox
-        Public WithEvents pbCornerL As PictureBox
-        Public WithEvents pbCornerR As PictureBox
-        Public WithEvents pbCornerBL As PictureBox
-        Public WithEvents pbCornerTR As PictureBox
-        Public WithEvents pbCornerTL As PictureBox
         Public pbTop As PictureBox
         Public pbBottom As PictureBox
         Public pbLeft As PictureBox

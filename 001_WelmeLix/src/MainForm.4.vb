@@ -268,7 +268,7 @@ Partial Public Class MainForm
         ' Account details are replaced only on OK, and the menu then switches to the signed-in
         ' items.
         If login.ShowDialog() = DialogResult.OK Then
-            ordrDetails = New OrderDetails
+            ordrDetails = New Order.OrderDetails
             With ordrDetails
                 .Client = login.Client
                 .RegionList = login.RegionList

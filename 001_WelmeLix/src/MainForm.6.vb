@@ -356,7 +356,7 @@ Partial Public Class MainForm
         bckRunner.ShowWindow()
     End Sub
 
-    Private Sub ImageWasEditted(path As String)
+    Private Sub ImageWasEditted(sender As Object, path As String)
         Try
             Dim form = CType(Me.ActiveMdiChild, BaseFrm)
             If form IsNot Nothing Then

@@ -8,7 +8,6 @@ Imports VBTablet.Classes
 Partial Public Class OrderWizard
     Inherits System.Windows.Forms.Form
 
-    Dim pAdd = 0
     Public Sub New(ByVal _fp As Object, ByVal presetOrderDetails As Order.OrderDetails)
         InitializeComponent()
         ' This must come after InitializeComponent, because the controls must already exist to be

@@ -25,7 +25,6 @@ Partial Public Class OrderWizard
         End Function
     End Class
 
-    Private pAdd As Integer
 
     ''' <summary>
     ''' Fills the shipping combo, then rebuilds the item list from the saved order XML. If any
@@ -67,7 +66,6 @@ Partial Public Class OrderWizard
         Try
             ds = CreateTables()
             ds.ReadXml(New StringReader(fp.LoadOrders))
-            Dim sItemX As SizeItemX
             Dim al As ArrayList
             Dim ht As New Hashtable()
             Dim it As OrdersBodyData

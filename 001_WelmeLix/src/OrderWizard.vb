@@ -94,7 +94,9 @@ Partial Public Class OrderWizard
     ''' This starts at 0 until assigned.
     ''' </summary>
     Private pAdd As Integer
-    Private ordrDetails As OrderDetails
+    Private m_shippingList As New ArrayList
+    Private m_itemList As New ArrayList
+    Private ordrDetails As Order.OrderDetails
     ''' <summary>
     ''' This starts False and becomes True only where it is explicitly set.
     ''' </summary>

@@ -900,7 +900,7 @@ Public Class PageControl
         tp.FrameSize = 0
         ' The background is locked in every respect.
         tp.LockType = TemplatesLock.All
-        tp.EffectsType = EffectsTemplatesBackrounds.None
+        tp.EffectsType = TemplateEffectsType.None
         tp.FileName = ""
         Dim t As New TemplateControl(tp)
 
@@ -1260,7 +1260,7 @@ Public Class PageControl
         DoubleBackground = False
         ' clear backgound template
         Dim t As TemplateControl = Me.templateSet(0)
-        t.SetEffectsType(EffectsTemplatesBackrounds.None)
+        t.SetEffectsType(TemplateEffectsType.None)
         t.ShapeType = TemplatesShape.Rectangle
         t.SetFrame(Color.FromArgb(0, 0, 0, 0), 0)
         t.SetBackColor(Color.FromArgb(0, 0, 0, 0))

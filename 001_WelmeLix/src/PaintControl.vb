@@ -538,7 +538,7 @@ Public Class PaintControl
         tsbBrushStyle.Text = tsmiRoundBrush.Text
         tsbBrushStyle.Image = tsmiRoundBrush.Image
         SaveSetting("CalvezaPro", "Config", "BrushStyle", "Round")
-        mPaint.SetBrushStyle(Helper.BrushStyle.Round)
+        mPaint.SetBrushStyle(BrushStyle.Round)
     End Sub
 
     Private Sub tsmiSquareBrush_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tsmiSquareBrush.Click
@@ -553,7 +553,7 @@ Public Class PaintControl
         tsbBrushStyle.Text = tsmiSquareBrush.Text
         tsbBrushStyle.Image = tsmiSquareBrush.Image
         SaveSetting("CalvezaPro", "Config", "BrushStyle", "Square")
-        mPaint.SetBrushStyle(Helper.BrushStyle.Square)
+        mPaint.SetBrushStyle(BrushStyle.Square)
     End Sub
 
     Public Sub Undo()

@@ -10,4 +10,7 @@ Public Enum SelectMode
     Delete
     ObjectSel
     ColorSel
+    ' The unset and the whole-picture modes are the whole picture.
+    NotSet = HolePicture
+    All = HolePicture
 End Enum

@@ -738,7 +738,7 @@ Public Class TemplateControl
 
     Public Sub DrawTestImage(ByVal k As Keys, ByRef e As PaintEventArgs, ByVal w As Single, ByVal h As Single, ByVal pW As Single, ByVal pH As Single, ByVal shift As Single)
         ' Loaded once per instance, on the first call.
-        Static mTestImage As Bitmap = My.Resources.TestImage
+        Static mTestImage As Bitmap = Global.WelmeLix.My.Resources.TestImage
         Dim zx As Single = w / pW
         Dim zy As Single = h / pH
         Dim tW, tX, tY, tH As Single
@@ -836,7 +836,7 @@ Public Class TemplateControl
     End Sub
 
     Public Sub DrawTestBack(ByVal k As Keys, ByRef e As PaintEventArgs, ByVal w As Single, ByVal h As Single, ByVal pW As Single, ByVal pH As Single, ByVal shift As Single)
-        Static mTextureBrush As New TextureBrush(My.Resources.TranspBckGrd, WrapMode.Tile)
+        Static mTextureBrush As New TextureBrush(Global.WelmeLix.My.Resources.TranspBckGrd, WrapMode.Tile)
         Dim zx As Single = w / pW
         Dim zy As Single = h / pH
         Dim tW, tX, tY, tH As Single

@@ -22,6 +22,15 @@ Partial Public Class Cards
 
     Private albumMain As AlbumProperty
     Private pagesSet As HT.HTPageSet
+    ''' <summary>
+    ''' The page and the element that Cut or Copy keeps for Paste.
+    ''' </summary>
+    Private dropPage As PageProperty
+    Private dropTemplate As TemplateProperty
+    ''' <summary>
+    ''' Page widths across the control: the spread shows two pages side by side.
+    ''' </summary>
+    Private Dpi As Single = 2
     Private thumbPath As String
     Private autoSaveFName As String
     ''' <summary>
