@@ -1,16 +1,17 @@
 Imports System.Xml.Serialization
 ''' <summary>
 ''' The album's "Main" data: what HTPageSet keeps under the key "Main" and writes to the Main
-''' table of the .pan file. A Structure, so a declared variable is ready to fill.
+''' table of the .pan file. A Structure, so a declared variable is ready to fill. Direction, page
+''' count and the transparent pages are kept as the Main table's text, Nothing until set.
 ''' </summary>
 Public Structure AlbumProperty
     Public Property AlbumID As ProductTypeID
-    Public Property AlbumDirection As ProductDir?
+    Public Property AlbumDirection As String
     Public Property AlbumWidth As Single
     Public Property AlbumHeight As Single
-    Public Property PageCount As Integer?
-    Public Property FirstTransparent As Boolean?
-    Public Property LastTransparent As Boolean?
+    Public Property PageCount As String
+    Public Property FirstTransparent As String
+    Public Property LastTransparent As String
     Public Property LastPage As Integer
     Public Property Version As String
     Public Property SN As String

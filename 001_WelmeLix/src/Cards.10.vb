@@ -156,6 +156,29 @@ Partial Public Class Cards
         keyMainData = Keys.None
     End Sub
 
+    ''' <summary>
+    ''' Starts a gesture: the element under the cursor becomes tempActive, its SetCursor gives the
+    ''' action MouseMove carries out (0 on the page itself starts a drag-select from the press
+    ''' point), and MouseUp ends it. Ctrl keeps the elements already selected.
+    ''' </summary>
+    Private Sub FlipPages_MouseDown(ByVal sender As Object, ByVal e As MouseEventArgs) Handles Me.MouseDown
+        If paintTB IsNot Nothing AndAlso paintTB.Visible Then Exit Sub
+        Me.Focus()
+        Dim ffUC, ffLR As Integer
+        Dim ffRC As Rectangle
+        Dim p As Object = GetHitControl(ffLR, ffUC, ffRC, False, False)
+        If flagRuler Then pRuler.MouseDown(e)
+        tempActive = p
+        If e.Button <> MouseButtons.Left OrElse p Is Nothing Then Exit Sub
+        If Not p.IsSelected AndAlso (Control.ModifierKeys And Keys.Control) = 0 Then pgeLeft.UnselectAll()
+        moveAction = p.SetCursor(Me, ffRC, e.Location, keyMainData)
+        If moveAction > 0 Then p.Selected(True)
+        indexMoveX = e.X
+        indexMoveY = e.Y
+        RefreshTemplateBounds()
+        Me.Invalidate()
+    End Sub
+
     Private Sub FlipPages_MouseMove(ByVal sender As Object, ByVal e As MouseEventArgs) Handles Me.MouseMove
         If paintTB IsNot Nothing AndAlso paintTB.Visible Then Exit Sub ' avoid scale
         Dim pgTempRightLeft As Object
@@ -233,7 +256,7 @@ Partial Public Class Cards
         If e.Button = Windows.Forms.MouseButtons.None Then Exit Sub
 
         ' tempActive is late bound and must be set whenever a button is held, or this throws.
-        tempActive.Selected = True
+        tempActive.Selected(True)
         Dim pos1 As Point = Me.PointToClient(MousePosition)
         Dim xSide, ySide As Single, sW1 As Single, sH1 As Single
         xSide = CSng(m_pageWidth / (Me.Width / Dpi))

@@ -11,7 +11,7 @@ Partial Public Class Cards
     Inherits PictureBox
 
 
-    Public Sub ExportTransferAlbum(ByVal saveName As String, ByVal range As String)  ' сохраняется только заданый диапазон страниц
+    Public Sub ExportTransferAlbum(ByVal saveName As String, ByVal range As String, Optional ByVal isFitImagesToPrint As Boolean = False, Optional ByVal qualityPercent As Integer = 90)  ' сохраняется только заданый диапазон страниц
         Dim PrgrssDialog As New ProgressDialog(FindForm)
         Dim i, j, k As Integer
         Dim pgeFrom, pgeTo, firstPage, lastPage As Integer
@@ -207,7 +207,7 @@ Partial Public Class Cards
         ' A cancelled export writes no fonts, album data or low-res copies.
         If Not PrgrssDialog.IsExit Then
             newPagesSet.ExportFonts(dirName, False)
-            SaveAlbumData(newPagesSet, dirName & Path.GetFileName(saveName), False)
+            SaveAlbumData(newPagesSet, dirName & Path.GetFileNameWithoutExtension(saveName) & ".epan", False)
             PrgrssDialog.Hide()
             Try
                 ImageFunctions.MakeLowResDir(dirName, False, 1600L, 800L, False, True)
@@ -221,6 +221,8 @@ Partial Public Class Cards
                 Dim newFile As FileStream = File.Create(dirName & "LOWRES\" & "Don't mess with LOWRES files!!!.txt")
                 newFile.Close()
             End If
+            ' An .exalb is the package folder zipped, as FlipPages writes it.
+            If Path.GetExtension(saveName) = ".exalb" Then CommonUtil.CreateZipAndDeleteSource(saveName, dirName.TrimEnd("\"c))
         End If
 
         PrgrssDialog.Dispose() : PrgrssDialog = Nothing

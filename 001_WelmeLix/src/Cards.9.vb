@@ -19,9 +19,9 @@ Partial Class Cards
 
     ''' <summary>
     ''' Renders every spread to a temporary slide image, writes the slide list and settings into
-    ''' an archive, and places it as SlideShow.exe in a new numbered folder under savePath.
+    ''' an archive, and appends it to the slide show player as the self-running file savePath.
     ''' </summary>
-    Sub ExportSlideShowAlbum(ByVal AlbumName As String, ByVal savePath As String, ByVal albumHeader As String, albumFooter As String, ByVal albumHeaderAlignment As String, albumFooterAlignment As String, ByVal albumAudio As String, ByVal albumBackColor As Integer, ByVal albumRepeat As Boolean)
+    Sub ExportSlideShowAlbum(ByVal savePath As String, ByVal albumHeader As String, albumFooter As String, ByVal albumHeaderAlignment As String, albumFooterAlignment As String, ByVal albumAudio As String, ByVal albumBackColor As Integer, ByVal albumRepeat As Boolean, ByVal quality As Enums.PreviewQuality)
 
         Dim dlgProgress As ProgressDialog = New ProgressDialog(Me.FindForm)
         Dim arrPage = New ArrayList
@@ -184,7 +184,7 @@ Partial Class Cards
 
             dlgProgress.DoProgress()
             dlgProgress.UpdateProgress(i)
-            DoublePagePaste(CommonUtil.GetTempDir() & "\Slide" & LeftPage(i), CommonUtil.GetTempDir() & "\Slide" & Me(i + 1), arrPage, 3, 0, False, Color.Gray, Color.Gray, 0, "", "", "", False, 0)
+            DoublePagePaste(CommonUtil.GetTempDir() & "\Slide" & LeftPage(i), CommonUtil.GetTempDir() & "\Slide" & Me(i + 1), arrPage, If(quality = Enums.PreviewQuality.High, 3.0F, If(quality = Enums.PreviewQuality.Low, 1.0F, 1.7F)), 0, False, Color.Gray, Color.Gray, 0, "", "", "", False, 0)
         Next
 
         ' After a cancel, the package and output folder are skipped, but the cleanup below
@@ -252,19 +252,9 @@ Partial Class Cards
 
             objZip = Nothing
 
-            ' Takes the first SlideShow0001..SlideShow10000 folder that does not exist yet. If
-            ' all of them exist, the loop ends with i = 10001, so the folder becomes
-            ' SlideShow10001.
-            For i = 1 To 10000
-                If Directory.Exists(savePath & "\SlideShow" & Format(i, "0000")) = False Then Exit For
-            Next
-
-            savePath = savePath & "\SlideShow" & Format(i, "0000") & "\"
-            Directory.CreateDirectory(savePath)
-
-            ' SlideShow.dat is combined with the archive into SlideShow.exe inside the new
-            ' folder.
-            AddToSelfExtract(CommonUtil.GetSaveAppDir() & "\Data\SlideShow\SlideShow.dat", CommonUtil.GetTempDir() & "\temp." & strLanguage, savePath & "SlideShow.exe")
+            ' The player with the archive appended is written as savePath, the file the proof wizard names.
+            Directory.CreateDirectory(Path.GetDirectoryName(savePath))
+            AddToSelfExtract(CommonUtil.GetSlideShowDatPath(), CommonUtil.GetTempDir() & "\temp." & strLanguage, savePath)
 
         End If
         ' Runs on both the finished and the cancelled path.
@@ -328,7 +318,35 @@ Partial Class Cards
     ''' paint file. It then writes the left and right thumbnail images for the spread starting
     ''' at nPage.
     ''' </summary>
-    Private Sub MakeThumbPage(ByVal nPage As Integer)
+    ''' <summary>
+    ''' Proof to PDF: each spread is rendered by MakeThumbPage at scale 2 into the scratch CH folder,
+    ''' the two halves are joined into img###.png, and PdfUtil.CreatePdf puts one on each page.
+    ''' </summary>
+    Public Sub CreatePdfAlbum(ByVal savePath As String, ByVal quality As Enums.PreviewQuality)
+        Dim dlgProgress As ProgressDialog = New ProgressDialog(Me.FindForm)
+        Dim tempDir As String = Path.Combine(CommonUtil.GetTempDir(), "CH") & "\"
+        If CurentLeftPage > 0 AndAlso CurentLeftPage <= m_pageCount Then
+            pgeLeft.SetForeground()
+            pagesSet(CurentLeftPage) = pgeLeft.GetPageData
+        End If
+        Call InitEffects()
+        CommonUtil.TryDeleteDirectory(tempDir)
+        Directory.CreateDirectory(tempDir)
+        dlgProgress.InitProgress(PageCount, TRE("Processing Page No.") & ": ")
+        For i As Integer = 0 To PageCount Step 2
+            If dlgProgress.IsExit Then Exit For
+            dlgProgress.DoProgress()
+            dlgProgress.UpdateProgress(CStr(i))
+            MakeThumbPage(i, tempDir, 2)
+            ImageFunctions.UniteTwoPictures(tempDir & Format(LeftPage(i), "000") & ".jpg", tempDir & Format(Me(i + 1), "000") & ".jpg", tempDir & "img" & Format(i \ 2 + 1, "000") & ".png",
+                                            i = 0 OrElse i = PageCount, If(quality = Enums.PreviewQuality.High, 95, If(quality = Enums.PreviewQuality.Low, 15, 50)))
+        Next
+        If Not dlgProgress.IsExit Then PdfUtil.CreatePdf(savePath, dlgProgress, AlbumDirection, True)
+        dlgProgress.Dispose()
+        dlgProgress = Nothing
+    End Sub
+
+    Private Sub MakeThumbPage(ByVal nPage As Integer, Optional ByVal thumbDir As String = Nothing, Optional ByVal scale As Single = 1)
         Dim arrPage = New ArrayList
         Dim i As Integer
         Dim j As Integer, k As Integer
@@ -451,9 +469,9 @@ Partial Class Cards
 
         ' thumbPath is joined without a separator, so it must end with one. Names are
         ' three-digit page numbers, e.g. page 7 gives "007.jpg".
-        strLeftThumbName = thumbPath & Format(LeftPage(nPage), "000") & ".jpg"
-        strRightThumbName = thumbPath & Format(Me(nPage + 1), "000") & ".jpg"
-        DoublePagePaste(strLeftThumbName, strRightThumbName, arrPage, 1, 0, False, Color.Gray, Color.Gray, 0, "", "", "", False, 0)
+        strLeftThumbName = If(thumbDir, thumbPath) & Format(LeftPage(nPage), "000") & ".jpg"
+        strRightThumbName = If(thumbDir, thumbPath) & Format(Me(nPage + 1), "000") & ".jpg"
+        DoublePagePaste(strLeftThumbName, strRightThumbName, arrPage, scale, 0, False, Color.Gray, Color.Gray, 0, "", "", "", False, 0)
 
         arrPage.Clear()
         arrPage = Nothing

@@ -15,6 +15,33 @@ Partial Public Class FlipPages
 
 
 #End Region
+
+    ''' <summary>
+    ''' Starts a gesture: the element under the cursor becomes tempActive, its SetCursor gives the
+    ''' action MouseMove carries out (0 on the page itself starts a drag-select from the press
+    ''' point), and MouseUp ends it. Ctrl keeps the elements already selected.
+    ''' </summary>
+    Private Sub FlipPages_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseDown
+        If (paintTB IsNot Nothing AndAlso paintTB.Visible) Then Exit Sub
+        Me.Focus()
+        Dim j, k As Integer
+        Dim bound As New Rectangle
+        Dim p As Object = GetHitControl(j, k, bound, False, False)
+        If flagRuler Then pRuler.MouseDown(e)
+        tempActive = p
+        If e.Button <> Windows.Forms.MouseButtons.Left OrElse p Is Nothing Then Exit Sub
+        If Not p.IsSelected AndAlso (Control.ModifierKeys And Keys.Control) = 0 Then
+            pgeRight.UnselectAll()
+            pgeLeft.UnselectAll()
+        End If
+        moveAction = p.SetCursor(Me, bound, e.Location, keyMainData)
+        If moveAction > 0 Then p.Selected(True)
+        indexMoveX = e.X
+        indexMoveY = e.Y
+        RefreshTemplateBounds()
+        Me.Invalidate()
+    End Sub
+
     Private Sub FlipPages_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseMove
 
         ' Mouse input on the spread is ignored while the paint tool is open.

@@ -122,7 +122,7 @@ Partial Public Class FlipPages
     Dim pRuler As New ImageClasses.PageRuler
     Dim indexMoveX As Integer = -1
     Dim indexMoveY As Integer = -1
-    Dim tempActive As TemplateControl = Nothing
+    Dim tempActive As Object = Nothing
     Dim moveAction As Integer = 0  'use in function MoveControl()
 #End Region
 

@@ -223,13 +223,13 @@ Public Class FlipPagesFrm
         albPro = Nothing
     End Sub
     Public Overrides Sub AddRightPage()
-        ActiveObject.AddCenterfoldPage()
+        ActiveObject.AddRightPage()
     End Sub
     Public Overrides Sub AddLeftPage()
         ActiveObject.AddLeftPage()
     End Sub
     Public Overrides Sub AddCenterfoldPage()
-        ActiveObject.AddRightPage()
+        ActiveObject.AddCenterfoldPage()
     End Sub
     Public Overrides Sub AddMultiplePages(ByVal p As PositionEnum, ByVal pages As Integer)
         ActiveObject.AddMultiplePages(p, pages)

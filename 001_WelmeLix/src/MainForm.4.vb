@@ -524,6 +524,14 @@ Partial Public Class MainForm
         MIFileProof_Click(sender, e)
     End Sub
 
+    Private Sub TBOrganizer_Click(sender As Object, e As EventArgs) Handles TBOrganizer.Click
+        If MdiChildren.Length = 0 Then Exit Sub
+        Dim album As Object = CType(ActiveMdiChild, BaseFrm).ActiveObject
+        Dim orgWiz As New OrganizerWizard(album.TemplatesList, album.MyTemplatesList, album.BackgroundsList, album.MyBackgroundsList)
+        If orgWiz.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then album.OrganizerAlbum(orgWiz.imagesPerPage, orgWiz.existingPages, orgWiz.imagesToUse, orgWiz.sameTemplate, orgWiz.backgroundPath)
+        orgWiz.Dispose()
+    End Sub
+
     Private Sub TBPagesInsertPageRightPage_Click(sender As Object, e As EventArgs) Handles TBPagesInsertPageRightPage.Click
         ' Every page command needs an open album and acts on the active child. It throws if that
         ' child is not a BaseFrm.

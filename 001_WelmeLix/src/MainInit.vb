@@ -17,7 +17,10 @@ Public Module MainInit
     Public flagSpaceWarning As Boolean = True
     Public projectPath As String = ""
     Public myTemplatePath As String = ""
-    Public AlbumVersion As String = My.Application.Info.Version.ToString
+    ''' <summary>
+    ''' The album file format this program writes; HTPageSet.Load opens 500 and later.
+    ''' </summary>
+    Public AlbumVersion As String = "500"
     Public RegistrationSerialNumber As String = ""
     Public RegistrationName As String = ""
     Public RegistrationCompany As String = ""

@@ -214,6 +214,42 @@ Partial Public Class OrderWizard
         btnStop.Enabled = False
     End Sub
 
+    ''' <summary>
+    ''' Step 5: builds the Upload folder (pages 0-50% of the total bar), adds the order, sends each
+    ''' file by FTP into a folder named after the order (50-100%), then goes on to payment.
+    ''' </summary>
+    Private Sub btnUpload_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnUpload.Click
+        cancelFlag = False
+        btnUpload.Enabled = False
+        btnStop.Enabled = True
+        fp.ExportUploadAlbum(prbTotalUpload, cancelFlag, od)
+        If cancelFlag OrElse Not New DBConnection().OrderAdd(od) Then Exit Sub
+        uploadOrder = od.OrderID
+        lblOrder.Text = TRE("Order #:") & " " & uploadOrder
+        MKD(uploadOrder)
+        uploadFiles = New ArrayList(IO.Directory.GetFiles(CommonUtil.GetSaveAppDir() & "\Upload\"))
+        For uploadIndex = 0 To uploadFiles.Count - 1
+            lblFileOfFiles.Text = uploadIndex + 1 & " / " & uploadFiles.Count
+            If UploadFile(uploadFiles(uploadIndex)) <> 1 Then
+                If Not cancelFlag Then MsgBox(TRE("Upload failed!"), MsgBoxStyle.Exclamation, "Photo Room designer")
+                btnUpload.Enabled = True
+                btnStop.Enabled = False
+                Exit Sub
+            End If
+            prbTotalUpload.Value = 50 + (uploadIndex + 1) * 50 / uploadFiles.Count
+        Next
+        btnStop.Enabled = False
+        Call New DBConnection().OrderUploaded(uploadOrder, od.SourcePath & uploadOrder & "/")
+        SaveSetting("CalvezaPro", "Config", "LastOrder", EnCodeUTF32(uploadOrder))
+        SaveSetting("CalvezaPro", "Config", "LastOrderDate", EnCodeUTF32(Now.ToString("dd/MM/yyyy")))
+        SaveSetting("CalvezaPro", "Config", "LastTotalPay", EnCodeUTF32(lblTotalPay.Text))
+        SaveSetting("CalvezaPro", "Config", "LastName", EnCodeUTF32(lblName.Text))
+        SaveSetting("CalvezaPro", "Config", "LastAddress", EnCodeUTF32(lblAddress.Text))
+        SaveSetting("CalvezaPro", "Config", "LastNotes2", EnCodeUTF32(txtNotes2.Text))
+        index += 1
+        CheckControl()
+    End Sub
+
     Private Sub MKD(ByVal mDir As String)
         Dim req As System.Net.FtpWebRequest
         Dim resp As System.Net.FtpWebResponse

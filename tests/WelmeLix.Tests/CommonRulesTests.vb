@@ -61,9 +61,9 @@ Public Class CommonRulesTests
 
         Assert.False(back.IsEmpty())
         Assert.Equal(ProductTypeID.Horz2, back.AlbumID)
-        Assert.Equal(ProductDir.Hebrew, back.AlbumDirection.Value)
-        Assert.Equal(12, back.PageCount.Value)
-        Assert.True(back.FirstTransparent.Value)
+        Assert.Equal(ProductDir.Hebrew, CType(back.AlbumDirection, ProductDir))
+        Assert.Equal(12, CInt(back.PageCount))
+        Assert.True(CBool(back.FirstTransparent))
         Assert.Equal("Dana", back.Photographer)
         Assert.True(New AlbumProperty().IsEmpty())
     End Sub
