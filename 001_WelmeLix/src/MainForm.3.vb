@@ -19,6 +19,7 @@ Partial Public Class MainForm
         If (hasToRestart = True) Then
             Me.Close()
             System.Diagnostics.Process.Start(Application.ExecutablePath)
+            End
         End If
 
         MainInit.RegistrationSerialNumber = "0"
