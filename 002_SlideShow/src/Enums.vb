@@ -18,4 +18,5 @@ End Enum
 Public Enum AlbumDir
     English
     Hebrew
+    LeftToRight = English
 End Enum

@@ -111,7 +111,7 @@ Public Class MenuBar
     End Sub
 
     Private Sub trbGoToSlide_Scroll(ByVal sender As Object, ByVal e As System.EventArgs) Handles trbGoToSlide.Scroll
-        RaiseEvent GoToSlide(trbGoToSlide.Value)
+        RaiseEvent GoToSlide(trbGoToSlide.Value + 1)
     End Sub
 
     Private Sub pctPrevious_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles pctPrevious.Click

@@ -258,6 +258,7 @@ Partial Class SlideShowMain
         Me.BackColor = System.Drawing.Color.Black
         Me.ClientSize = New System.Drawing.Size(656, 557)
         Me.ControlBox = False
+        Me.ContextMenuStrip = Me.CMMain
         Me.Controls.Add(Me.lblFooter)
         Me.Controls.Add(Me.lblHeader)
         Me.Controls.Add(Me.pnlWait)

@@ -248,6 +248,9 @@ Public Class SlideShowMain
             ' Rounds an odd index up to the next even one when returning to double mode. For
             ' example, place 3 becomes 4, which shows pages 3 and 4.
             place += place Mod 2
+        Else
+            ' Place = Count (the last page alone in double mode) becomes that page's own index.
+            place = Math.Min(place, S.m_fileData.Count - 1)
         End If
         CalcShowSize()
         ShowImage()
@@ -389,7 +392,7 @@ Public Class SlideShowMain
         ElseIf showSingleSlide Then
             place = S.m_fileData.Count - 1
         Else
-            place = S.m_fileData.Count - 2
+            place = S.m_fileData.Count - S.m_fileData.Count Mod 2
         End If
         dMenu.UpdateSlide(place)
         ShowImage()
@@ -400,7 +403,7 @@ Public Class SlideShowMain
             If showSingleSlide Then
                 place = S.m_fileData.Count - 1
             Else
-                place = S.m_fileData.Count - 2
+                place = S.m_fileData.Count - S.m_fileData.Count Mod 2
             End If
         Else
             place = 0
