@@ -670,6 +670,11 @@ Partial Public Class Cards
         End Set
     End Property
 
+    ' BaseFrm hands each editor these lists too; a card page takes its items from the lists above.
+    Public Property TemplatesListDbl As ImageLstTempl
+    Public Property ForegroundsList As ImageLst
+    Public Property ForegroundsListDbl As ImageLst
+
 
     Public Property MyForegroundsList() As ImageLst
         Get

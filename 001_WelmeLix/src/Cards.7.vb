@@ -243,7 +243,7 @@ Partial Public Class Cards
     Private Sub Doc_PrintPage(ByVal sender As Object, ByVal e As Printing.PrintPageEventArgs) Handles Doc.PrintPage
         ' This loads the pre-rendered sheet for the current page; pageIndex 7 reads
         ' ContactSheet007.jpg. FromFile throws if that file is absent.
-        img = Bitmap.FromFile(CommonUtil.GetTempDir() & "\" & Doc.DocumentName & "\ContactSheet" & Format(pageIndex, "000") & ".jpg")
+        img = Bitmap.FromFile((CommonUtil.GetTempDir() & "\" & Doc.DocumentName & "\ContactSheet" & Format(pageIndex, "000") & ".jpg").Replace("\", IO.Path.DirectorySeparatorChar))
         ' On landscape paper the sheet is turned a quarter, then stretched to the page bounds.
         If e.PageBounds.Width > e.PageBounds.Height Then img.RotateFlip(RotateFlipType.Rotate90FlipNone)
         e.Graphics.DrawImage(img, 0, 0, e.PageBounds.Width, e.PageBounds.Height)

@@ -325,7 +325,7 @@ Partial Public Class Cards
                 For J = 0 To 7
                     X = J + IIf(AlbumDirection = ProductDir.English, 0, IIf(J Mod 2 <> 0, -1, 1))
                     If imgArray(X).Length > 0 Then
-                        img = New Bitmap(CStr(imgArray(X)))
+                        img = New Bitmap(CStr(imgArray(X)).Replace("\", IO.Path.DirectorySeparatorChar))
                         ghic.DrawImage(img, imgPosition(X).X * 10, imgPosition(X).Y * 10, imgSize(X).Width * 10, imgSize(X).Height * 10)
                         ghic.DrawRectangle(New Pen(letColor, 1), imgPosition(X).X * 10, imgPosition(X).Y * 10, imgSize(X).Width * 10, imgSize(X).Height * 10)
                         ' The page label sits cellsize/20 below the thumbnail.
@@ -337,7 +337,7 @@ Partial Public Class Cards
                 ghic.Dispose()
                 ghic = Nothing
                 ' Sheet files are numbered from 001, following Pg.
-                dt.Save(savePath & "ContactSheet" & Format(Pg, "000") & ".jpg", ImageFormat.Jpeg)
+                dt.Save((savePath & "ContactSheet" & Format(Pg, "000") & ".jpg").Replace("\", IO.Path.DirectorySeparatorChar), ImageFormat.Jpeg)
                 dt.Dispose()
                 dt = Nothing
             Next

@@ -320,7 +320,7 @@ Partial Public Class Cards
                 filePath = Path.GetDirectoryName(filePath) & "\LOWRES\" & Path.GetFileName(filePath)
                 ' The bitmap is opened only to read its size for the crop and is disposed right
                 ' after, so the file is not left locked by GDI+.
-                Dim bm As New Bitmap(filePath)
+                Dim bm As New Bitmap(filePath.Replace("\", IO.Path.DirectorySeparatorChar))
                 pagesSet.SetTemplate(tList.Item(i).PageIndex, tList.Item(i).Index, filePath)
                 pagesSet.SetCropSize(tList.Item(i).PageIndex, tList.Item(i).Index, bm)
 

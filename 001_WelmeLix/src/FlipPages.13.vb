@@ -453,7 +453,7 @@ Partial Public Class FlipPages
     Private Sub Doc_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles Doc.PrintPage
         ' Sheets are read from ContactSheet001.jpg and onward, inside a temp folder named after
         ' DocumentName.
-        img = Image.FromFile(CommonUtil.GetTempDir() & "\" & Doc.DocumentName & "\ContactSheet" & Format(pageIndex, "000") & ".jpg")
+        img = Image.FromFile((CommonUtil.GetTempDir() & "\" & Doc.DocumentName & "\ContactSheet" & Format(pageIndex, "000") & ".jpg").Replace("\", IO.Path.DirectorySeparatorChar))
         ' On a landscape page the sheet is turned 90 degrees and then stretched to the full page
         ' bounds.
         If e.PageBounds.Width > e.PageBounds.Height Then img.RotateFlip(RotateFlipType.Rotate90FlipNone)

@@ -324,7 +324,7 @@ Partial Public Class FlipPages
                     itemIndex = CInt(i + IIf(AlbumDirection = ProductDir.English, 0, IIf(i Mod 2 <> 0, -1, 1)))
                     If filesArr(itemIndex).Length > 0 Then
 
-                        img = New Bitmap(CStr(filesArr(itemIndex)))
+                        img = New Bitmap(CStr(filesArr(itemIndex)).Replace("\", IO.Path.DirectorySeparatorChar))
                         g.DrawImage(img, pointsArr(itemIndex).X * 10, pointsArr(itemIndex).Y * 10, sizesArr(itemIndex).Width * 10, sizesArr(itemIndex).Height * 10)
                         g.DrawRectangle(New Pen(mbc, 1), pointsArr(itemIndex).X * 10, pointsArr(itemIndex).Y * 10, sizesArr(itemIndex).Width * 10, sizesArr(itemIndex).Height * 10)
                         g.DrawString(captionsArr(itemIndex), New Font("Arial", CSng(10 * quality)), New SolidBrush(mbc), (pointsArr(itemIndex).X + (sizesArr(itemIndex).Width / 2)) * 10, (pointsArr(itemIndex).Y + sizesArr(itemIndex).Height + (thumbMarginX / 20)) * 10)
@@ -338,7 +338,7 @@ Partial Public Class FlipPages
                 g.Dispose()
                 g = Nothing
                 ' Saved with the default JPEG encoder settings; quality only sets the sheet size.
-                sheetImg.Save(savePath & "ContactSheet" & Format(j, "000") & ".jpg", System.Drawing.Imaging.ImageFormat.Jpeg)
+                sheetImg.Save((savePath & "ContactSheet" & Format(j, "000") & ".jpg").Replace("\", IO.Path.DirectorySeparatorChar), System.Drawing.Imaging.ImageFormat.Jpeg)
 
                 sheetImg.Dispose()
                 sheetImg = Nothing

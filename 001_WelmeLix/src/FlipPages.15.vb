@@ -185,8 +185,8 @@ Partial Public Class FlipPages
                 pageResolution = 1.0
             End If
 
-            ImageFunctions.DoublePagePaste(CommonUtil.GetTempDir + "\Slide" + CStr(Me.LeftPage(i)),
-                            CommonUtil.GetTempDir + "\Slide" + CStr(Me(i + 1)),
+            ImageFunctions.DoublePagePaste(IO.Path.Combine(CommonUtil.GetTempDir, "Slide" + CStr(Me.LeftPage(i))),
+                            IO.Path.Combine(CommonUtil.GetTempDir, "Slide" + CStr(Me(i + 1))),
                             slideArray,
                             pageResolution,
                             0,

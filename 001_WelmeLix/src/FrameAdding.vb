@@ -68,7 +68,7 @@ Partial Module ImageClasses
                 If Not File.Exists(selectedFrame) Then Exit Sub
                 ' GDI+ keeps the file open while the Bitmap exists, so it is disposed right after
                 ' drawing.
-                sourceImg = New Bitmap(selectedFrame)
+                sourceImg = New Bitmap(selectedFrame.Replace("\", IO.Path.DirectorySeparatorChar))
             End If
             ImageFunctions.DoDrawFrame(g, sourceImg, BckgrndSize, FrameSize)
             If sourceImg IsNot Nothing Then
@@ -101,7 +101,7 @@ Partial Module ImageClasses
             myY = CInt((BckgrndSize.Height - myHeight) / 2)
             myX = CInt((BckgrndSize.Width - myWidth) / 2)
 
-            Dim sourceImg As Bitmap = New Bitmap(selectedFrame)
+            Dim sourceImg As Bitmap = New Bitmap(selectedFrame.Replace("\", IO.Path.DirectorySeparatorChar))
             ImageFunctions.DoDrawEffect(g, sourceImg, myX, myY, myWidth, myHeight, RotateAngle)
 
             If sourceImg IsNot Nothing Then
@@ -206,7 +206,7 @@ Partial Module ImageClasses
             _ImageList.Images.Clear()
             _lvwList.Items.Clear()
             For j = 0 To _FileList.Length - 1
-                _ImageList.Images.Add(New Bitmap(_FileList(j)))
+                _ImageList.Images.Add(New Bitmap(_FileList(j).Replace("\", IO.Path.DirectorySeparatorChar)))
                 _lvwList.Items.Add(Path.GetFileNameWithoutExtension(_FileList(j)), j)
             Next
 

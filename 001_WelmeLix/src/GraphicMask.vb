@@ -752,7 +752,7 @@ L0:
         For i = 0 To fsMasks.Length - 1
             ' Thumbnails come from the ResizeMasks subfolder under the same file name; item i uses
             ' image i.
-            _ImageListMask.Images.Add(Drawing.Image.FromFile(MasksPath & "\ResizeMasks\" & System.IO.Path.GetFileName(fsMasks(i))))
+            _ImageListMask.Images.Add(Drawing.Image.FromFile((MasksPath & "\ResizeMasks\" & System.IO.Path.GetFileName(fsMasks(i))).Replace("\", IO.Path.DirectorySeparatorChar)))
             _lvwMaskList.Items.Add(IO.Path.GetFileNameWithoutExtension(fsMasks(i)), i)
         Next
 

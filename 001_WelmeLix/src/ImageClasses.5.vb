@@ -485,7 +485,7 @@ Partial Module ImageClasses
 
             ' SclMaskBMP exists only after PaintCurrent, RepaintMask or LoadPrevMaskBMP. Before
             ' that, Save throws a NullReferenceException. PNG keeps the alpha channel.
-            SclMaskBMP.Save(SavePath, Imaging.ImageFormat.Png)
+            SclMaskBMP.Save(SavePath.Replace("\", IO.Path.DirectorySeparatorChar), Imaging.ImageFormat.Png)
             CreateLowresAndLowresresize(DirName & "\" & Path.GetFileName(SavePath), SclMaskBMP, 1600, 800)
             GC.Collect()
 

@@ -275,7 +275,7 @@ Partial Module ImageFunctions
 
         obmp = Nothing
         If IO.Path.GetExtension(FramePath) = ".bmp" Then
-            obmp = New Bitmap(FramePath)
+            obmp = New Bitmap(FramePath.Replace("\", IO.Path.DirectorySeparatorChar))
         ElseIf IO.Path.GetExtension(FramePath) = ".ini" Then
             LoadSelfCreateSettings(FramePath, FrameColor, OuterColor, InnerColor, IsOuterLine, IsInnerLine)
             obmp = CreateFrameBMP(FrameColor, OuterColor, InnerColor, IsOuterLine, IsInnerLine)
@@ -479,7 +479,7 @@ Partial Module ImageFunctions
         ' overhangs equally and is clipped on both sides.
         EffectTop = CInt((PictureBitMap.Height - EffectHeight) / 2)
         EffectLeft = CInt((PictureBitMap.Width - EffectWidth) / 2)
-        EffectBMP = New Bitmap(FramePath)
+        EffectBMP = New Bitmap(FramePath.Replace("\", IO.Path.DirectorySeparatorChar))
 
         objgraphic = Graphics.FromImage(PictureBitMap)
         DoDrawEffect(objgraphic, EffectBMP, EffectLeft, EffectTop, EffectWidth, EffectHeight,

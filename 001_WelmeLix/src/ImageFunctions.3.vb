@@ -8,11 +8,11 @@ Partial Module ImageFunctions
         Dim myEncoderParameters As Imaging.EncoderParameters = New Imaging.EncoderParameters(1)
         ' CLng selects the Int64 EncoderParameter constructor used for quality.
         myEncoderParameters.Param(0) = New Imaging.EncoderParameter(Imaging.Encoder.Quality, CLng(qualityPercent))
-        picBMP.Save(imagePath, jgpEncoder(1), myEncoderParameters)
+        picBMP.Save(imagePath.Replace("\", IO.Path.DirectorySeparatorChar), jgpEncoder(1), myEncoderParameters)
         myEncoderParameters.Dispose()
     End Sub
     Private Sub SaveImagePNG(ByVal ImagePath As String, ByVal PicBMP As Bitmap)
-        PicBMP.Save(ImagePath, Imaging.ImageFormat.Png)
+        PicBMP.Save(ImagePath.Replace("\", IO.Path.DirectorySeparatorChar), Imaging.ImageFormat.Png)
     End Sub
     Public Sub SaveImage(ByVal dstBitMapPath As String, ByVal picBMP As Bitmap, Optional ByVal jpgQualityPercent As Integer = 100)
         ' An empty path returns without writing anything.
@@ -24,15 +24,15 @@ Partial Module ImageFunctions
         If strExt = ".jpg" Or strExt = ".jpeg" Then
             SaveImageJPG(dstBitMapPath, picBMP, jpgQualityPercent)
         ElseIf strExt = ".bmp" Then
-            picBMP.Save(dstBitMapPath, Imaging.ImageFormat.Bmp)
+            picBMP.Save(dstBitMapPath.Replace("\", IO.Path.DirectorySeparatorChar), Imaging.ImageFormat.Bmp)
         ElseIf strExt = ".gif" Then
             ' A .gif or .frg path receives PNG-encoded data, so the content does not match the
             ' extension.
-            picBMP.Save(dstBitMapPath, Imaging.ImageFormat.Png)
+            picBMP.Save(dstBitMapPath.Replace("\", IO.Path.DirectorySeparatorChar), Imaging.ImageFormat.Png)
         ElseIf strExt = ".frg" Then
-            picBMP.Save(dstBitMapPath, Imaging.ImageFormat.Png)
+            picBMP.Save(dstBitMapPath.Replace("\", IO.Path.DirectorySeparatorChar), Imaging.ImageFormat.Png)
         ElseIf strExt = ".tif" Or strExt = ".tiff" Then
-            picBMP.Save(dstBitMapPath, Imaging.ImageFormat.Tiff)
+            picBMP.Save(dstBitMapPath.Replace("\", IO.Path.DirectorySeparatorChar), Imaging.ImageFormat.Tiff)
         ElseIf strExt = ".png" Or strExt = ".pfx" Then
             SaveImagePNG(dstBitMapPath, picBMP)
         Else

@@ -120,7 +120,7 @@ Partial Module ImageFunctions
                     GC.Collect()
                     ' When the photo file is missing, only the shape is drawn.
                     If File.Exists(ImgTemplate.FileName) Then
-                        ImgForeG = New Bitmap(CStr(ImgTemplate.FileName))
+                        ImgForeG = New Bitmap(CStr(ImgTemplate.FileName).Replace("\", IO.Path.DirectorySeparatorChar))
                         ' Any format other than 24bpp RGB is treated as possibly having alpha.
                         isTransparent = If(ImgForeG.PixelFormat <> PixelFormat.Format24bppRgb, True, False)
                     Else

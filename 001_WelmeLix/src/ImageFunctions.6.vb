@@ -48,7 +48,7 @@ Partial Module ImageFunctions
             If ext = ".jpg" Or ext = ".jpeg" Or ext = ".bmp" Or ext = ".gif" Or ext = ".frg" Or ext = ".tif" Or ext = ".tiff" Or ext = ".png" Or ext = ".pfx" Then
                 Try
                     If ext = ".gif" Then
-                        Dim gifImage As Bitmap = Image.FromFile(srcFiles(i))
+                        Dim gifImage As Bitmap = Image.FromFile(srcFiles(i).Replace("\", IO.Path.DirectorySeparatorChar))
                         img = New Bitmap(gifImage.Width, gifImage.Height, PixelFormat.Format32bppPArgb)
                         PasteBitMap(gifImage, img, 0, 0, img.Width, img.Height)
                         ' Image.FromFile keeps the file locked until the image is disposed, so the
@@ -60,7 +60,7 @@ Partial Module ImageFunctions
                         img.Dispose()
                         img = Nothing
                     End If
-                    img = Image.FromFile(srcFiles(i))
+                    img = Image.FromFile(srcFiles(i).Replace("\", IO.Path.DirectorySeparatorChar))
                     If isAutoRotate Then
                         Orientation = GetImageOrientation(img)
                     Else
@@ -172,7 +172,7 @@ Partial Module ImageFunctions
         If ext = ".jpg" Or ext = ".jpeg" Or ext = ".bmp" Or ext = ".gif" Or ext = ".frg" Or ext = ".tif" Or ext = ".tiff" Or ext = ".png" Or ext = ".pfx" Then
             Try
                 If ext = ".gif" Then
-                    workImage = Bitmap.FromFile(FileName)
+                    workImage = Bitmap.FromFile(FileName.Replace("\", IO.Path.DirectorySeparatorChar))
                     img = New Bitmap(workImage.Width, workImage.Height, PixelFormat.Format32bppPArgb)
                     PasteBitMap(workImage, img, 0, 0, img.Width, img.Height)
                     workImage.Dispose()
@@ -182,7 +182,7 @@ Partial Module ImageFunctions
                     img = Nothing
                 End If
 
-                img = Bitmap.FromFile(FileName)
+                img = Bitmap.FromFile(FileName.Replace("\", IO.Path.DirectorySeparatorChar))
                 If isAutoRotate Then
                     Orientation = GetImageOrientation(img)
                 Else
@@ -280,7 +280,7 @@ Partial Module ImageFunctions
             prbTotalUpload.Value = 50 + (i / aUpload.Count) * 50
             Try
                 ' SrcDirPath is joined directly to FileName, so it must end with a path separator.
-                UploadImage = CType(Image.FromFile(SrcDirPath & aUpload(i).FileName), Bitmap)
+                UploadImage = CType(Image.FromFile((SrcDirPath & aUpload(i).FileName).Replace("\", IO.Path.DirectorySeparatorChar)), Bitmap)
                 ' An item Width of 0 skips resizing, but the file is still saved again.
                 If aUpload(i).Width > 0 Then
                     width = _maxWidth

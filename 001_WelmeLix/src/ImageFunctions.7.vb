@@ -208,7 +208,7 @@ Partial Module ImageFunctions
         ' is saved.
         If Not IO.File.Exists(t.FileName) Then Exit Sub
 
-        Dim imgBm As Bitmap = New Bitmap(CStr(t.FileName))
+        Dim imgBm As Bitmap = New Bitmap(CStr(t.FileName).Replace("\", IO.Path.DirectorySeparatorChar))
         ImplementColorCorrect(imgBm, t.ColCorData)
         ' destPath is joined to the file name directly, so it must end with a path separator.
         SaveImage(destPath & IO.Path.GetFileName(t.FileName), imgBm, 100)

@@ -51,7 +51,7 @@ Partial Module ImageFunctions
             ' already disposed. A missing file returns before that and leaves the old bitmap in
             ' place.
             Try
-                pictureBitMap = New Bitmap(System.Drawing.Image.FromFile(imgSrcPath))
+                pictureBitMap = New Bitmap(System.Drawing.Image.FromFile(imgSrcPath.Replace("\", IO.Path.DirectorySeparatorChar)))
             Catch ex3 As Exception
 
             End Try

@@ -252,16 +252,16 @@ Public Class Img
                 ' JPEG files are re-encoded at quality 95 on every rotation.
                 myEncoderParameters1.Param(0) = New System.Drawing.Imaging.EncoderParameter(System.Drawing.Imaging.Encoder.Quality, 95L)
 
-                bmp.Save(fName & 1, jgpEncoder1(1), myEncoderParameters1)
+                bmp.Save((fName & 1).Replace("\", IO.Path.DirectorySeparatorChar), jgpEncoder1(1), myEncoderParameters1)
                 myEncoderParameters1.Dispose()
             ElseIf ext = ".bmp" Then
-                bmp.Save(fName & 1, System.Drawing.Imaging.ImageFormat.Bmp)
+                bmp.Save((fName & 1).Replace("\", IO.Path.DirectorySeparatorChar), System.Drawing.Imaging.ImageFormat.Bmp)
             ElseIf ext = ".gif" Then
-                bmp.Save(fName & 1, System.Drawing.Imaging.ImageFormat.Gif)
+                bmp.Save((fName & 1).Replace("\", IO.Path.DirectorySeparatorChar), System.Drawing.Imaging.ImageFormat.Gif)
             ElseIf ext = ".tif" OrElse ext = ".tiff" Then
-                bmp.Save(fName & 1, System.Drawing.Imaging.ImageFormat.Tiff)
+                bmp.Save((fName & 1).Replace("\", IO.Path.DirectorySeparatorChar), System.Drawing.Imaging.ImageFormat.Tiff)
             ElseIf ext = ".png" OrElse ext = ".pfx" Then
-                bmp.Save(fName & 1, System.Drawing.Imaging.ImageFormat.Png)
+                bmp.Save((fName & 1).Replace("\", IO.Path.DirectorySeparatorChar), System.Drawing.Imaging.ImageFormat.Png)
             End If
             bmp.Dispose()
             bmp = Nothing

@@ -46,9 +46,9 @@ Public Class ImgBackUser
         If bmp Is Nothing Then
             Dim img As Bitmap
             If IO.File.Exists(IO.Path.GetDirectoryName(m_fName) & "\LOWRESRESIZE\" & IO.Path.GetFileName(m_fName)) Then
-                img = New Bitmap(IO.Path.GetDirectoryName(m_fName) & "\LOWRESRESIZE\" & IO.Path.GetFileName(m_fName))
+                img = New Bitmap((IO.Path.GetDirectoryName(m_fName) & "\LOWRESRESIZE\" & IO.Path.GetFileName(m_fName)).Replace("\", IO.Path.DirectorySeparatorChar))
             Else
-                img = New Bitmap(m_fName)
+                img = New Bitmap(m_fName.Replace("\", IO.Path.DirectorySeparatorChar))
             End If
 
             bmp = New Bitmap(img)
@@ -197,7 +197,7 @@ Public Class ImgBackUser
             p.Location = New Point((Me.ParentForm.Width - p.Width) / 2, (Me.ParentForm.Height - p.Height) / 2)
             ' The preview reads the full-size file, not the low-res copy. The longer side is
             ' scaled to 600, so 1200x800 becomes 600x400.
-            Dim oldBmp As New Bitmap(m_fName)
+            Dim oldBmp As New Bitmap(m_fName.Replace("\", IO.Path.DirectorySeparatorChar))
             If oldBmp.Width > oldBmp.Height Then
                 p.Image = New Bitmap(oldBmp, oldBmp.Width * (600 / oldBmp.Width), oldBmp.Height * (600 / oldBmp.Width))
             Else

@@ -9,12 +9,15 @@ Public Class ImgTempl
     Public Event StartChangePlace(ByVal ImgIndex As Integer)
     Public Event EndChangePlace(ByVal ImgIndex As Integer)
     Private layoutBmp As Bitmap = Nothing
+    ' Img's Load reloads its (empty) file name into its caption, so the tile keeps its own.
+    Private caption As String = ""
 
     Public Sub New(ByVal index As Integer, ByVal height As Integer)
         MyBase.New(index, height)
     End Sub
 
     Public Sub SetCaption(ByVal caption As String)
+        Me.caption = caption
         SetCapation(caption, False)
     End Sub
 
@@ -45,7 +48,7 @@ Public Class ImgTempl
         If layoutBmp IsNot Nothing Then g.DrawImageUnscaled(layoutBmp, 2, 2)
         If MainDataManager.AlbumMainProperty.AlbumOption = AlbumOption.Advanced OrElse BackgroundColor Is Nothing Then BackgroundColor = New SolidBrush(SystemColors.Info)
         g.FillRectangle(BackgroundColor, 2, Me.Height - 20 - 2, Me.Width - 4, 20)
-        g.DrawString(GetCapation(), New Font("Microsoft Sans Serif", 7), Brushes.Blue, New Rectangle(2, Me.Height - 20 - 2, Me.Width - 4, 20), format)
+        g.DrawString(caption, New Font("Microsoft Sans Serif", 7), Brushes.Blue, New Rectangle(2, Me.Height - 20 - 2, Me.Width - 4, 20), format)
     End Sub
 
     ''' <summary>

@@ -17,8 +17,10 @@ Public Module PdfUtil
             For Each fName As String In images
                 Using img As XImage = XImage.FromFile(fName)
                     Dim page As PdfPage = doc.AddPage()
-                    page.Width = XUnit.FromPoint(img.PointWidth)
-                    page.Height = XUnit.FromPoint(img.PointHeight)
+                    ' A pixel a point: Mono writes the spreads' JPEGs without a resolution, which gives
+                    ' PointWidth infinity.
+                    page.Width = XUnit.FromPoint(img.PixelWidth)
+                    page.Height = XUnit.FromPoint(img.PixelHeight)
                     Using gfx As XGraphics = XGraphics.FromPdfPage(page)
                         gfx.DrawImage(img, 0, 0, page.Width.Point, page.Height.Point)
                     End Using

@@ -122,7 +122,11 @@ Public Class ProofWizard
     Private Sub btnNext_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnNext.Click
         ' Stops any preview started with Play. Closing an alias that is not open does nothing
         ' harmful.
-        mciSendString("close song", 0, 0, 0)
+        ' Under Mono there is no winmm, and the call throws; as in playMusic, that is ignored.
+        Try
+            mciSendString("close song", 0, 0, 0)
+        Catch ex As Exception
+        End Try
         ' Option Compare Text makes this Tag test case-insensitive.
         If btnNext.Tag = "End" AndAlso albumExport = 1 Then
             ' The alignment indexes 0, 1 and 2 (Left, Center, Right) map to "16", "32" and "64".

@@ -6,8 +6,8 @@ Imports System.Drawing.Printing
 Partial Public Class Cards
     Inherits PictureBox
 
-    Private m_pageWidth As Single
-    Private m_pageHeight As Single
+    Private m_pageWidth As Single = 381 'in mm
+    Private m_pageHeight As Single = 304.8 'in mm
     Private m_albumDirection As ProductDir
     ''' <summary>
     ''' Each path below has a Dbl counterpart. The two members of each pair are separate fields and
@@ -33,17 +33,13 @@ Partial Public Class Cards
     Private Dpi As Single = 2
     Private thumbPath As String
     Private autoSaveFName As String
-    ''' <summary>
-    ''' Reference fields start as Nothing. Both ArrayLists must be created before the first Add or
-    ''' Count, or that call throws NullReferenceException.
-    ''' </summary>
-    Private foldingList As ArrayList
+    Private foldingList As New ArrayList
     ''' <summary>
     ''' Starts at 0, which is the first position in dataHistory. Any index read from it must stay
     ''' below dataHistory.Count.
     ''' </summary>
     Private indexHistory As Integer
-    Private dataHistory As ArrayList
+    Private dataHistory As New ArrayList
     Private m_editing As Boolean
     ''' <summary>
     ''' Both counters start at 0. A page index read from m_curentPage is only usable while
@@ -69,7 +65,7 @@ Partial Public Class Cards
     Private m_myBackgroundsListDbl As ImageLstUserBack
 
     Private m_fileName As String
-    Private projectDir As String
+    Private projectDir As String = projectPath
     Private m_bleed As BaseFrm.BleedType
     Private m_bleedSize As Single
 
@@ -78,7 +74,7 @@ Partial Public Class Cards
     ''' </summary>
     Private m_IsSaved As Boolean
 
-    Private pgeLeft As PageControl
+    Private pgeLeft As New PageControl
 
     ''' <summary>
     ''' Dim at class level declares a Private field, the same as the Private declarations around it.

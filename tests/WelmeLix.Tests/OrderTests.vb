@@ -1,0 +1,167 @@
+Imports System.Diagnostics
+Imports System.Net.Sockets
+Imports MySqlConnector
+Imports WelmeLix
+
+''' <summary>
+''' The ordering jobs against the order database (001_WelmeLix/db/setup.sh) and the order stand-in (stubs/OrderService, started here).
+''' </summary>
+Public Class OrderTests
+    Private Const Db As String = "SERVER=localhost;User ID=welmelix;Password=welmelix;Database=calveza;Pooling=false;"
+
+    ' The login reply in the form the order service sends: one element per row, one child per column.
+    Private Const LoginReply As String = "<ClientData><Client><ClientCode>c1001</ClientCode><DistrCode>1</DistrCode><ClientName>Demo Client</ClientName><Tel2 />" &
+        "<Discount>0</Discount><LoginName>demo</LoginName><CreateDate>01/01/2024 10:00</CreateDate></Client>" &
+        "<Distributor><DistrCode>1</DistrCode><RegionID>2</RegionID><DistrName>Local lab</DistrName></Distributor>" &
+        "<Region><RegionID>1</RegionID><RegionName>North</RegionName><Notes /><Coin>USD</Coin></Region><Region><RegionID>2</RegionID><RegionName>South</RegionName></Region>" &
+        "<Product><AlbumID>10</AlbumID><RegionID>2</RegionID><SizeID>1</SizeID><ProductIndex>0</ProductIndex><ItemCode /><ProductName>30x20 album</ProductName><Price>40</Price></Product>" &
+        "<Product><AlbumID>10</AlbumID><RegionID>2</RegionID><SizeID>1</SizeID><ProductIndex>1</ProductIndex><ItemCode>CV1</ItemCode><ProductName>Leather cover</ProductName><Price>15</Price></Product>" &
+        "<Shippingmethod><ShippingID>2</ShippingID><RegionID>2</RegionID><ShippName>Post</ShippName><ShippNameEn>Post</ShippNameEn><Price>5.5</Price></Shippingmethod></ClientData>"
+
+    <Fact>
+    Public Sub LoginReplyGivesClientDistributorRegionsProductsAndShipping()
+        Dim c = Client.CreateClient(LoginReply)
+        Assert.True(c.IsPopulate)
+        Assert.Equal("c1001", c.ClientCode)
+        Assert.Equal("", c.Tel2)
+        Assert.Equal(2, Distributor.CreateDistributor(LoginReply).RegionID)
+        Assert.Equal({"North", "South"}, WelmeLix.Order.Region.CreateRegionList(LoginReply).Select(Function(r) r.RegionName))
+        ' <ProductIndex> and <ProductName> are not taken for <Product>.
+        Dim products = Product.CreateProductList(LoginReply)
+        Assert.Equal({0, 1}, products.Select(Function(p) p.ProductIndex))
+        Assert.Equal({"", "CV1"}, products.Select(Function(p) p.ItemCode))
+        Assert.Equal(5.5, Shippingmethod.CreateShippingmethodList(LoginReply).Single().Price)
+
+        ' The distributor's region is the one chosen for the order, and its shipping methods offered.
+        Dim details As New WelmeLix.Order.OrderDetails With {.Client = c}
+        c.Distributor = Distributor.CreateDistributor(LoginReply)
+        details.RegionList = WelmeLix.Order.Region.CreateRegionList(LoginReply)
+        details.ShippingmethodList = Shippingmethod.CreateShippingmethodList(LoginReply)
+        Assert.Equal("South", details.SelectedRegion.RegionName)
+        Assert.Equal(2, details.GetShippingmethodListBySelectedRegion().Single().ShippingID)
+    End Sub
+
+    <Fact>
+    Public Sub RefusedLoginReplyGivesNoClient()
+        Assert.Null(Client.CreateClient(""))
+        Assert.Null(WelmeLix.Order.Region.CreateRegionList(""))
+        Assert.Null(Product.CreateProductList("<ClientData />"))
+    End Sub
+
+    <Fact>
+    Public Sub OrdersReplyGivesEachOrder()
+        Dim xml = "<OrdersList><Orders><OrderID>1</OrderID><ClientCode>c1001</ClientCode><Event>Wedding</Event><Pay>50</Pay><Notes /></Orders>" &
+                  "<Orders><OrderID>2</OrderID><ClientCode>c1001</ClientCode><Pay>12.5</Pay></Orders></OrdersList>"
+        Dim list = Orders.CreateOrdersList(xml)
+        Assert.Equal({1, 2}, list.Select(Function(o) o.OrderID))
+        Assert.Equal("Wedding", list(0).Event)
+        Assert.Equal(12.5, list(1).Pay)
+        Assert.Null(Orders.CreateOrdersList("<OrdersList />"))
+    End Sub
+
+    ''' <summary>
+    ''' A prepaid card pays what it holds: the order keeps the rest to pay, the card is emptied, and the payment is logged;
+    ''' an empty card pays nothing. The card password is taken in capitals.
+    ''' </summary>
+    <Fact>
+    Public Sub PrepaidCardPaysWhatItHolds()
+        Exec("UPDATE Orders SET Pay = 50 WHERE OrderID = 1")
+        Exec("UPDATE PrepayCards SET MoneyBag = 30 WHERE CardNumber = '5000'")
+        Exec("DELETE FROM OrderPays WHERE OrderID = 1")
+        Dim con As New DBConnection()
+        Assert.Equal(20.0F, con.UpdatePrepayCardPay(1, "5000", "pass1"))
+        Assert.Equal(0.0, CDbl(Scalar("SELECT MoneyBag FROM PrepayCards WHERE CardNumber = '5000'")))
+        Assert.Equal(20.0, CDbl(Scalar("SELECT Pay FROM Orders WHERE OrderID = 1")))
+        Assert.Equal(30.0, CDbl(Scalar("SELECT Paid FROM OrderPays WHERE OrderID = 1")))
+        Assert.Equal(-1.0F, con.UpdatePrepayCardPay(1, "5000", "pass1"))
+
+        ' A card holding more than the order leaves the rest on the card.
+        Exec("UPDATE PrepayCards SET MoneyBag = 30 WHERE CardNumber = '5000'")
+        Assert.Equal(0.0F, con.UpdatePrepayCardPay(1, "5000", "pass1"))
+        Assert.Equal(10.0, CDbl(Scalar("SELECT MoneyBag FROM PrepayCards WHERE CardNumber = '5000'")))
+        Exec("UPDATE Orders SET Pay = 50 WHERE OrderID = 1")
+    End Sub
+
+    ''' <summary>
+    ''' Job 32 through the program's classes: log in at the order service, choose the size, a cover and two copies,
+    ''' upload the album's files and insert the order. Runs in an AppDomain with the program's own config (the service endpoint).
+    ''' </summary>
+    <Fact>
+    Public Sub OrderIsUploadedAndInserted()
+        Dim folder = Path.Combine(Path.GetTempPath(), "ordertest_" & Guid.NewGuid().ToString("N"))
+        Dim album = Path.Combine(folder, "album")
+        Directory.CreateDirectory(album)
+        File.WriteAllText(Path.Combine(album, "TestAlbum.epan"), "<NewDataSet />")
+        File.WriteAllBytes(Path.Combine(album, "F0001.jpg"), {1, 2, 3, 4})
+        Dim config = Path.Combine(folder, "WelmeLix.exe.config")
+        Using s = GetType(DAL).Assembly.GetManifestResourceStream("WelmeLix.WelmeLix.exe.config"), f = File.Create(config)
+            s.CopyTo(f)
+        End Using
+
+        Dim bin = Path.GetDirectoryName(New Uri(GetType(OrderTests).Assembly.CodeBase).LocalPath)
+        Dim stub = Process.Start(New ProcessStartInfo("mono", """" & Path.Combine(bin, "OrderService.exe") & """ """ & folder & """") With {.UseShellExecute = False})
+        Try
+            WaitForPort(8090)
+            Dim domain = AppDomain.CreateDomain("order", Nothing, New AppDomainSetup With {.ApplicationBase = bin, .ConfigurationFile = config})
+            domain.SetData("album", album)
+            domain.DoCallBack(AddressOf PlaceOrder)
+            Assert.True(CBool(domain.GetData("result")))
+            AppDomain.Unload(domain)
+        Finally
+            stub.Kill()
+        End Try
+
+        Dim orderID = CInt(Scalar("SELECT MAX(OrderID) FROM Orders WHERE ClientCode = 'c1001' AND Event = 'TestAlbum'"))
+        Dim sourcePath = CStr(Scalar("SELECT SourcePath FROM Orders WHERE OrderID = " & orderID))
+        Assert.StartsWith("demo_", sourcePath)
+        Assert.Equal(2L, CLng(Scalar("SELECT COUNT(*) FROM OrdersHeader WHERE OrderID = " & orderID)))
+        Assert.Equal("CV1", CStr(Scalar("SELECT ItemCode FROM OrdersBody WHERE OrderID = " & orderID)))
+        Assert.Equal(2.0, CDbl(Scalar("SELECT Quantity FROM OrdersBody WHERE OrderID = " & orderID)))
+        Assert.Equal({1, 2, 3, 4}, File.ReadAllBytes(Path.Combine(folder, "uploads", sourcePath, "F0001.jpg")).Select(Function(b) CInt(b)))
+        Assert.True(File.Exists(Path.Combine(folder, "uploads", sourcePath, "TestAlbum.epan")))
+    End Sub
+
+    Private Shared Sub PlaceOrder()
+        MainDataManager.AlbumMainProperty = New AlbumProperty With {.AlbumID = ProductTypeID.Horz1, .Name = "TestAlbum", .CreateDate = "2024-01-01"}
+        Dim xml = DAL.GetClientDataByLoginAndPassword("demo", "demo123")
+        Dim c = Client.CreateClient(xml)
+        c.Distributor = Distributor.CreateDistributor(xml)
+        Dim details As New WelmeLix.Order.OrderDetails With {.Client = c}
+        details.RegionList = WelmeLix.Order.Region.CreateRegionList(xml)
+        details.ProductList = Product.CreateProductList(xml)
+        details.ShippingmethodList = Shippingmethod.CreateShippingmethodList(xml)
+        details.SelectedProduct = details.SizeProductList.First()
+        Dim cover = details.ProductListBySelectedSize.First(Function(p) p.ProductName = "Cover")
+        cover.SelectedSubProduct = cover.SubProductList.First(Function(p) p.ItemCode = "CV1")
+        details.AddSelectedProduct(2)
+        details.GetShippingmethodListBySelectedRegion()
+        details.UpdateOrderUploadData()
+        AppDomain.CurrentDomain.SetData("result", details.OrderUpload.UploadOrder(CStr(AppDomain.CurrentDomain.GetData("album"))))
+    End Sub
+
+    Private Shared Sub WaitForPort(ByVal port As Integer)
+        For i = 1 To 100
+            Try
+                Using c As New TcpClient("127.0.0.1", port)
+                    Return
+                End Using
+            Catch ex As SocketException
+                Threading.Thread.Sleep(200)
+            End Try
+        Next
+    End Sub
+
+    Private Shared Sub Exec(ByVal sql As String)
+        Using cnn As New MySqlConnection(Db), cmd As New MySqlCommand(sql, cnn)
+            cnn.Open()
+            cmd.ExecuteNonQuery()
+        End Using
+    End Sub
+
+    Private Shared Function Scalar(ByVal sql As String) As Object
+        Using cnn As New MySqlConnection(Db), cmd As New MySqlCommand(sql, cnn)
+            cnn.Open()
+            Return cmd.ExecuteScalar()
+        End Using
+    End Function
+End Class
