@@ -29,6 +29,18 @@ Partial Public Class FlipPages
         Dim p As Object = GetHitControl(j, k, bound, False, False)
         If flagRuler Then pRuler.MouseDown(e)
         tempActive = p
+        ' The right button selects the element under it (not the page's back) and opens CMTemplate.
+        If e.Button = Windows.Forms.MouseButtons.Right Then
+            If p IsNot Nothing AndAlso p.Index > 0 AndAlso Not p.IsSelected Then
+                pgeRight.UnselectAll()
+                pgeLeft.UnselectAll()
+                p.Selected(True)
+                RefreshTemplateBounds()
+                Me.Invalidate()
+            End If
+            CMTemplate.Show(Me, e.Location)
+            Exit Sub
+        End If
         If e.Button <> Windows.Forms.MouseButtons.Left OrElse p Is Nothing Then Exit Sub
         If Not p.IsSelected AndAlso (Control.ModifierKeys And Keys.Control) = 0 Then
             pgeRight.UnselectAll()

@@ -93,6 +93,7 @@ Public Class SetLanguage
         fi.WriteLine(AlbumVersion)
         fi.WriteLine(lang)
         fi.Close()
+        SaveSetting("CalvezaPro", "Config", "ProgramLanguage", lang)
 
         ' Setting DialogResult closes the modal dialog with OK.
         Me.DialogResult = Windows.Forms.DialogResult.OK

@@ -32,7 +32,7 @@ Partial Public Class Cards
     ''' </summary>
     Private Dpi As Single = 2
     Private thumbPath As String
-    Private autoSaveFName As String
+    Private autoSaveFName As String = ""
     Private foldingList As New ArrayList
     ''' <summary>
     ''' Starts at 0, which is the first position in dataHistory. Any index read from it must stay

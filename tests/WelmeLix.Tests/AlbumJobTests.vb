@@ -31,4 +31,33 @@ Public Class AlbumJobTests
         Assert.Equal(CType(0, ProductTypeID), frm.GetAlbumType(notAlbum).AlbumID)
         Directory.Delete(work, True)
     End Sub
+    <Fact>
+    Public Sub SavedAlbumReopensWithTheSamePagesAndElements()
+        ' Save and Open go through HTPageSet.Save and Load; the album's Main row carries the version
+        ' that the New Album wizard sets, which Load must accept.
+        Dim album As New HT.HTPageSet
+        Assert.True(album.Load(GetType(ImageLstTempl).Assembly.GetManifestResourceStream("WelmeLix.HorizontalGroup2.tml")))
+        Dim main As AlbumProperty = album("Main")
+        main.Version = MainInit.AlbumVersion
+        main.Name = "Trip"
+        album("Main") = main
+        album.SetTemplate(1, 1, "/photos/land1.jpg")
+        Dim pan As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".pan")
+        album.Save(pan)
+
+        Dim back As New HT.HTPageSet
+        Assert.True(back.Load(pan))
+
+        Assert.Equal("Trip", CType(back("Main"), AlbumProperty).Name)
+        Assert.Equal(album.Count, back.Count)
+        For page As Integer = 1 To album.Count - 1
+            Assert.Equal(album.GetTemplateCount(page), back.GetTemplateCount(page))
+            For i As Integer = 1 To album.GetTemplateCount(page)
+                Assert.Equal(album.GetTemplateLocation(page, i), back.GetTemplateLocation(page, i))
+                Assert.Equal(album.GetTemplateSize(page, i), back.GetTemplateSize(page, i))
+                Assert.Equal(album.GetTemplate(page, i), back.GetTemplate(page, i))
+            Next
+        Next
+        File.Delete(pan)
+    End Sub
 End Class

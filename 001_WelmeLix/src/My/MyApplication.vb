@@ -14,6 +14,7 @@ Imports System.Runtime.InteropServices
 ' This sets the default COM visibility of types in the assembly to invisible.
 ' If you need to expose a type to COM, use <ComVisible(True)> on that type.
 <Assembly: ComVisible(False)> 
+<Assembly: System.Runtime.CompilerServices.InternalsVisibleTo("WelmeLix.Tests")>
 
 ' The assembly version has following format :
 '
