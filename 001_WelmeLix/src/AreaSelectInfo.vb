@@ -51,9 +51,9 @@ Public Class AreaSelectInfo
 				BitMapMatrix(i, j, 0) = System.Runtime.InteropServices.Marshal.ReadByte(bitmapWalk, 0)
 				BitMapMatrix(i, j, 1) = System.Runtime.InteropServices.Marshal.ReadByte(bitmapWalk, 1)
 				BitMapMatrix(i, j, 2) = System.Runtime.InteropServices.Marshal.ReadByte(bitmapWalk, 2)
-				bitmapWalk = CType(bitmapWalk.ToInt32() + 4, IntPtr)
+				bitmapWalk = CType(bitmapWalk.ToInt64() + 4, IntPtr)
 			Next i
-			bitmapWalk = CType(bitmapWalk.ToInt32() + remain, IntPtr)
+			bitmapWalk = CType(bitmapWalk.ToInt64() + remain, IntPtr)
 		Next j
 		SrcBMP.UnlockBits(rbmData)
 	End Sub					'...end CreateBitMapMatrix

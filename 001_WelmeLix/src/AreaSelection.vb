@@ -284,7 +284,7 @@ Err_:
             pt = LckBt.Scan0 'pointer to the area of memory where the image data is stored.
             ' Scan0 plus y*(Stride - 4*Width) plus 4*(y*Width + x) equals Scan0 + y*Stride + 4*x.
             ' For example, with Width 100 and Stride 400, pixel (3,2) sits at byte 812.
-            pt = CType(pt.ToInt32 + (y * stride) + (4 * ((y * actpic.Width) + x)), IntPtr)
+            pt = CType(pt.ToInt64 + (y * stride) + (4 * ((y * actpic.Width) + x)), IntPtr)
             ' Byte 3 of a Format32bppArgb pixel is alpha, so AlphaVal_int is how much of the
             ' filled loop covers this pixel, from 0 to 255.
             AlphaVal_int = System.Runtime.InteropServices.Marshal.ReadByte(pt, 3)

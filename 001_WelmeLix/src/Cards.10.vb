@@ -169,6 +169,17 @@ Partial Public Class Cards
         Dim p As Object = GetHitControl(ffLR, ffUC, ffRC, False, False)
         If flagRuler Then pRuler.MouseDown(e)
         tempActive = p
+        ' The right button selects the element under it (not the page's back) and opens CMTemplate.
+        If e.Button = MouseButtons.Right Then
+            If p IsNot Nothing AndAlso p.Index > 0 AndAlso Not p.IsSelected Then
+                pgeLeft.UnselectAll()
+                p.Selected(True)
+                RefreshTemplateBounds()
+                Me.Invalidate()
+            End If
+            CMTemplate.Show(Me, e.Location)
+            Exit Sub
+        End If
         If e.Button <> MouseButtons.Left OrElse p Is Nothing Then Exit Sub
         If Not p.IsSelected AndAlso (Control.ModifierKeys And Keys.Control) = 0 Then pgeLeft.UnselectAll()
         moveAction = p.SetCursor(Me, ffRC, e.Location, keyMainData)

@@ -677,11 +677,11 @@ Public Class ColorControl
                         Marshal.WriteByte(bmA_Ptr, 3, CType(A, Byte))
                     End If
                 End If
-                bmA_Ptr = CType(bmA_Ptr.ToInt32 + 4, IntPtr)
+                bmA_Ptr = CType(bmA_Ptr.ToInt64 + 4, IntPtr)
             Next
             ' After each row the pointer skips the row padding. With 32-bit pixels, Stride is
             ' normally Width*4, so this is usually 0.
-            bmA_Ptr = CType(bmA_Ptr.ToInt32 + bmA_Stride, IntPtr)
+            bmA_Ptr = CType(bmA_Ptr.ToInt64 + bmA_Stride, IntPtr)
         Next
         bmpA.UnlockBits(bmData)
         pbPicture.Image.Dispose()
@@ -777,7 +777,7 @@ L0:
                         ' 4*L. With width 10, no padding, T 2 and L 3, that is 92. The pointer is
                         ' rebuilt from Scan0 for every pixel because the mask is smaller than the
                         ' picture and is offset by pX, pY.
-                        bmp_prt = CType(bmp_prt.ToInt32 + T * bmp_stride + 4 * (T * bmpSR.Width + L), IntPtr)
+                        bmp_prt = CType(bmp_prt.ToInt64 + T * bmp_stride + 4 * (T * bmpSR.Width + L), IntPtr)
                         ' The blue byte of the mask pixel gives the strength: 255 applies the
                         ' change fully, 128 about half, and 0 leaves the pixel as it is.
                         Coef = CSng(Marshal.ReadByte(bmp_prt, 0) / 255)
@@ -866,9 +866,9 @@ L0:
                         Marshal.WriteByte(bmA_Ptr, 3, CType(A, Byte))
                     End If
                 End If
-                bmA_Ptr = CType(bmA_Ptr.ToInt32 + 4, IntPtr)
+                bmA_Ptr = CType(bmA_Ptr.ToInt64 + 4, IntPtr)
             Next
-            bmA_Ptr = CType(bmA_Ptr.ToInt32 + bmA_Stride, IntPtr)
+            bmA_Ptr = CType(bmA_Ptr.ToInt64 + bmA_Stride, IntPtr)
             RaiseEvent IncreaseProgressBar()
         Next
         PictureBitMap.UnlockBits(bmData)

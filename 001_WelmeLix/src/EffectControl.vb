@@ -765,9 +765,9 @@ Public Class EffectControl
                 EffectMatrix(x, y, 2) = Marshal.ReadByte(Scan0, 2)
                 EffectMatrix(x, y, 3) = Marshal.ReadByte(Scan0, 3)
                 'делаем инкремент
-                Scan0 = CType(Scan0.ToInt32 + 4, IntPtr)
+                Scan0 = CType(Scan0.ToInt64 + 4, IntPtr)
             Next
-            Scan0 = CType(Scan0.ToInt32 + yvalue, IntPtr)
+            Scan0 = CType(Scan0.ToInt64 + yvalue, IntPtr)
             If Not isPreview Then RaiseEvent IncreaseProgressBar()
         Next
         bSrc.UnlockBits(rmData)
@@ -877,9 +877,9 @@ Public Class EffectControl
                 ' Alpha is always copied unchanged from the source.
                 Marshal.WriteByte(Scan0, 3, EffectMatrix(x, y, 3))
                 'делаем инкремент
-                Scan0 = CType(Scan0.ToInt32 + 4, IntPtr)
+                Scan0 = CType(Scan0.ToInt64 + 4, IntPtr)
             Next
-            Scan0 = CType(Scan0.ToInt32 + yvalue, IntPtr)
+            Scan0 = CType(Scan0.ToInt64 + yvalue, IntPtr)
             If Not isPreview Then RaiseEvent IncreaseProgressBar()
         Next
         bDst.UnlockBits(bmData)
@@ -960,9 +960,9 @@ Public Class EffectControl
                 EffectMatrix(x, y, 2) = Marshal.ReadByte(Scan0, 2)
                 EffectMatrix(x, y, 3) = Marshal.ReadByte(Scan0, 3)
                 'делаем инкремент
-                Scan0 = CType(Scan0.ToInt32 + 4, IntPtr)
+                Scan0 = CType(Scan0.ToInt64 + 4, IntPtr)
             Next
-            Scan0 = CType(Scan0.ToInt32 + ValY, IntPtr)
+            Scan0 = CType(Scan0.ToInt64 + ValY, IntPtr)
             If Not isPreview Then RaiseEvent IncreaseProgressBar()
         Next
         bSrc.UnlockBits(rmData)
@@ -1046,9 +1046,9 @@ Public Class EffectControl
                 Marshal.WriteByte(Scan0, 2, CType(kR, Byte))
                 Marshal.WriteByte(Scan0, 3, EffectMatrix(x, y, 3))
                 'делаем инкремент
-                Scan0 = CType(Scan0.ToInt32 + 4, IntPtr)
+                Scan0 = CType(Scan0.ToInt64 + 4, IntPtr)
             Next
-            Scan0 = CType(Scan0.ToInt32 + ValY, IntPtr)
+            Scan0 = CType(Scan0.ToInt64 + ValY, IntPtr)
             If Not isPreview Then RaiseEvent IncreaseProgressBar()
         Next
         bDst.UnlockBits(bmData)
@@ -1441,9 +1441,9 @@ Public Class EffectControl
                 Marshal.WriteByte(Scan0, 3, A2)
 
                 'делаем инкремент
-                Scan0 = CType(Scan0.ToInt32 + 4, IntPtr)
+                Scan0 = CType(Scan0.ToInt64 + 4, IntPtr)
             Next
-            Scan0 = CType(Scan0.ToInt32 + yStep, IntPtr)
+            Scan0 = CType(Scan0.ToInt64 + yStep, IntPtr)
             If (Not isPreview) Then RaiseEvent IncreaseProgressBar()
         Next
         bDst.UnlockBits(bmData_R)
@@ -1588,11 +1588,11 @@ Public Class EffectControl
                 Marshal.WriteByte(Scan0, 6 + stride, CType(R2, Byte))
                 Marshal.WriteByte(Scan0, 3, Marshal.ReadByte(Scan0_R, 3))
 
-                Scan0 = CType(Scan0.ToInt32 + 4, IntPtr)
-                Scan0_R = CType(Scan0_R.ToInt32 + 4, IntPtr)
+                Scan0 = CType(Scan0.ToInt64 + 4, IntPtr)
+                Scan0_R = CType(Scan0_R.ToInt64 + 4, IntPtr)
             Next
-            Scan0 = CType(Scan0.ToInt32 + yValue, IntPtr)
-            Scan0_R = CType(Scan0_R.ToInt32 + yValue, IntPtr)
+            Scan0 = CType(Scan0.ToInt64 + yValue, IntPtr)
+            Scan0_R = CType(Scan0_R.ToInt64 + yValue, IntPtr)
             If (Not isPreview) Then RaiseEvent IncreaseProgressBar()
         Next
 
@@ -1638,11 +1638,11 @@ Public Class EffectControl
                         Marshal.WriteByte(Scan0, 1, CType(R2, Byte))
                         Marshal.WriteByte(Scan0, 2, CType(G2, Byte))
                     End If
-                    Scan0 = CType(Scan0.ToInt32 + 4, IntPtr)
-                    Scan0_R = CType(Scan0_R.ToInt32 + 4, IntPtr)
+                    Scan0 = CType(Scan0.ToInt64 + 4, IntPtr)
+                    Scan0_R = CType(Scan0_R.ToInt64 + 4, IntPtr)
                 Next
-                Scan0 = CType(Scan0.ToInt32 + yValue, IntPtr)
-                Scan0_R = CType(Scan0_R.ToInt32 + yValue, IntPtr)
+                Scan0 = CType(Scan0.ToInt64 + yValue, IntPtr)
+                Scan0_R = CType(Scan0_R.ToInt64 + yValue, IntPtr)
                 RaiseEvent IncreaseProgressBar()
             Next
 
@@ -1784,11 +1784,11 @@ Public Class EffectControl
                 Marshal.WriteByte(Scan0, 5 + stride, green)
                 Marshal.WriteByte(Scan0, 6 + stride, blue)
                 Marshal.WriteByte(Scan0, 3, Marshal.ReadByte(Scan0_R, 3))
-                Scan0 = CType(Scan0.ToInt32 + 4, IntPtr)
-                Scan0_R = CType(Scan0_R.ToInt32 + 4, IntPtr)
+                Scan0 = CType(Scan0.ToInt64 + 4, IntPtr)
+                Scan0_R = CType(Scan0_R.ToInt64 + 4, IntPtr)
             Next
-            Scan0 = CType(Scan0.ToInt32 + yValue, IntPtr)
-            Scan0_R = CType(Scan0_R.ToInt32 + yValue, IntPtr)
+            Scan0 = CType(Scan0.ToInt64 + yValue, IntPtr)
+            Scan0_R = CType(Scan0_R.ToInt64 + yValue, IntPtr)
             If (Not isPreview) Then RaiseEvent IncreaseProgressBar()
         Next
 
@@ -1829,11 +1829,11 @@ Public Class EffectControl
                         Marshal.WriteByte(Scan0, 1, CType(R2, Byte))
                         Marshal.WriteByte(Scan0, 2, CType(G2, Byte))
                     End If
-                    Scan0 = CType(Scan0.ToInt32 + 4, IntPtr)
-                    Scan0_R = CType(Scan0_R.ToInt32 + 4, IntPtr)
+                    Scan0 = CType(Scan0.ToInt64 + 4, IntPtr)
+                    Scan0_R = CType(Scan0_R.ToInt64 + 4, IntPtr)
                 Next
-                Scan0 = CType(Scan0.ToInt32 + yValue, IntPtr)
-                Scan0_R = CType(Scan0_R.ToInt32 + yValue, IntPtr)
+                Scan0 = CType(Scan0.ToInt64 + yValue, IntPtr)
+                Scan0_R = CType(Scan0_R.ToInt64 + yValue, IntPtr)
                 RaiseEvent IncreaseProgressBar()
             Next
 
@@ -1864,9 +1864,9 @@ Public Class EffectControl
         For ddy = 0 To mrg - 1
             For ddx = 0 To bSrc.Width - 1
                 Scan0 = bmData.Scan0
-                Scan0 = CType(Scan0.ToInt32 + ddy * yStep + 4 * (ddy * b.Width + ddx), IntPtr)
+                Scan0 = CType(Scan0.ToInt64 + ddy * yStep + 4 * (ddy * b.Width + ddx), IntPtr)
                 Scan0_R = rmData.Scan0
-                Scan0_R = CType(Scan0_R.ToInt32 + ddy * yStep + 4 * (ddy * bSrc.Width + ddx), IntPtr)
+                Scan0_R = CType(Scan0_R.ToInt64 + ddy * yStep + 4 * (ddy * bSrc.Width + ddx), IntPtr)
                 Marshal.WriteByte(Scan0, 0, Marshal.ReadByte(Scan0_R, 0))
                 Marshal.WriteByte(Scan0, 1, Marshal.ReadByte(Scan0_R, 1))
                 Marshal.WriteByte(Scan0, 2, Marshal.ReadByte(Scan0_R, 2))
@@ -1877,9 +1877,9 @@ Public Class EffectControl
         For ddy = bSrc.Height - mrg To bSrc.Height - 1
             For ddx = 0 To bSrc.Width - 1
                 Scan0 = bmData.Scan0
-                Scan0 = CType(Scan0.ToInt32 + ddy * yStep + 4 * (ddy * b.Width + ddx), IntPtr)
+                Scan0 = CType(Scan0.ToInt64 + ddy * yStep + 4 * (ddy * b.Width + ddx), IntPtr)
                 Scan0_R = rmData.Scan0
-                Scan0_R = CType(Scan0_R.ToInt32 + ddy * yStep + 4 * (ddy * bSrc.Width + ddx), IntPtr)
+                Scan0_R = CType(Scan0_R.ToInt64 + ddy * yStep + 4 * (ddy * bSrc.Width + ddx), IntPtr)
                 Marshal.WriteByte(Scan0, 0, Marshal.ReadByte(Scan0_R, 0))
                 Marshal.WriteByte(Scan0, 1, Marshal.ReadByte(Scan0_R, 1))
                 Marshal.WriteByte(Scan0, 2, Marshal.ReadByte(Scan0_R, 2))
@@ -1910,9 +1910,9 @@ Public Class EffectControl
         For ddy = 0 To mrg - 1
             For ddx = 0 To bSrc.Width - 1
                 Scan0 = bmData.Scan0
-                Scan0 = CType(Scan0.ToInt32 + ddy * yStep + 4 * (ddy * b.Width + ddx), IntPtr)
+                Scan0 = CType(Scan0.ToInt64 + ddy * yStep + 4 * (ddy * b.Width + ddx), IntPtr)
                 Scan0_R = rmData.Scan0
-                Scan0_R = CType(Scan0_R.ToInt32 + ddy * yStep + 4 * (ddy * bSrc.Width + ddx), IntPtr)
+                Scan0_R = CType(Scan0_R.ToInt64 + ddy * yStep + 4 * (ddy * bSrc.Width + ddx), IntPtr)
                 TrR = Marshal.ReadByte(Scan0_R, 3)
                 Marshal.WriteByte(Scan0, 0, CType(SVal, Byte))
                 Marshal.WriteByte(Scan0, 1, CType(SVal, Byte))
@@ -1924,9 +1924,9 @@ Public Class EffectControl
         For ddy = bSrc.Height - mrg To bSrc.Height - 1
             For ddx = 0 To bSrc.Width - 1
                 Scan0 = bmData.Scan0
-                Scan0 = CType(Scan0.ToInt32 + ddy * yStep + 4 * (ddy * b.Width + ddx), IntPtr)
+                Scan0 = CType(Scan0.ToInt64 + ddy * yStep + 4 * (ddy * b.Width + ddx), IntPtr)
                 Scan0_R = rmData.Scan0
-                Scan0_R = CType(Scan0_R.ToInt32 + ddy * yStep + 4 * (ddy * bSrc.Width + ddx), IntPtr)
+                Scan0_R = CType(Scan0_R.ToInt64 + ddy * yStep + 4 * (ddy * bSrc.Width + ddx), IntPtr)
                 TrR = Marshal.ReadByte(Scan0_R, 3)
                 Marshal.WriteByte(Scan0, 0, CType(SVal, Byte))
                 Marshal.WriteByte(Scan0, 1, CType(SVal, Byte))

@@ -364,7 +364,7 @@ L0:
                     ' Equals the row start y*Stride plus 4 bytes per column, since Stride =
                     ' Width*4 + OffsetImage_Src. Example: with Width 100 and Stride 400, pixel
                     ' (3,2) is at 2*400 + 12 = 812. Byte 0 is blue, scaled here to 0..1.
-                    ptrImg_Src = ptrImg_Src.ToInt32 + clnt_y * OffsetImage_Src + 4 * ((clnt_y) * Nt_MSK.Width + clnt_x)
+                    ptrImg_Src = ptrImg_Src.ToInt64 + clnt_y * OffsetImage_Src + 4 * ((clnt_y) * Nt_MSK.Width + clnt_x)
 
                     EffectMatrix(x, y) = Runtime.InteropServices.Marshal.ReadByte(ptrImg_Src, 0) / 255
                 Else
@@ -845,13 +845,13 @@ L0:
                     End If
                 End If
 
-                ptrImg = ptrImg.ToInt32 + 4
-                ptrImgPT = ptrImgPT.ToInt32 + 4
+                ptrImg = ptrImg.ToInt64 + 4
+                ptrImgPT = ptrImgPT.ToInt64 + 4
             Next
             ' Adds the row padding (Stride minus Width*4) so the pointer lands on the start of the
             ' next row.
-            ptrImg = ptrImg.ToInt32 + OffsetImage
-            ptrImgPT = ptrImgPT.ToInt32 + OffsetImagePT
+            ptrImg = ptrImg.ToInt64 + OffsetImage
+            ptrImgPT = ptrImgPT.ToInt64 + OffsetImagePT
         Next
 
         MaskBMP.UnlockBits(mBMPDataImage)
@@ -941,12 +941,12 @@ L0:
                 For j = _Left To _Right
                     If j >= 0 And j < _PictureBitMap.Width And RepW < mscBitMap.Width Then
                         ptrMask = mBMPDataMask.Scan0
-                        ptrMask = ptrMask.ToInt32 + RepH * OffsetMask + 4 * ((RepH) * mscBitMap.Width + RepW)
+                        ptrMask = ptrMask.ToInt64 + RepH * OffsetMask + 4 * ((RepH) * mscBitMap.Width + RepW)
 
                         Value = Runtime.InteropServices.Marshal.ReadByte(ptrMask, 0)
 
                         ptrImg = mBMPDataImage.Scan0
-                        ptrImg = ptrImg.ToInt32 + i * OffsetImage + 4 * ((i) * _PictureBitMap.Width + j)
+                        ptrImg = ptrImg.ToInt64 + i * OffsetImage + 4 * ((i) * _PictureBitMap.Width + j)
 
                         ' The mask's blue byte becomes the picture's alpha: white keeps the pixel
                         ' and black makes it transparent. Pixels outside the frame are not touched
@@ -1029,7 +1029,7 @@ L0:
                 For j = Left0 To Right0
                     If j >= 0 And j < _PictureBitMap.Width And RepW < ms.Width Then
                         ptrMask = mBMPDataMask.Scan0
-                        ptrMask = ptrMask.ToInt32 + RepH * OffsetMask + 4 * ((RepH) * ms.Width + RepW)
+                        ptrMask = ptrMask.ToInt64 + RepH * OffsetMask + 4 * ((RepH) * ms.Width + RepW)
 
                         Value0 = Runtime.InteropServices.Marshal.ReadByte(ptrMask, 0)
                         Value1 = Runtime.InteropServices.Marshal.ReadByte(ptrMask, 3)
@@ -1040,7 +1040,7 @@ L0:
                             Value1 = Value0
 
                             ptrImg = mBMPDataImage.Scan0
-                            ptrImg = ptrImg.ToInt32 + i * OffsetImage + 4 * ((i) * _PictureBitMap.Width + j)
+                            ptrImg = ptrImg.ToInt64 + i * OffsetImage + 4 * ((i) * _PictureBitMap.Width + j)
 
                             Runtime.InteropServices.Marshal.WriteByte(ptrImg, 3, CByte(Value1))
                         End If

@@ -322,10 +322,10 @@ CantCreateFont:
                         End If
                     End If
                     'Moving to the next Pixel
-                    MainFirstPixel = New IntPtr(MainFirstPixel.ToInt32() + 4)
+                    MainFirstPixel = New IntPtr(MainFirstPixel.ToInt64() + 4)
                 Next kx
                 'Moving to the next Line
-                MainFirstPixel = New IntPtr(MainFirstPixel.ToInt32() + RemainingSkipBtMainBmp)
+                MainFirstPixel = New IntPtr(MainFirstPixel.ToInt64() + RemainingSkipBtMainBmp)
             Next ky
 
             For ky = 0 To _Img.Height - 1
@@ -391,10 +391,10 @@ CantCreateFont:
                     Marshal.WriteByte(MainFirstPixel, 1, CType(Gr, Byte))
                     Marshal.WriteByte(MainFirstPixel, 2, CType(b, Byte))
                     'Moving to the next Pixel
-                    MainFirstPixel = New IntPtr(MainFirstPixel.ToInt32() + 4)
+                    MainFirstPixel = New IntPtr(MainFirstPixel.ToInt64() + 4)
                 Next
                 'Moving to the next Line
-                MainFirstPixel = New IntPtr(MainFirstPixel.ToInt32() + RemainingSkipBtMainBmp)
+                MainFirstPixel = New IntPtr(MainFirstPixel.ToInt64() + RemainingSkipBtMainBmp)
             Next
             _Img.UnlockBits(bmData)
             isProcessed = True

@@ -187,7 +187,7 @@ Partial Module ImageFunctions
         For i = 0 To BMP.Height - 1
             For j = 0 To BMP.Width - 1
                 ptr = Bdat.Scan0
-                ptr = ptr.ToInt32 + i * Stride + 4 * (i * BMP.Width + j)
+                ptr = ptr.ToInt64 + i * Stride + 4 * (i * BMP.Width + j)
                 ' Only alpha is read (byte 3 of a Format32bppArgb pixel), so the shadow follows
                 ' the picture's opacity and not its colours. A fully opaque picture gives a solid
                 ' rectangle.
@@ -234,7 +234,7 @@ Partial Module ImageFunctions
                 If IntNal < 0 Then IntNal = 0
                 If IntNal > 200 Then IntNal = 200
                 ptr = Bdat.Scan0
-                ptr = ptr.ToInt32 + y * Stride + 4 * (y * BMP.Width + x)
+                ptr = ptr.ToInt64 + y * Stride + 4 * (y * BMP.Width + x)
                 Runtime.InteropServices.Marshal.WriteByte(ptr, 3, CByte(IntNal))
             Next
         Next
@@ -283,7 +283,7 @@ Partial Module ImageFunctions
         For i = 0 To BMP.Height - 1
             For j = 0 To BMP.Width - 1
                 ptr = Bdat.Scan0
-                ptr = ptr.ToInt32 + i * Stride + 4 * (i * BMP.Width + j)
+                ptr = ptr.ToInt64 + i * Stride + 4 * (i * BMP.Width + j)
                 CntTr = Runtime.InteropServices.Marshal.ReadByte(ptr, 3)
                 ShadowBmp(j, i) = CntTr
             Next
@@ -307,7 +307,7 @@ Partial Module ImageFunctions
                 If IntNal < 0 Then IntNal = 0
                 If IntNal > 100 Then IntNal = 100
                 ptr = Bdat.Scan0
-                ptr = ptr.ToInt32 + y * Stride + 4 * (y * BMP.Width + x)
+                ptr = ptr.ToInt64 + y * Stride + 4 * (y * BMP.Width + x)
                 Runtime.InteropServices.Marshal.WriteByte(ptr, 3, CByte(IntNal))
             Next
         Next
@@ -479,7 +479,7 @@ Partial Module ImageFunctions
         For i = 0 To BMP.Height - 1
             For j = 0 To BMP.Width - 1
                 ptr = Bdat.Scan0
-                ptr = ptr.ToInt32 + i * Stride + 4 * (i * BMP.Width + j)
+                ptr = ptr.ToInt64 + i * Stride + 4 * (i * BMP.Width + j)
                 CntTr = Runtime.InteropServices.Marshal.ReadByte(ptr, 3)
                 ShadowBmp(j + ShadwSize + 1, i + ShadwSize + 1) = CntTr
             Next
@@ -516,7 +516,7 @@ Partial Module ImageFunctions
                 If IntNal < 0 Then IntNal = 0
                 If IntNal > 200 Then IntNal = 200
                 ptr = Bdat.Scan0
-                ptr = ptr.ToInt32 + y * Stride + 4 * (y * BMP.Width + x)
+                ptr = ptr.ToInt64 + y * Stride + 4 * (y * BMP.Width + x)
                 Runtime.InteropServices.Marshal.WriteByte(ptr, 3, CByte(IntNal))
             Next
         Next

@@ -389,9 +389,9 @@ Partial Module ImageFunctions
                 Marshal.WriteByte(p, 1, CByte(desGg))
                 Marshal.WriteByte(p, 2, CByte(desRr))
 
-                p = CType(p.ToInt32 + 4, IntPtr)
+                p = CType(p.ToInt64 + 4, IntPtr)
             Next
-            p = CType(p.ToInt32 + Offset, IntPtr)
+            p = CType(p.ToInt64 + Offset, IntPtr)
         Next
 
         ImgBitMap.UnlockBits(data)
@@ -749,7 +749,7 @@ Partial Module ImageFunctions
                     ' y * pOffset + 4 * (y * Width + x) equals y * Stride + 4 * x. For example,
                     ' with width 10, stride 40 and pixel (3, 2), the offset is 0 + 4 * 23 = 92.
                     ' Byte 3 of a pixel is alpha.
-                    imgPointer = CType(imgPointer.ToInt32 + y * pOffset + 4 * (y * imgBitmap.Width + x), IntPtr)
+                    imgPointer = CType(imgPointer.ToInt64 + y * pOffset + 4 * (y * imgBitmap.Width + x), IntPtr)
                     alphas = Marshal.ReadByte(imgPointer, 3)
                     ' A pixel joins the region when its alpha exceeds 100 out of 255, or when it
                     ' lies inside any of the four cS-by-cS corner squares whatever its alpha. With

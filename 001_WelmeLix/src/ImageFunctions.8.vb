@@ -123,9 +123,9 @@ Partial Module ImageFunctions
                 HistG(G) += (1 * A) / 255
                 HistB(B) += (1 * A) / 255
 
-                Scan0 = CType(Scan0.ToInt32() + 4, IntPtr)
+                Scan0 = CType(Scan0.ToInt64() + 4, IntPtr)
             Next
-            Scan0 = CType(Scan0.ToInt32() + stride, IntPtr)
+            Scan0 = CType(Scan0.ToInt64() + stride, IntPtr)
         Next
 
         mImg.UnlockBits(srcData)
@@ -162,9 +162,9 @@ Partial Module ImageFunctions
                 Exp = (R + G + B) / 3
                 HistExp(Exp) += (1 * A) / 255
 
-                Scan0 = CType(Scan0.ToInt32() + 4, IntPtr)
+                Scan0 = CType(Scan0.ToInt64() + 4, IntPtr)
             Next
-            Scan0 = CType(Scan0.ToInt32() + stride, IntPtr)
+            Scan0 = CType(Scan0.ToInt64() + stride, IntPtr)
         Next
 
         mImg.UnlockBits(srcData)
@@ -209,9 +209,9 @@ Partial Module ImageFunctions
                     HistB(B - 128) += (1 * A) / 255
                 End If
 
-                Scan0 = CType(Scan0.ToInt32() + 4, IntPtr)
+                Scan0 = CType(Scan0.ToInt64() + 4, IntPtr)
             Next
-            Scan0 = CType(Scan0.ToInt32() + stride, IntPtr)
+            Scan0 = CType(Scan0.ToInt64() + stride, IntPtr)
         Next
 
         mImg.UnlockBits(srcData)
@@ -338,10 +338,10 @@ Partial Module ImageFunctions
                 Marshal.WriteByte(Scan0, 1, CByte(G))
                 Marshal.WriteByte(Scan0, 2, CByte(R))
 
-                Scan0 = CType(Scan0.ToInt32() + 4, IntPtr)
+                Scan0 = CType(Scan0.ToInt64() + 4, IntPtr)
 
             Next
-            Scan0 = CType(Scan0.ToInt32() + stride, IntPtr)
+            Scan0 = CType(Scan0.ToInt64() + stride, IntPtr)
         Next
 
         mImg.UnlockBits(srcData)
@@ -416,10 +416,10 @@ Partial Module ImageFunctions
                 Marshal.WriteByte(Scan0, 1, CByte(G))
                 Marshal.WriteByte(Scan0, 2, CByte(R))
 
-                Scan0 = CType(Scan0.ToInt32() + 4, IntPtr)
+                Scan0 = CType(Scan0.ToInt64() + 4, IntPtr)
 
             Next
-            Scan0 = CType(Scan0.ToInt32() + stride, IntPtr)
+            Scan0 = CType(Scan0.ToInt64() + stride, IntPtr)
         Next
 
         mImg.UnlockBits(srcData)
@@ -436,7 +436,7 @@ Partial Module ImageFunctions
 
         ' The stride variable holds only the row padding, so row y starts at y*padding plus
         ' 4*y*Width bytes. _x and _y must lie inside the bitmap; nothing here checks them.
-        Scan0 = CType(Scan0.ToInt32() + _y * stride + 4 * (_y * mImg.Width + _x), IntPtr)
+        Scan0 = CType(Scan0.ToInt64() + _y * stride + 4 * (_y * mImg.Width + _x), IntPtr)
         B = Marshal.ReadByte(Scan0, 0)
         G = Marshal.ReadByte(Scan0, 1)
         R = Marshal.ReadByte(Scan0, 2)
@@ -476,10 +476,10 @@ Partial Module ImageFunctions
                 Marshal.WriteByte(Scan0, 1, CByte(G))
                 Marshal.WriteByte(Scan0, 2, CByte(R))
 
-                Scan0 = CType(Scan0.ToInt32() + 4, IntPtr)
+                Scan0 = CType(Scan0.ToInt64() + 4, IntPtr)
 
             Next
-            Scan0 = CType(Scan0.ToInt32() + stride, IntPtr)
+            Scan0 = CType(Scan0.ToInt64() + stride, IntPtr)
         Next
 
         mImg.UnlockBits(srcData)
@@ -523,10 +523,10 @@ Partial Module ImageFunctions
                 Marshal.WriteByte(Scan0, 1, CByte(G))
                 Marshal.WriteByte(Scan0, 2, CByte(R))
 
-                Scan0 = CType(Scan0.ToInt32() + 4, IntPtr)
+                Scan0 = CType(Scan0.ToInt64() + 4, IntPtr)
 
             Next
-            Scan0 = CType(Scan0.ToInt32() + stride, IntPtr)
+            Scan0 = CType(Scan0.ToInt64() + stride, IntPtr)
             ' One step per row, matching the Height maximum set above. mProgressForm must be
             ' set whenever isProgressBar is True.
             If isProgressBar Then mProgressForm.IncreaseProgressBar()
@@ -629,10 +629,10 @@ Partial Module ImageFunctions
                 Marshal.WriteByte(Scan0, 1, CByte(G))
                 Marshal.WriteByte(Scan0, 2, CByte(R))
 
-                Scan0 = CType(Scan0.ToInt32() + 4, IntPtr)
+                Scan0 = CType(Scan0.ToInt64() + 4, IntPtr)
 
             Next
-            Scan0 = CType(Scan0.ToInt32() + stride, IntPtr)
+            Scan0 = CType(Scan0.ToInt64() + stride, IntPtr)
             If isProgressBar Then mProgressForm.IncreaseProgressBar()
         Next
 
@@ -784,10 +784,10 @@ Partial Module ImageFunctions
                 Marshal.WriteByte(Scan0, 1, CByte(G))
                 Marshal.WriteByte(Scan0, 2, CByte(R))
 
-                Scan0 = CType(Scan0.ToInt32() + 4, IntPtr)
+                Scan0 = CType(Scan0.ToInt64() + 4, IntPtr)
 
             Next
-            Scan0 = CType(Scan0.ToInt32() + stride, IntPtr)
+            Scan0 = CType(Scan0.ToInt64() + stride, IntPtr)
         Next
 
         mImg.UnlockBits(srcData)

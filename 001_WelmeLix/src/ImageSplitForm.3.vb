@@ -559,9 +559,9 @@ Partial Public Class ImageSplitForm
                     Marshal.WriteByte(Scan0, 1, CType(G_, Byte))
                     Marshal.WriteByte(Scan0, 2, CType(B_, Byte))
                 End If
-                Scan0 = New IntPtr((Scan0.ToInt32() + 4))
+                Scan0 = New IntPtr((Scan0.ToInt64() + 4))
             Next
-            Scan0 = New IntPtr((Scan0.ToInt32() + Offset))
+            Scan0 = New IntPtr((Scan0.ToInt64() + Offset))
         Next
         bmap.UnlockBits(bmData)
         Me.pbPicture.Refresh()

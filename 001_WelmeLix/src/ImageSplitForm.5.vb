@@ -251,7 +251,7 @@ Partial Public Class ImageSplitForm
                     ' Scan0 + y * padding + 4 * (y * Width + x) equals Scan0 + y * Stride + 4 * x.
                     ' Example: Width 10 and Stride 40 give padding 0, so pixel (3, 2) sits at byte
                     ' 92.
-                    Ptr = New IntPtr(Ptr.ToInt32 + y * Ptr_Interval + 4 * (y * PicBMP.Width + x))
+                    Ptr = New IntPtr(Ptr.ToInt64 + y * Ptr_Interval + 4 * (y * PicBMP.Width + x))
 
                     ' If this line is the seperater of SplitFrm
                     If Fix(y / changeNum) Mod 2 = 0 Then
@@ -286,7 +286,7 @@ Partial Public Class ImageSplitForm
                 y = CInt(m * x + b)
                 If x >= 0 And x < PicBMP.Width And y >= 0 And y < PicBMP.Height Then
                     Ptr = DataList.Scan0
-                    Ptr = New IntPtr(Ptr.ToInt32 + y * Ptr_Interval + 4 * (y * PicBMP.Width + x))
+                    Ptr = New IntPtr(Ptr.ToInt64 + y * Ptr_Interval + 4 * (y * PicBMP.Width + x))
 
                     ' If this line is the seperater of SplitFrm
                     If Fix(x / changeNum) Mod 2 = 0 Then

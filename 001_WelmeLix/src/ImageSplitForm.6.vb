@@ -30,13 +30,13 @@ Partial Public Class ImageSplitForm
                 ' Adding y*padding to 3*(y*Width + x) gives y*Stride + 3*x, the pixel's address in
                 ' the padded rows. For example, Width 5, Stride 16, x 2, y 1 gives 1 + 3*7 = 22 =
                 ' 16 + 6.
-                SrcPixelAddr = CType(SrcPixelAddr.ToInt32() + y * SrcOffSetToNextLine + 3 * (y * BmpMaskOrg.Width + x), IntPtr)
+                SrcPixelAddr = CType(SrcPixelAddr.ToInt64() + y * SrcOffSetToNextLine + 3 * (y * BmpMaskOrg.Width + x), IntPtr)
                 r = System.Runtime.InteropServices.Marshal.ReadByte(SrcPixelAddr, 0)
                 g = System.Runtime.InteropServices.Marshal.ReadByte(SrcPixelAddr, 1)
                 b = System.Runtime.InteropServices.Marshal.ReadByte(SrcPixelAddr, 2)
 
                 Dim DstPixelAddr As IntPtr = BmpMaskNewData.Scan0
-                DstPixelAddr = CType(DstPixelAddr.ToInt32() + y * DestOffSetToNextLine + 4 * (y * BmpMaskNew.Width + x), IntPtr)
+                DstPixelAddr = CType(DstPixelAddr.ToInt64() + y * DestOffSetToNextLine + 4 * (y * BmpMaskNew.Width + x), IntPtr)
                 ' Both GDI+ formats store channels in the same order, so copying bytes 0 to 2
                 ' keeps the color unchanged.
                 System.Runtime.InteropServices.Marshal.WriteByte(DstPixelAddr, 0, CType(r, Byte))

@@ -369,6 +369,8 @@ Partial Public Class MainForm
             NewAlbum = False
         Else
             NewAlbum = True
+            ' Every album shares the main window's template, text and paint tool windows.
+            instanceFlipPages.ActiveObject.SetToolBar(ttb, textTB, paintTB)
             instanceFlipPages.MdiParent = Me
             instanceFlipPages.Text = "Album" & dr
             dr += 1
@@ -389,6 +391,8 @@ Partial Public Class MainForm
             newCard = False
         Else
             newCard = True
+            ' A card shares the main window's template, text and paint tool windows, as an album does.
+            e.ActiveObject.SetToolBar(ttb, textTB, paintTB)
             e.MdiParent = Me
             e.Text = "Card" & dr
             dr += 1

@@ -1,0 +1,91 @@
+Imports System.Drawing
+Imports System.Windows.Forms
+Imports WelmeLix
+
+''' <summary>
+''' The image editor's work on a photo beside which the edited copies are written (jobs 17, 18).
+''' </summary>
+Public Class EditorTests
+
+    Private Shared Function NewPhoto(name As String, w As Integer, h As Integer) As String
+        Dim dir As String = Path.Combine(Path.GetTempPath(), "EditorTests_" & name)
+        If Directory.Exists(dir) Then Directory.Delete(dir, True)
+        Directory.CreateDirectory(dir)
+        Dim p As String = Path.Combine(dir, name & ".jpg")
+        Using b As New Bitmap(w, h), g As Graphics = Graphics.FromImage(b)
+            g.Clear(Color.FromArgb(100, 120, 140))
+            b.Save(p, Imaging.ImageFormat.Jpeg)
+        End Using
+        Return p
+    End Function
+
+    <Fact>
+    Public Sub CropSavesTheCutBesideTheSourceWithLowresCopies()
+        Dim src As String = NewPhoto("crop", 800, 600)
+        Dim bmp As New Bitmap(src)
+        ImageFunctions.DoCrop(bmp, 100, 499, 50, 349)
+        Dim saved() As String = Nothing
+        ImageFunctions.Save(saved, src, bmp)
+
+        Dim dir As String = Path.GetDirectoryName(src)
+        Assert.Equal(Path.Combine(dir, "crop_(0).jpg"), saved(0).Replace("\", "/"))
+        Using r As New Bitmap(saved(0).Replace("\", "/"))
+            Assert.Equal(New Size(400, 300), r.Size)
+        End Using
+        Assert.True(File.Exists(Path.Combine(dir, "LOWRES", "crop_(0).jpg")))
+        Assert.True(File.Exists(Path.Combine(dir, "LOWRES", "LOWRESRESIZE", "crop_(0).jpg")))
+    End Sub
+
+    <Fact>
+    Public Sub RotatingNinetySwapsTheSides()
+        Dim bmp As New Bitmap(300, 100)
+        ImageFunctions.RotateImage(bmp, 90)
+        Assert.Equal(New Size(100, 300), bmp.Size)
+    End Sub
+
+    <Fact>
+    Public Sub WhiteBalanceShiftsEveryPixelBySetAmounts()
+        Dim bmp As New Bitmap(40, 30, Imaging.PixelFormat.Format32bppArgb)
+        Using g As Graphics = Graphics.FromImage(bmp)
+            g.Clear(Color.FromArgb(100, 120, 140))
+        End Using
+        ImageFunctions.ApplyWhiteBalance(bmp, 10, -20, 200, False)
+        Assert.Equal(Color.FromArgb(90, 140, 0).ToArgb(), bmp.GetPixel(39, 29).ToArgb())
+    End Sub
+
+    <Fact>
+    Public Sub NextFileNameTakesTheFirstFreeNumberOfTheBaseName()
+        Dim src As String = NewPhoto("beach", 10, 10)
+        Dim dir As String = Path.GetDirectoryName(src)
+        ' A name not yet on disk is kept as it is.
+        Assert.Equal(Path.Combine(dir, "new.jpg"), ImageFunctions.FindNextFileName(Path.Combine(dir, "new.jpg")))
+        File.WriteAllText(Path.Combine(dir, "beach_(0).png"), "")
+        ' Any extension blocks a number, and an edited copy's own number is dropped.
+        Assert.Equal(Path.Combine(dir, "beach_(1).jpg"), ImageFunctions.FindNextFileName(src).Replace("\", "/"))
+        Assert.Equal(Path.Combine(dir, "beach_(1).jpg"), ImageFunctions.FindNextFileName(Path.Combine(dir, "beach_(0).jpg"), False).Replace("\", "/"))
+    End Sub
+
+    <Fact>
+    Public Sub SplitWritesOneImagePerFrame()
+        Dim src As String = NewPhoto("split", 1200, 600)
+        Dim page, left, right As New TemplateProperty
+        page.Width = 400 : page.Height = 200
+        left.FileName = src : left.X = 0 : left.Y = 0 : left.Width = 190 : left.Height = 200
+        right.X = 210 : right.Y = 0 : right.Width = 190 : right.Height = 200
+        Dim frm As New ImageSplitForm
+        frm.SetImage(New ArrayList From {page, left, right}, 1, True)
+        frm.Show()
+        ' With no window manager the form is never activated; raise what activation raises.
+        GetType(Form).GetMethod("OnActivated", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(frm, {EventArgs.Empty})
+        Application.DoEvents()
+        CType(frm.Controls.Find("cbOK", True)(0), Button).PerformClick()
+        Application.DoEvents()
+
+        Dim dir As String = Path.GetDirectoryName(src)
+        Assert.Equal(2, frm.SavePathArray.Length)
+        Assert.True(File.Exists(Path.Combine(dir, "split_(0).jpg")))
+        Assert.True(File.Exists(Path.Combine(dir, "split_(1).jpg")))
+        Assert.True(File.Exists(Path.Combine(dir, "LOWRES", "split_(1).jpg")))
+        frm.Dispose()
+    End Sub
+End Class
