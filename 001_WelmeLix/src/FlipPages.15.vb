@@ -328,14 +328,21 @@ Partial Public Class FlipPages
             leftPageNumber = Me.PageCount
         End If
 
-        Select Case imagesToUse
-            Case OrganizerImagesToUse.AllImages
-
-            Case OrganizerImagesToUse.SelectedImages
-
-            Case OrganizerImagesToUse.UnusedImages
-
-        End Select
+        ' The photos come from the album's photo strip, in tile order: imaList2 their file names,
+        ' imaList their thumbnails (only the proportions count for the crop).
+        imaList = New ArrayList
+        imaList2 = New ArrayList
+        Dim usedImages As ArrayList = Me.pagesSet.GetAllImages()
+        For Each tile As Img In Me.m_imgList.pnlMain.Controls
+            Select Case imagesToUse
+                Case OrganizerImagesToUse.SelectedImages
+                    If Not tile.IsSelected Then Continue For
+                Case OrganizerImagesToUse.UnusedImages
+                    If usedImages.Contains(tile.GetImageFileName(0)) Then Continue For
+            End Select
+            imaList2.Add(tile.GetImageFileName(0))
+            imaList.Add(tile.GetImage())
+        Next
         numImagesInTemplate = imaList.Count
         ima = 0
         ' The background bitmap is loaded once, used for the slot 0 crop size on every page, and
@@ -359,7 +366,7 @@ Partial Public Class FlipPages
 
                 ' Slot j of the page takes the image at zero-based index ima + j - 1.
                 For j = 1 To pageTemplateCount
-                    If ((ima + j) >= numImagesInTemplate) Then
+                    If ((ima + j) > numImagesInTemplate) Then
                         Exit While
                     End If
                     Me.pagesSet.SetTemplate(leftPageNumber, j, CStr(imaList2((ima + j) - 1)))

@@ -375,10 +375,10 @@ Partial Public Class FlipPages
     Private Sub AddTemplate(ByVal page As Integer, ByVal p As PageProperty)
         Dim pr As PageProperty
         pr = pagesSet.Item(page)
-        ' Only the template count and list are replaced. The other page properties are kept, and
-        ' the result is written back into pagesSet.
+        ' Only the template count and a copy of the list are replaced, so each page gets its own
+        ' frames. The other page properties are kept, and the result is written back into pagesSet.
         pr.TemplateCount = p.TemplateCount
-        pr.TemplateList = p.TemplateList
+        pr.TemplateList = p.TemplateList.Clone()
         pagesSet.Item(page) = pr
 
     End Sub

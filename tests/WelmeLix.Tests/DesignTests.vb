@@ -1,4 +1,5 @@
 Imports WelmeLix
+Imports System.Drawing
 
 ''' <summary>
 ''' Page design: the template strip built from the embedded .tml files and its filter by the
@@ -31,5 +32,90 @@ Public Class DesignTests
         ' Exact portrait/landscape matches come first, then those with the same number of frames.
         Assert.All(shown, Sub(t) Assert.True(t.IsMathCount(3)))
         Assert.True(shown.OrderBy(Function(t) t.Left).First().IsMathProportion(1, 2))
+    End Sub
+
+    Private Shared Function NewAlbum() As HT.HTPageSet
+        Dim album As New AlbumProperty(False, False, "Design", "", "", "")
+        album.AlbumID = ProductTypeID.Horz1
+        album.AlbumWidth = 381
+        album.AlbumHeight = 304.8
+        album.PageCount = "1"
+        album.Version = MainInit.AlbumVersion
+        MainDataManager.AlbumMainProperty = album
+        Dim pages As New HT.HTPageSet()
+        pages("Main") = album
+        Return pages
+    End Function
+
+    Private Shared Function NewPage() As PageControl
+        Dim page As New PageControl()
+        page.PageIndex = 1
+        page.SetPageSize(381, 304.8)
+        Return page
+    End Function
+
+    Private Shared Function Frame(ByVal x As Single) As TemplateProperty
+        Dim tp As New TemplateProperty()
+        tp.X = x : tp.Y = 10 : tp.Width = 100 : tp.Height = 80
+        tp.FileName = ""
+        Return tp
+    End Function
+
+    ''' <summary>
+    ''' FlipPages' UndoRedo keeps a clone of the page set after each edit; Undo and Redo put one
+    ''' back with SetHashtable and reload the page from it.
+    ''' </summary>
+    <Fact>
+    Public Sub UndoAndRedoBringBackTheDeletedFrame()
+        Dim pages = NewAlbum()
+        Dim page = NewPage()
+        page.AddTemplate(Frame(10))
+        Dim second = page.AddTemplate(Frame(150))
+        pages(1) = page.GetPageData()
+        Dim beforeDelete As Hashtable = pages.Clone()
+
+        second.Selected(True)
+        page.DeleteSelectedTemplates()
+        pages(1) = page.GetPageData()
+        Dim afterDelete As Hashtable = pages.Clone()
+        Assert.Equal(1, pages.GetTemplateCount(1))
+
+        pages.SetHashtable(beforeDelete)
+        page.SetPageData(pages(1))
+        Assert.Equal(2, page.GetPageData().TemplateCount)
+        Assert.Equal(150.0F, page.GetPageData().TemplateList(2).X)
+
+        pages.SetHashtable(afterDelete)
+        page.SetPageData(pages(1))
+        Assert.Equal(1, page.GetPageData().TemplateCount)
+    End Sub
+
+    <Fact>
+    Public Sub TextKeepsItsStringAndFontThroughThePanFile()
+        Dim pages = NewAlbum()
+        Dim page = NewPage()
+        page.AddNewText()
+        Dim pd As PageProperty = page.GetPageData()
+        Dim tp As TextProperty = pd.TemplateTextList(1)
+        tp.TextString = "Hello" & vbCrLf & "Mono"
+        tp.FontName = "DejaVu Serif"
+        tp.FontStyles = FontStyle.Bold Or FontStyle.Italic
+        tp.FontColor = Color.FromArgb(255, 10, 20, 30)
+        tp.TextAlign = ContentAlignment.BottomRight
+        pd.TemplateTextList(1) = tp
+        pages(1) = pd
+
+        Dim pan As String = Path.Combine(Path.GetTempPath(), "DesignTests.pan")
+        pages.Save(pan)
+        Dim back As New HT.HTPageSet()
+        Assert.True(back.Load(pan))
+        Assert.Equal(1, back.GetTemplateTextCount(1))
+        Dim t As TextProperty = back.GetTemplateTextData(1, 1)
+        Assert.Equal(tp.TextString, t.TextString)
+        Assert.Equal("DejaVu Serif", t.FontName)
+        Assert.Equal(FontStyle.Bold Or FontStyle.Italic, t.FontStyles)
+        Assert.Equal(tp.FontColor.ToArgb(), t.FontColor.ToArgb())
+        Assert.Equal(ContentAlignment.BottomRight, t.TextAlign)
+        Assert.Equal(tp.X, t.X)
     End Sub
 End Class
