@@ -16,7 +16,11 @@ Public Module MainInit
     Public flagSavePassword As Boolean = False
     Public flagSpaceWarning As Boolean = True
     Public projectPath As String = ""
-    Public myTemplatePath As String = ""
+    ''' <summary>
+    ''' Where My Templates keep MyTemplates<id>.tml and MyTemplatesDbl<id>.tml, beside MyBackgrounds and
+    ''' MyForegrounds; callers append the file name directly.
+    ''' </summary>
+    Public myTemplatePath As String = CommonUtil.GetSaveAppDir() & "\MyTemplates\"
     ''' <summary>
     ''' The album file format this program writes; HTPageSet.Load opens 500 and later.
     ''' </summary>
