@@ -336,7 +336,6 @@ Partial Class ColorControl
         Me.nudTransparency.Size = New System.Drawing.Size(48, 20)
         Me.nudTransparency.TabIndex = 45
         Me.nudTransparency.TextAlign = System.Windows.Forms.HorizontalAlignment.Center
-        Me.nudTransparency.Value = New Decimal(New Integer() {100, 0, 0, 0})
         '
         'Label6
         '
@@ -360,6 +359,7 @@ Partial Class ColorControl
         Me.trbTransparency.TabIndex = 43
         Me.trbTransparency.TickFrequency = 5
         Me.trbTransparency.Value = 100
+        Me.nudTransparency.Value = New Decimal(New Integer() {100, 0, 0, 0})
         '
         'nudContrast
         '
