@@ -7,7 +7,7 @@ Option Compare Text
 Public Class BackgroundDataManager
 
     Public Shared Function GetBackgroundsDir() As String
-        Return IO.Path.Combine(CommonUtil.GetSaveAppDir, "Backgrounds")
+        Return CommonUtil.GetSaveAppDir & "\Backgrounds"
     End Function
 
     Public Shared Sub IfNeedPopulateBackgroundsDir()

@@ -7,7 +7,7 @@ Option Compare Text
 Public Class ForegroundDataManager
 
     Public Shared Function GetForegroundsDir() As String
-        Return IO.Path.Combine(CommonUtil.GetSaveAppDir, "Foregrounds")
+        Return CommonUtil.GetSaveAppDir & "\Foregrounds"
     End Function
 
     Public Shared Sub IfNeedPopulateForegroundsDir()

@@ -795,8 +795,8 @@ Partial Module ImageFunctions
 
         If PermitOldName Then
             ' Option Compare Text makes this comparison ignore case. It matches only when fname is
-            ' written the way GetFiles writes the path.
-            If Not IO.Directory.GetFiles(IO.Path.GetDirectoryName(fname)).Any(Function(s) s = fname) Then
+            ' written the way GetFiles writes the path, once its separators are the system's.
+            If Not IO.Directory.GetFiles(IO.Path.GetDirectoryName(fname)).Any(Function(s) s = fname.Replace("\", IO.Path.DirectorySeparatorChar)) Then
                 Return fname
             End If
         End If

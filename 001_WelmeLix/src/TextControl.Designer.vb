@@ -316,7 +316,6 @@ Partial Class TextControl
         Me.nudTransparency.Size = New System.Drawing.Size(42, 20)
         Me.nudTransparency.TabIndex = 47
         Me.nudTransparency.TextAlign = System.Windows.Forms.HorizontalAlignment.Center
-        Me.nudTransparency.Value = New Decimal(New Integer() {100, 0, 0, 0})
         '
         'trbTransparency
         '
@@ -328,6 +327,7 @@ Partial Class TextControl
         Me.trbTransparency.TabIndex = 46
         Me.trbTransparency.TickFrequency = 5
         Me.trbTransparency.Value = 100
+        Me.nudTransparency.Value = New Decimal(New Integer() {100, 0, 0, 0})
         '
         'GroupBox7
         '
