@@ -46,7 +46,8 @@ Partial Class Cards
 
         Call InitEffects()
         dlgProgress.InitProgress(PageCount, TRE("Processing Slide No.") & ": ")
-        For i = 1 To PageCount
+        ' One pass per spread (pages i and i + 1), as the PDF path does, so each page is drawn in either direction.
+        For i = 0 To PageCount Step 2
             If dlgProgress.IsExit = True Then Exit For
 
             arrPage.Clear()

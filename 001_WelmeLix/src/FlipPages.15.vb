@@ -348,7 +348,7 @@ Partial Public Class FlipPages
         ' The background bitmap is loaded once, used for the slot 0 crop size on every page, and
         ' disposed at the end.
         If backgroundPath.Length > 0 Then
-            template = New System.Drawing.Bitmap(backgroundPath)
+            template = New System.Drawing.Bitmap(backgroundPath.Replace("\", IO.Path.DirectorySeparatorChar))
         End If
         While (ima < numImagesInTemplate)
             For i = 0 To imagesPerPage.Count - 1

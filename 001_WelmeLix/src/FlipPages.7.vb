@@ -76,7 +76,7 @@ Partial Public Class FlipPages
         ' "C:\Alb\LOWRES\a.jpg" becomes "C:\Alb\a.jpg". Only the last occurrence is removed.
         If stPath.Contains("LOWRES" & "\") Then
 
-            picCropNet = stPath.Remove(LastIndexOf(stPath, "LOWRES" & "\"), "LOWRES" & "\".Length)
+            picCropNet = stPath.Remove(LastIndexOf(stPath, "LOWRES" & "\"), ("LOWRES" & "\").Length)
         Else
             picCropNet = stPath
         End If
@@ -118,7 +118,7 @@ Partial Public Class FlipPages
                             strpath = myChangedTemplate.FileName
                             If strpath.Contains("LOWRES" & "\") Then
 
-                                myChangedTemplate.FileName = strpath.Remove(LastIndexOf(strpath, "LOWRES" & "\"), "LOWRES" & "\".Length)
+                                myChangedTemplate.FileName = strpath.Remove(LastIndexOf(strpath, "LOWRES" & "\"), ("LOWRES" & "\").Length)
                             Else
                                 myChangedTemplate.FileName = strpath
                             End If
@@ -145,7 +145,7 @@ Partial Public Class FlipPages
                                 strpath = myChangedTemplate.FileName
                                 If strpath.Contains("LOWRES" & "\") Then
 
-                                    myChangedTemplate.FileName = strpath.Remove(LastIndexOf(strpath, "LOWRES" & "\"), "LOWRES" & "\".Length)
+                                    myChangedTemplate.FileName = strpath.Remove(LastIndexOf(strpath, "LOWRES" & "\"), ("LOWRES" & "\").Length)
                                 Else
                                     myChangedTemplate.FileName = strpath
                                 End If
@@ -173,7 +173,7 @@ Partial Public Class FlipPages
                             strpath = myChangedTemplate.FileName
                             If strpath.Contains("LOWRES" & "\") Then
 
-                                myChangedTemplate.FileName = strpath.Remove(LastIndexOf(strpath, "LOWRES" & "\"), "LOWRES" & "\".Length)
+                                myChangedTemplate.FileName = strpath.Remove(LastIndexOf(strpath, "LOWRES" & "\"), ("LOWRES" & "\").Length)
                             Else
                                 myChangedTemplate.FileName = strpath
                             End If
@@ -199,7 +199,7 @@ Partial Public Class FlipPages
                             strpath = myChangedTemplate.FileName
                             If strpath.Contains("LOWRES" & "\") Then
 
-                                myChangedTemplate.FileName = strpath.Remove(LastIndexOf(strpath, "LOWRES" & "\"), "LOWRES" & "\".Length)
+                                myChangedTemplate.FileName = strpath.Remove(LastIndexOf(strpath, "LOWRES" & "\"), ("LOWRES" & "\").Length)
                             Else
                                 myChangedTemplate.FileName = strpath
                             End If
@@ -219,7 +219,7 @@ Partial Public Class FlipPages
                             strpath = myChangedTemplate.FileName
                             If strpath.Contains("LOWRES" & "\") Then
 
-                                myChangedTemplate.FileName = strpath.Remove(LastIndexOf(strpath, "LOWRES" & "\"), "LOWRES" & "\".Length)
+                                myChangedTemplate.FileName = strpath.Remove(LastIndexOf(strpath, "LOWRES" & "\"), ("LOWRES" & "\").Length)
                             Else
                                 myChangedTemplate.FileName = strpath
                             End If
@@ -236,7 +236,7 @@ Partial Public Class FlipPages
                 strpath = myChangedTemplate.FileName
                 If strpath.Contains("LOWRES" & "\") Then
 
-                    myChangedTemplate.FileName = strpath.Remove(LastIndexOf(strpath, "LOWRES" & "\"), "LOWRES" & "\".Length)
+                    myChangedTemplate.FileName = strpath.Remove(LastIndexOf(strpath, "LOWRES" & "\"), ("LOWRES" & "\").Length)
                 Else
                     myChangedTemplate.FileName = strpath
                 End If
@@ -269,7 +269,7 @@ Partial Public Class FlipPages
                 picCropNet = Path.GetDirectoryName(picCropNet) & "\LOWRES\" & Path.GetFileName(picCropNet)
                 ' The bitmap is opened only to read the crop size. It is disposed right after,
                 ' because a Bitmap loaded from a file keeps that file locked.
-                Dim pic As Bitmap = New Bitmap(picCropNet)
+                Dim pic As Bitmap = New Bitmap(picCropNet.Replace("\", IO.Path.DirectorySeparatorChar))
 
                 pagesSet.SetTemplate(ListCheck.Item(i).PageIndex, ListCheck.Item(i).Index, picCropNet)
 
@@ -580,10 +580,10 @@ Partial Public Class FlipPages
         If myTemplate.Width > PageWidth Then
 
             ' Registers the path with its LOWRES folder removed.
-            m_myBackgroundsListDbl.AddUserBackground(If(myTemplate.FileName.Contains("LOWRES\"), myTemplate.FileName.Remove(LastIndexOf(myTemplate.FileName, "LOWRES" & "\"), "LOWRES" & "\".Length), myTemplate.FileName))
+            m_myBackgroundsListDbl.AddUserBackground(If(myTemplate.FileName.Contains("LOWRES\"), myTemplate.FileName.Remove(LastIndexOf(myTemplate.FileName, "LOWRES" & "\"), ("LOWRES" & "\").Length), myTemplate.FileName))
         Else
 
-            m_myBackgroundsList.AddUserBackground(If(myTemplate.FileName.Contains("LOWRES\"), myTemplate.FileName.Remove(LastIndexOf(myTemplate.FileName, "LOWRES" & "\"), "LOWRES" & "\".Length), myTemplate.FileName))
+            m_myBackgroundsList.AddUserBackground(If(myTemplate.FileName.Contains("LOWRES\"), myTemplate.FileName.Remove(LastIndexOf(myTemplate.FileName, "LOWRES" & "\"), ("LOWRES" & "\").Length), myTemplate.FileName))
         End If
     End Sub
 

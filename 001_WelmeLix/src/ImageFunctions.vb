@@ -8,7 +8,6 @@ Imports System.Security.Permissions
 Partial Module ImageFunctions
 
     Public SavePathArray() As String
-    Declare Function FindExecutable Lib "shell32.dll" Alias "FindExecutableA" (ByVal lpFile As String, ByVal lpDirectory As String, ByVal lpResult As String) As Long
     Public mProgressForm As New ProgressForm()
     Public Event ProgressPercentageChanged As ProgressPercentageChangedEventHandler
 

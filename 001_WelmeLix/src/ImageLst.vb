@@ -114,6 +114,7 @@ Partial Public Class ImageLst
                 thumb.ContextMenuStrip = Me.CMPage
                 AddHandler thumb.MouseMove, AddressOf ImageLst_MouseMove
                 AddHandler thumb.MouseUp, AddressOf ImageLst_MouseUp
+                AddHandler thumb.ImgMouseUp, AddressOf ImgMouseDown
 
                 buttons.Add(thumb)
                 Controls.Add(thumb)

@@ -245,7 +245,7 @@ Public Class PageControl
             End If
             ' The file is copied into a new bitmap and the loaded one is disposed at once, so the
             ' image file is not kept locked while cached.
-            Dim prevPaint As New Bitmap(paintPath)
+            Dim prevPaint As New Bitmap(paintPath.Replace("\", IO.Path.DirectorySeparatorChar))
             paintImg = New Bitmap(CInt(prevPaint.Width), CInt(prevPaint.Height))
             Dim g As Graphics = Graphics.FromImage(paintImg)
             g.DrawImage(prevPaint, 0, 0, CInt(prevPaint.Width), CInt(prevPaint.Height))

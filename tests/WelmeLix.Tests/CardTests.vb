@@ -32,4 +32,51 @@ Public Class CardTests
         Assert.Equal(152.4!, reopened.AlbumDescription.AlbumWidth)
         Directory.Delete(work, True)
     End Sub
+
+    <Fact>
+    Public Sub ExportedCardImportsWithTheSamePages()
+        Dim root As String = Path.Combine(Path.GetTempPath(), "wlx-card-" & Guid.NewGuid().ToString("N"))
+        Dim work As String = root & "\"
+        MainInit.projectPath = work & "proj\"
+        Directory.CreateDirectory(Path.Combine(root, "photos", "LOWRES"))
+        Using bmp As New Drawing.Bitmap(40, 30)
+            bmp.Save(Path.Combine(root, "photos", "blue.jpg"), Drawing.Imaging.ImageFormat.Jpeg)
+            bmp.Save(Path.Combine(root, "photos", "LOWRES", "blue.jpg"), Drawing.Imaging.ImageFormat.Jpeg)
+        End Using
+        Dim size As New AlbumProperty(False, False, "", "", "", "")
+        size.AlbumID = ProductTypeID.Card
+        size.AlbumWidth = 152.4!
+        size.AlbumHeight = 203.2!
+        size.FoldingList = ""
+        Dim card As New Cards
+        card.SetAlbumType(size)
+        card.SaveAsAlbum(New Form, "Greeting.pan")
+        Dim ps As New HT.HTPageSet
+        ps.Load(card.FileName)
+        ' Page 1 gets a background photo with the crop the editor gives a 4:3 photo on this page.
+        Dim back1 As TemplateProperty = ps.GetTemplateData(1, 0)
+        back1.FileName = work & "photos\LOWRES\blue.jpg"
+        back1.CropY = 44.45!
+        back1.CropWidth = 152.4!
+        back1.CropHeight = 114.3!
+        ps(1).TemplateList(0) = back1
+        ps.Save(card.FileName)
+        Dim designed As New Cards
+        designed.SetAlbumType(size)
+        Assert.True(designed.LoadAlbum(New Form, card.FileName))
+
+        designed.ExportTransferAlbum(work & "Greeting.exalb", String.Empty)
+        Dim imported As New Cards
+        imported.SetAlbumType(size)
+        Assert.True(imported.LoadImportAlbum(CommonUtil.GetImportEpan(work & "Greeting.exalb")))
+
+        Assert.Equal(2, imported.PageCount)
+        imported.SaveAsAlbum(New Form, "Imported.pan")
+        Dim back As New HT.HTPageSet
+        Assert.True(back.Load(imported.FileName))
+        Assert.Equal("blue.jpg", Path.GetFileName(back.GetBackground(1)))
+        Assert.True(File.Exists(back.GetBackground(1)))
+        Assert.Equal("", back.GetBackground(2))
+        Directory.Delete(work, True)
+    End Sub
 End Class

@@ -42,11 +42,82 @@ Public Class ProgramTests
         album.PageCount = 2
         album.ImgList = strip
 
-        album.OrganizerAlbum(perPage, OrganizerExistingPages.DeletePages, OrganizerImagesToUse.AllImages, False, "")
+        ' The background comes as the backgrounds list gives it, in a Windows path.
+        File.Copy(Path.Combine(dir, "p1.jpg"), Path.Combine(dir, "back.jpg"))
+        album.OrganizerAlbum(perPage, OrganizerExistingPages.DeletePages, OrganizerImagesToUse.AllImages, False, dir & "\back.jpg")
 
-        ' Two photos a page: 5 photos fill pages 1 and 2 and the first frame of page 3.
-        Assert.Equal(5, album.GetAllImages().Count)
+        ' Two photos a page: 5 photos fill pages 1 and 2 and the first frame of page 3; the background is the sixth file.
+        Assert.Equal(6, album.GetAllImages().Count)
         Assert.Equal(4, album.PageCount)
         Directory.Delete(dir, True)
+    End Sub
+
+    ''' <summary>
+    ''' Job 36's rule: the update is downloaded only when the server file's Last-Modified is newer than the
+    ''' running exe. Runs in an AppDomain with its own config (UpdateUriAdress); CheckUpdate dates the exe
+    ''' through Assembly.GetEntryAssembly, which a child domain has only once it ran an exe, so it runs an
+    ''' empty one whose date the test sets.
+    ''' </summary>
+    <Fact>
+    Public Sub UpdateIsDownloadedOnlyWhenTheServerFileIsNewerThanTheExe()
+        Dim dir As String = Path.Combine(Path.GetTempPath(), "wlx-upd-" & Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(dir)
+        Dim ab = AppDomain.CurrentDomain.DefineDynamicAssembly(New Reflection.AssemblyName("app"), Reflection.Emit.AssemblyBuilderAccess.Save, dir)
+        Dim tb = ab.DefineDynamicModule("app", "app.exe").DefineType("P")
+        Dim main = tb.DefineMethod("Main", Reflection.MethodAttributes.Static Or Reflection.MethodAttributes.Public)
+        main.GetILGenerator().Emit(Reflection.Emit.OpCodes.Ret)
+        tb.CreateType()
+        ab.SetEntryPoint(main)
+        ab.Save("app.exe")
+        Dim exeTime As New Date(2020, 1, 1, 12, 0, 0, DateTimeKind.Utc)
+        File.SetLastWriteTimeUtc(Path.Combine(dir, "app.exe"), exeTime)
+
+        Dim probe As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        probe.Start()
+        Dim port As Integer = CType(probe.LocalEndpoint, Net.IPEndPoint).Port
+        probe.Stop()
+        Dim served As Date = exeTime.AddDays(-1)
+        Dim listener As New Net.HttpListener()
+        listener.Prefixes.Add("http://127.0.0.1:" & port & "/")
+        listener.Start()
+        Dim server As New Threading.Thread(Sub()
+                                               Try
+                                                   Do
+                                                       Dim ctx = listener.GetContext()
+                                                       ctx.Response.Headers.Add("Last-Modified", served.ToString("R"))
+                                                       ctx.Response.OutputStream.Write({77, 83, 73}, 0, 3)
+                                                       ctx.Response.Close()
+                                                   Loop
+                                               Catch
+                                               End Try
+                                           End Sub) With {.IsBackground = True}
+        server.Start()
+        Dim config As String = Path.Combine(dir, "WelmeLix.exe.config")
+        File.WriteAllText(config, "<configuration><appSettings><add key=""UpdateUriAdress"" value=""http://127.0.0.1:" & port & "/WelmeLixSetup.msi"" /></appSettings></configuration>")
+        Dim bin = Path.GetDirectoryName(New Uri(GetType(ProgramTests).Assembly.CodeBase).LocalPath)
+        Dim domain = AppDomain.CreateDomain("update", Nothing, New AppDomainSetup With {.ApplicationBase = bin, .ConfigurationFile = config})
+        Try
+            domain.ExecuteAssembly(Path.Combine(dir, "app.exe"))
+            ' Older than the exe: up to date, nothing fetched.
+            domain.SetData("workDir", Path.Combine(dir, "older"))
+            domain.DoCallBack(AddressOf CheckForUpdate)
+            Assert.True(CBool(domain.GetData("upToDate")))
+            Assert.False(Directory.Exists(Path.Combine(dir, "older")))
+            ' Newer: the package is downloaded and its date kept.
+            served = exeTime.AddDays(1)
+            domain.SetData("workDir", Path.Combine(dir, "newer"))
+            domain.DoCallBack(AddressOf CheckForUpdate)
+            Assert.Equal("MSI", File.ReadAllText(Path.Combine(dir, "newer", "WelmeLixSetup.msi")))
+            Assert.Equal(served.ToLocalTime(), Date.Parse(File.ReadAllLines(Path.Combine(dir, "newer", "urlFileLastModifiedTime.txt"))(0)))
+        Finally
+            AppDomain.Unload(domain)
+            listener.Stop()
+        End Try
+        Directory.Delete(dir, True)
+    End Sub
+
+    Private Shared Sub CheckForUpdate()
+        SetupUpdater.CheckUpdate(CStr(AppDomain.CurrentDomain.GetData("workDir")), False)
+        AppDomain.CurrentDomain.SetData("upToDate", SetupUpdater.IsUpToDate)
     End Sub
 End Class
