@@ -101,6 +101,23 @@ Partial Public Class MainForm
     End Sub
     Private Sub InitSlipInDesigner()
         slipInDesigner = New SlipInDesigner()
+        ' The Auto Mode Properties page buttons act on the active album like the Pages toolbar.
+        AddHandler slipInDesigner.AddPage, AddressOf SlipInDesignerAddPage
+        AddHandler slipInDesigner.RemovePage, AddressOf SlipInDesignerRemovePage
+    End Sub
+    Private Sub SlipInDesignerAddPage(side As PageControl.PageSideType)
+        Select Case side
+            Case PageControl.PageSideType.Right : TBPagesInsertPageRightPage_Click(Nothing, EventArgs.Empty)
+            Case PageControl.PageSideType.Left : TBPagesInsertPageLeftPage_Click(Nothing, EventArgs.Empty)
+            Case Else : TBPagesInsertPageCenterfold_Click(Nothing, EventArgs.Empty)
+        End Select
+    End Sub
+    Private Sub SlipInDesignerRemovePage(side As PageControl.PageSideType)
+        Select Case side
+            Case PageControl.PageSideType.Right : TBPagesDeletePageRightPage_Click(Nothing, EventArgs.Empty)
+            Case PageControl.PageSideType.Left : TBPagesDeletePageLeftPage_Click(Nothing, EventArgs.Empty)
+            Case Else : TBPagesDeletePageCenterfold_Click(Nothing, EventArgs.Empty)
+        End Select
     End Sub
     Private Sub CheckUpdate()
         Try

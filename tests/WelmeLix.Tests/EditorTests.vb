@@ -88,4 +88,39 @@ Public Class EditorTests
         Assert.True(File.Exists(Path.Combine(dir, "LOWRES", "split_(1).jpg")))
         frm.Dispose()
     End Sub
+
+    <Fact>
+    Public Sub TabletPacketGivesPressureAndInSplitModePicksTheZonesFunction()
+        Dim wac As New Wacom
+        wac.Initialize(New Form)
+        Dim tablet As VBTablet.Tablet = CType(GetType(Wacom).GetField("_Tablet", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(wac), VBTablet.Tablet)
+        Dim coef As Single = -1, chosen As Functions = Functions.None
+        AddHandler wac.ArrivePacket, Sub(x, y, p) coef = p
+        AddHandler wac.PerformFunction, Sub(f) chosen = f
+        wac.SetSplit()
+        ' The left zone's first cell, at the top of its first column, is Frame.
+        Assert.True(tablet.RaisePacket(tablet.Context.OutputExtentX \ 2 + 10, tablet.Context.OutputExtentY - 10, 512))
+        Assert.Equal(2 * 512 / 1023.0F, coef, 3)
+        Dim until As Date = Now.AddSeconds(3)
+        While chosen = Functions.None AndAlso Now < until
+            Application.DoEvents()
+        End While
+        Assert.Equal(Functions.AddFrame, chosen)
+    End Sub
+
+    <Fact>
+    Public Sub PaintToolbarOkWritesThePaintLayerAsPng()
+        Dim dir As String = Path.GetDirectoryName(NewPhoto("paint", 10, 10))
+        Dim pfx As String = Path.Combine(dir, "Paint1.pfx")
+        Dim pb As New PictureBox With {.Size = New Size(200, 100)}
+        Dim tb As New PaintToolForm
+        tb.Initialize(pb, New Bitmap(200, 100), pfx, 0, 200, 400, 200, Nothing)
+        tb.Show()
+        CType(tb.Controls.Find("cbOK", True)(0), Button).PerformClick()
+
+        Using r As New Bitmap(pfx)
+            Assert.Equal(Imaging.ImageFormat.Png, r.RawFormat)
+        End Using
+        Assert.True(File.Exists(Path.Combine(dir, "LOWRES", "Paint1.pfx")))
+    End Sub
 End Class
