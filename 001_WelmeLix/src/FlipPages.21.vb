@@ -602,7 +602,7 @@ Partial Public Class FlipPages
             ' Any text on the clipboard is accepted, not only a name put there by Cut or Copy. It
             ' goes into the frame only when it names a file that exists, so plain text or a stale
             ' name leaves the frame as it was.
-            If Clipboard.ContainsData(DataFormats.StringFormat) Then
+            If Clipboard.ContainsText() Then
                 Dim ss As String = CStr(Clipboard.GetDataObject.GetData(GetType(String)))
                 If IO.File.Exists(ss) Then
                     pc.SetImage(ss)

@@ -640,7 +640,7 @@ Public Class Img
             myImg.WaitOnLoad = True
             myImg.Size = New Size(600, 600)
             myImg.Location = New Point((Me.ParentForm.Width - myImg.Width) / 2, (Me.ParentForm.Height - myImg.Height) / 2)
-            myImg.ImageLocation = m_fName
+            myImg.ImageLocation = m_fName.Replace("\", IO.Path.DirectorySeparatorChar)
             AddHandler myImg.Click, AddressOf BigZoomClick
             AddHandler myImg.MouseUp, AddressOf BigZoomMouse
             AddHandler myImg.MouseDown, AddressOf BigZoomMouse

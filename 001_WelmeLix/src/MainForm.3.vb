@@ -335,6 +335,8 @@ Partial Public Class MainForm
         'Update some toolstrip combos
         UpdateCombosVisibility()
         UpdateTemplateGroups(pdk)
+        ' The opened album's Main data carries no mode, so the mode combo is reset with it as New does.
+        InitComboOptionsValue()
 
         Select Case pdk.AlbumID
             Case ProductTypeID.Album, ProductTypeID.Album2, ProductTypeID.Album3, _

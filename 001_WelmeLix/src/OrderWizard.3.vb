@@ -31,6 +31,8 @@ Partial Public Class OrderWizard
             Me.DialogResult = DialogResult.OK
             Exit Sub
         End If
+        ' A resumed order's Pay> goes on to the payment check (CheckControl Case 6).
+        If uploadOrder > 0 Then index += 1 : CheckControl() : Exit Sub
         Me.Opacity = 0
 
         Dim f As OrderDetailsFrm = Nothing

@@ -163,7 +163,7 @@ Public Class ProofWizard
                 Exit Sub
             End If
             If Not transferLocation.EndsWith("\") Then transferLocation &= "\"
-            albumBackColor = btnContactColor.BackColor.ToArgb
+            If albumExport = 4 Then albumBackColor = btnContactColor.BackColor.ToArgb
 
             SavePath = txtSaveBrowse.Text
             SaveSettings()
@@ -189,10 +189,11 @@ Public Class ProofWizard
         pnlSlideStep1.Visible = (index = 2 AndAlso albumExport = 1)
         pnlContactStep1.Visible = (index = 2 AndAlso albumExport = 4)
 
-        ' Only step 1 is labelled Finish. The "End" tag is what btnNext_Click tests.
+        ' The PDF finishes on step 1 and the slide show on step 2, its settings page. The "End"
+        ' tag is what btnNext_Click tests.
         btnNext.Text = TRE("Next>")
         btnNext.Tag = ""
-        If index = 1 Then
+        If index = 1 AndAlso albumExport <> 1 OrElse index = 2 Then
             btnNext.Text = TRE("Finish")
             btnNext.Tag = "End"
         End If

@@ -63,4 +63,58 @@ Public Class OutputTests
         Assert.Equal(data, all.Skip(CInt(total - 60 - CLng(length))).Take(CInt(CLng(length))).ToArray())
         Directory.Delete(work, True)
     End Sub
+
+    <Fact>
+    Public Sub StockArtIsExportedByNameAndRestoredOnImportAndMissingPhotosAreLogged()
+        ' Export keeps stock backgrounds and foregrounds out of the package as "(PANORAMA)" and
+        ' "(FOREGROUND)" plus their path below the program's folders; AddLOWRESDir puts the
+        ' folders back on import. A photo whose file is gone goes to <name>.log.
+        Dim id As String = "wlx-" & Guid.NewGuid().ToString("N")
+        Dim work As String = Path.Combine(Path.GetTempPath(), id) & "\"
+        Dim back As String = BackgroundDataManager.GetBackgroundsDir() & "\" & id & "\b.jpg"
+        Dim fore As String = ForegroundDataManager.GetForegroundsDir() & "\" & id & "\f.frg"
+        For Each f As String In {back, fore}
+            Directory.CreateDirectory(Path.GetDirectoryName(f.Replace("\", Path.DirectorySeparatorChar)))
+            Using bmp As New Drawing.Bitmap(40, 30)
+                bmp.Save(f.Replace("\", Path.DirectorySeparatorChar), Drawing.Imaging.ImageFormat.Png)
+            End Using
+        Next
+        Directory.CreateDirectory(work & "out")
+        Dim album As New HT.HTPageSet
+        Assert.True(album.Load(GetType(ImageLstTempl).Assembly.GetManifestResourceStream("WelmeLix.HorizontalGroup2.tml")))
+        Dim main As AlbumProperty = album("Main")
+        main.Version = MainInit.AlbumVersion
+        main.AlbumID = ProductTypeID.Horz1 : main.AlbumWidth = 381 : main.AlbumHeight = 304.8
+        album("Main") = main
+        album.SetBackground(1, back)
+        album.SetTemplate(1, 1, work & "photos\LOWRES\gone.jpg")
+        Dim pg As PageProperty = album(1)
+        Dim fg As New TemplateProperty
+        fg.ID = PageElementsType.ForegroundType
+        fg.FileName = fore : fg.Width = 381 : fg.Height = 304.8 : fg.CropWidth = 40 : fg.CropHeight = 30
+        pg.TemplateForegroundList(1) = fg
+        pg.TemplateForegroundCount = 1
+        album(1) = pg
+        album.Save(work & "Trip.pan")
+        Dim flip As New FlipPages()
+        flip.Size = New Drawing.Size(1200, 480)
+        flip.SetAlbumType(main)
+        Assert.True(flip.LoadAlbum(New Windows.Forms.Form, work & "Trip.pan"))
+
+        flip.ExportTransferAlbum(work & "out\Trip.epan", String.Empty)
+
+        Dim epan As New HT.HTPageSet
+        Assert.True(epan.Load(work & "out\Trip\Trip.epan"))
+        Assert.Equal("(PANORAMA)" & id & "\b.jpg", epan.GetBackground(1))
+        Assert.Equal("(FOREGROUND)" & id & "\f.frg", epan.GetTemplateForeground(1, 1))
+        Assert.Equal("gone.jpg", epan.GetTemplate(1, 1))
+        Assert.Contains(work & "photos\gone.jpg", File.ReadAllText(work & "out\Trip\Trip.log"))
+        epan.AddLOWRESDir(work & "out\Trip\")
+        Assert.Equal(back, epan.GetBackground(1))
+        Assert.Equal(fore, epan.GetTemplateForeground(1, 1))
+        Assert.Equal(work & "out\Trip\LOWRES\gone.jpg", epan.GetTemplate(1, 1))
+        For Each f As String In {back, fore, work}
+            Directory.Delete(Path.GetDirectoryName(f.Replace("\", Path.DirectorySeparatorChar)), True)
+        Next
+    End Sub
 End Class
