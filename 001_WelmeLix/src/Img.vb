@@ -388,7 +388,7 @@ Public Class Img
             ' The 600x600 preview is centred on the parent form, which must exist.
             myImg.Location = New Point((Me.ParentForm.Width - myImg.Width) / 2, (Me.ParentForm.Height - myImg.Height) / 2)
             myImg.BackColor = Color.Black
-            myImg.ImageLocation = fName
+            myImg.ImageLocation = fName.Replace("\", IO.Path.DirectorySeparatorChar)
             AddHandler myImg.Click, AddressOf BigZoomClick
             AddHandler myImg.MouseUp, AddressOf BigZoomMouse
             AddHandler myImg.MouseDown, AddressOf BigZoomMouse

@@ -118,4 +118,57 @@ Public Class DesignTests
         Assert.Equal(ContentAlignment.BottomRight, t.TextAlign)
         Assert.Equal(tp.X, t.X)
     End Sub
+
+    ''' <summary>
+    ''' Align in Page measures from the page size, and a 2x3 proportion keeps a wide frame's width
+    ''' and sets its height to two thirds of it.
+    ''' </summary>
+    <Fact>
+    Public Sub AlignInPageAndProportionSetTheFrameFromThePage()
+        NewAlbum()
+        Dim page = NewPage()
+        page.AddTemplate(Frame(10))
+        Dim frame2 = page.AddTemplate(Frame(150))
+        frame2.Selected(True)
+
+        page.TemplatesPageAlign(0, TemplatesAlignment.Midst)
+        Dim t As TemplateProperty = page.GetPageData().TemplateList(2)
+        Assert.Equal(381 / 2 - 50, t.X, 3)
+        Assert.Equal(304.8 / 2 - 40, t.Y, 3)
+        Assert.Equal(10.0F, page.GetPageData().TemplateList(1).X)
+
+        page.TemplateProportion(2, 3)
+        t = page.GetPageData().TemplateList(2)
+        Assert.Equal(100.0F, t.Width)
+        Assert.Equal(100 * 2 / 3, t.Height, 3)
+    End Sub
+
+    ''' <summary>
+    ''' Template Cut keeps the frame's data and deletes it: a frame holding a photo first only loses
+    ''' the photo, a second delete removes it, and Paste adds the kept frame back on top.
+    ''' </summary>
+    <Fact>
+    Public Sub CutFrameLosesThePhotoFirstAndPasteAddsTheFrameBack()
+        NewAlbum()
+        ' The frame is judged by the photo's name; a name not on disk keeps the page from drawing it.
+        Dim photo As String = Path.Combine(Path.GetTempPath(), "DesignTestsCut-missing.jpg")
+        Dim page = NewPage()
+        page.AddTemplate(Frame(10))
+        Dim tp = Frame(150)
+        tp.FileName = photo
+        Dim cut = page.AddTemplate(tp)
+        Dim kept As TemplateProperty = cut.GetTemplateData()
+
+        Assert.False(page.DeleteTemplate(2))
+        Assert.Equal(2, page.GetPageData().TemplateCount)
+        Assert.Equal("", page.GetPageData().TemplateList(2).FileName)
+        Assert.True(page.DeleteTemplate(2))
+        Assert.Equal(1, page.GetPageData().TemplateCount)
+
+        page.AddTemplate(kept)
+        Dim back As TemplateProperty = page.GetPageData().TemplateList(2)
+        Assert.Equal(photo, back.FileName)
+        Assert.Equal(150.0F, back.X)
+        Assert.Equal(2, back.Index)
+    End Sub
 End Class
