@@ -123,4 +123,58 @@ Public Class EditorTests
         End Using
         Assert.True(File.Exists(Path.Combine(dir, "LOWRES", "Paint1.pfx")))
     End Sub
+    <Fact>
+    Public Sub FramePasteDrawsTheStripsCornerAndSideRoundThePicture()
+        Dim src As String = NewPhoto("framed", 2000, 2800)
+        ' A 75 x 25 strip as CreateFrameBMP makes them: red corner third, green middle, blue side third.
+        Dim strip As String = Path.Combine(Path.GetDirectoryName(src), "Frame1.bmp")
+        Using b As New Bitmap(75, 25), g As Graphics = Graphics.FromImage(b)
+            g.Clear(Color.Lime)
+            g.FillRectangle(Brushes.Red, 0, 0, 25, 25)
+            g.FillRectangle(Brushes.Blue, 50, 0, 25, 25)
+            b.Save(strip, Imaging.ImageFormat.Bmp)
+        End Using
+        ' The photo fills its 200 x 280 template, as placing it on a page sets the crop.
+        Dim tp As New TemplateProperty With {.FileName = src, .Width = 200, .Height = 280, .CropWidth = 200, .CropHeight = 280}
+        ImageFunctions.FramePaste(New ArrayList From {tp}, strip, 1, 0)
+
+        ' Ratio 1: 30 * 300 / 280 * 2800 / 650 gives a frame about 138 px wide.
+        Using r As New Bitmap(ImageFunctions.SavePathArray(0).Replace("\", "/"))
+            Assert.Equal(New Size(2000, 2800), r.Size)
+            Assert.True(r.GetPixel(60, 60).R > 200 AndAlso r.GetPixel(60, 60).B < 60)
+            Assert.True(r.GetPixel(1000, 60).B > 200 AndAlso r.GetPixel(1000, 60).R < 60)
+            Assert.Equal(140, CInt(r.GetPixel(1000, 150).B), 10)
+            Assert.Equal(140, CInt(r.GetPixel(1000, 1400).B), 10)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub MaskCropMakesTheMasksBrightnessThePicturesAlpha()
+        Dim dir As String = Path.GetDirectoryName(NewPhoto("mask", 10, 10)) & "/"
+        Directory.CreateDirectory(dir & "LOWRES")
+        ' Left half white, right half black.
+        Using m As New Bitmap(100, 50), g As Graphics = Graphics.FromImage(m)
+            g.Clear(Color.Black)
+            g.FillRectangle(Brushes.White, 0, 0, 50, 50)
+            m.Save(dir & "m.jpg", Imaging.ImageFormat.Jpeg)
+            m.Save(dir & "LOWRES/m.jpg", Imaging.ImageFormat.Jpeg)
+        End Using
+        Dim lv As New ListView
+        lv.Items.Add("m").Selected = True
+        Dim pb As New PictureBox With {.Size = New Size(200, 100)}
+        Dim mask As New GraphicMask
+        mask.lvwMaskList_Click(lv, dir)
+        mask.SetMask(pb, 50, 25, 100, 50)
+        Dim bmp As New Bitmap(400, 200, Imaging.PixelFormat.Format32bppArgb)
+        Using g As Graphics = Graphics.FromImage(bmp)
+            g.Clear(Color.FromArgb(100, 120, 140))
+        End Using
+        mask.DoMaskCrop(bmp, pb, dir, False)
+
+        ' The frame is 200 x 100 in picture pixels (twice the box), and only it is kept.
+        Assert.Equal(New Size(201, 101), bmp.Size)
+        Assert.True(bmp.GetPixel(40, 50).A > 240)
+        Assert.True(bmp.GetPixel(160, 50).A < 15)
+        Assert.Equal(120, CInt(bmp.GetPixel(40, 50).G))
+    End Sub
 End Class
