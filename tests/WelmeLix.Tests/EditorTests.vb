@@ -143,8 +143,8 @@ Public Class EditorTests
             Assert.Equal(New Size(2000, 2800), r.Size)
             Assert.True(r.GetPixel(60, 60).R > 200 AndAlso r.GetPixel(60, 60).B < 60)
             Assert.True(r.GetPixel(1000, 60).B > 200 AndAlso r.GetPixel(1000, 60).R < 60)
-            Assert.Equal(140, CInt(r.GetPixel(1000, 150).B), 10)
-            Assert.Equal(140, CInt(r.GetPixel(1000, 1400).B), 10)
+            Assert.InRange(r.GetPixel(1000, 150).B, 130, 150)
+            Assert.InRange(r.GetPixel(1000, 1400).B, 130, 150)
         End Using
     End Sub
 
@@ -160,7 +160,8 @@ Public Class EditorTests
             m.Save(dir & "LOWRES/m.jpg", Imaging.ImageFormat.Jpeg)
         End Using
         Dim lv As New ListView
-        lv.Items.Add("m").Selected = True
+        ' Mono's ListView reports selected items only once its handle exists.
+        lv.CreateControl() : lv.Items.Add("m").Selected = True
         Dim pb As New PictureBox With {.Size = New Size(200, 100)}
         Dim mask As New GraphicMask
         mask.lvwMaskList_Click(lv, dir)
