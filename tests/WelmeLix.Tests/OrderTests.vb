@@ -164,4 +164,30 @@ Public Class OrderTests
             Return cmd.ExecuteScalar()
         End Using
     End Function
+
+    ''' <summary>
+    ''' The order XML that AddOrder sends, read back as the service reads it: a header row per copy and a body row per chosen
+    ''' sub-product; ItemIndex counts only lines with a size, alike in both.
+    ''' </summary>
+    <Fact>
+    Public Sub OrderXmlNumbersCopiesAndItemsAlike()
+        Dim size As New Product With {.SizeID = 1}
+        Dim cover As New Product With {.ProductIndex = 1, .SelectedSubProduct = New Product With {.ItemCode = "CV1"}}
+        Dim upload As New WelmeLix.Order.OrderUpload With {.OrderDataList = New List(Of WelmeLix.Order.OrderData) From {
+            New WelmeLix.Order.OrderData With {.SizeProduct = size, .CopyNumber = 2, .ProductList = {cover, New Product With {.ProductIndex = 2}}.ToList()},
+            New WelmeLix.Order.OrderData With {.CopyNumber = 4},
+            New WelmeLix.Order.OrderData With {.SizeProduct = size, .CopyNumber = 3, .ProductList = {cover}.ToList()}}}
+        Dim flags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+        Dim sent = Function(name As String) As Data.DataTable
+                       Dim xml = upload.GetType().GetMethod("GetSerializeXml", flags).Invoke(upload, {upload.GetType().GetMethod("Create" & name & "DataTable", flags).Invoke(upload, Nothing)})
+                       Dim ds As New Data.DataSet()
+                       ds.ReadXml(New StringReader(CStr(xml)))
+                       Return ds.Tables(name)
+                   End Function
+        Dim header = sent("Ordersheader").Rows.Cast(Of Data.DataRow)()
+        Assert.Equal({"0", "0", "1", "1", "1"}, header.Select(Function(r) CStr(r("ItemIndex"))))
+        Assert.Equal({"1", "2", "1", "2", "3"}, header.Select(Function(r) CStr(r("QuantityIndex"))))
+        Dim body = sent("Ordersbody").Rows.Cast(Of Data.DataRow)()
+        Assert.Equal({"0|1|CV1|2", "1|1|CV1|3"}, body.Select(Function(r) String.Join("|", r("ItemIndex"), r("ProductIndex"), r("ItemCode"), r("Quantity"))))
+    End Sub
 End Class
