@@ -208,7 +208,6 @@ Partial Public Class MainForm
         Dim files() As String
         files = e.Data.GetData(DataFormats.FileDrop)
         If Path.GetExtension(files(0)).ToLower = ".pan" Then
-            If NewAlbum(GetAlbumType(files(0))) Then
                 Dim producttype As AlbumProperty
                 producttype = GetAlbumType(files(0))
                 Select Case producttype.AlbumID
@@ -226,7 +225,6 @@ Partial Public Class MainForm
                             End With
                         End If
                 End Select
-            End If
         End If
     End Sub
 

@@ -412,7 +412,7 @@ Partial Public Class MainForm
             ' String.IndexOf is case-sensitive here whatever Option Compare says. It also drops
             ' every folder below a LOWRES folder.
             Do While (n < rrrr.Count)
-                If rrrr(n).IndexOf("\LOWRES") >= 0 Then
+                If rrrr(n).Replace("/", "\").IndexOf("\LOWRES") >= 0 Then
                     rrrr.RemoveAt(n)
                 Else
                     n += 1

@@ -255,6 +255,8 @@ Public Class OpenWizard
             For Each dirName In System.IO.Directory.GetDirectories(sDir)
                 Dim files As String() = Nothing
                 If cancelFlag Then Return
+                ' Links (junctions, symlinks such as /proc/self/root) loop back into the tree.
+                If (File.GetAttributes(dirName) And FileAttributes.ReparsePoint) <> 0 Then Continue For
                 Application.DoEvents()
                 ' Kept separate so a folder whose files cannot be read is still recursed into.
                 Try

@@ -60,4 +60,15 @@ Public Class AlbumJobTests
         Next
         File.Delete(pan)
     End Sub
+    <Fact>
+    Public Sub DroppedPanThatIsNoAlbumOpensNoWindow()
+        ' The drop handler opens a window only for the type GetAlbumType reads; NewAlbum would
+        ' fail on this bare form, so reaching it throws.
+        Dim pan As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".pan")
+        File.WriteAllText(pan, "<notes><line>x</line></notes>")
+        Dim frm As MainForm = CType(Runtime.Serialization.FormatterServices.GetUninitializedObject(GetType(MainForm)), MainForm)
+        Dim drop As New Windows.Forms.DragEventArgs(New Windows.Forms.DataObject(Windows.Forms.DataFormats.FileDrop, {pan}), 0, 0, 0, Windows.Forms.DragDropEffects.Copy, Windows.Forms.DragDropEffects.Copy)
+        GetType(MainForm).GetMethod("Main_DragDrop", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(frm, {frm, drop})
+        File.Delete(pan)
+    End Sub
 End Class
