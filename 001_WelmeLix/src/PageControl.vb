@@ -1060,7 +1060,7 @@ Public Class PageControl
                                      ByVal dX As String, ByVal dY As String, ByVal dW As String, ByVal dH As String, _
                                      ByVal dAngle As String)
         If flagBasicMode Then Exit Sub
-        Dim p As TemplateControl
+        Dim p As Object
         Dim i As Integer
         Dim a_x, a_y, a_w, a_h As Single
         For i = 1 To templateCount
