@@ -11,14 +11,7 @@ Public Class CardTests
     Public Sub SavedCardOpensAsACardWithItsPages()
         Dim work As String = Path.Combine(Path.GetTempPath(), "wlx-card-" & Guid.NewGuid().ToString("N")) & "\"
         MainInit.projectPath = work
-        Dim size As New AlbumProperty(False, False, "", "", "", "")
-        size.AlbumID = ProductTypeID.Card
-        size.AlbumWidth = 152.4!
-        size.AlbumHeight = 203.2!
-        size.FoldingList = ""
-        Dim card As New Cards
-        card.SetAlbumType(size)
-        card.SaveAsAlbum(New Form, "Greeting.pan")
+        Dim card As Cards = NewSavedCard()
         Dim pan As String = card.FileName
         Assert.StartsWith(work, pan)
 
@@ -43,14 +36,7 @@ Public Class CardTests
             bmp.Save(Path.Combine(root, "photos", "blue.jpg"), Drawing.Imaging.ImageFormat.Jpeg)
             bmp.Save(Path.Combine(root, "photos", "LOWRES", "blue.jpg"), Drawing.Imaging.ImageFormat.Jpeg)
         End Using
-        Dim size As New AlbumProperty(False, False, "", "", "", "")
-        size.AlbumID = ProductTypeID.Card
-        size.AlbumWidth = 152.4!
-        size.AlbumHeight = 203.2!
-        size.FoldingList = ""
-        Dim card As New Cards
-        card.SetAlbumType(size)
-        card.SaveAsAlbum(New Form, "Greeting.pan")
+        Dim card As Cards = NewSavedCard()
         Dim ps As New HT.HTPageSet
         ps.Load(card.FileName)
         ' Page 1 gets a background photo with the crop the editor gives a 4:3 photo on this page.
@@ -62,12 +48,12 @@ Public Class CardTests
         ps(1).TemplateList(0) = back1
         ps.Save(card.FileName)
         Dim designed As New Cards
-        designed.SetAlbumType(size)
+        designed.SetAlbumType(CardSize())
         Assert.True(designed.LoadAlbum(New Form, card.FileName))
 
         designed.ExportTransferAlbum(work & "Greeting.exalb", String.Empty)
         Dim imported As New Cards
-        imported.SetAlbumType(size)
+        imported.SetAlbumType(CardSize())
         Assert.True(imported.LoadImportAlbum(CommonUtil.GetImportEpan(work & "Greeting.exalb")))
 
         Assert.Equal(2, imported.PageCount)
@@ -79,4 +65,22 @@ Public Class CardTests
         Assert.Equal("", back.GetBackground(2))
         Directory.Delete(work, True)
     End Sub
+    ''' <summary>
+    ''' A two-page 152.4 x 203.2 mm card, saved as Greeting.pan into MainInit.projectPath.
+    ''' </summary>
+    Private Shared Function NewSavedCard() As Cards
+        Dim card As New Cards
+        card.SetAlbumType(CardSize())
+        card.SaveAsAlbum(New Form, "Greeting.pan")
+        Return card
+    End Function
+
+    Private Shared Function CardSize() As AlbumProperty
+        Dim size As New AlbumProperty(False, False, "", "", "", "")
+        size.AlbumID = ProductTypeID.Card
+        size.AlbumWidth = 152.4!
+        size.AlbumHeight = 203.2!
+        size.FoldingList = ""
+        Return size
+    End Function
 End Class
