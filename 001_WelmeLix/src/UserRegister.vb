@@ -89,7 +89,7 @@ Public Class UserRegister
 
         Me.Cursor = Cursors.WaitCursor
         Dim con As New DBConnection()
-        ' The distributor code may be left empty; one that is given must exist.
+        ' The distributor code may be left empty (stored as 0, no distributor); one that is given must exist.
         If txtDistr.Text.Trim.Length > 0 AndAlso Not con.CheckDistributor(txtDistr.Text.Trim) Then
             Me.Cursor = Cursors.Default
             MsgBox(TRE("Invalid Distributor Code!"), MsgBoxStyle.Exclamation)
@@ -100,7 +100,7 @@ Public Class UserRegister
         ' CreateClient trims every field, so none may be Nothing. The login is unique on the
         ' server, so it also serves as the client code.
         Dim ud As New ClientData
-        ud.ClientCode = email.ToLower : ud.DistrCode = txtDistr.Text.Trim : ud.LoginName = email
+        ud.ClientCode = email.ToLower : ud.DistrCode = If(txtDistr.Text.Trim.Length > 0, txtDistr.Text.Trim, "0") : ud.LoginName = email
         ud.Password = txtPassword.Text : ud.ClientName = txtName.Text : ud.Email = email
         ud.Address = "" : ud.City = "" : ud.Zip = "" : ud.Country = "" : ud.Tel1 = "" : ud.Tel2 = ""
         ud.Cell1 = "" : ud.Fax1 = "" : ud.Company = "" : ud.WebSite = "" : ud.Notes = ""

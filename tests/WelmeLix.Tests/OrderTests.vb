@@ -83,6 +83,23 @@ Public Class OrderTests
     End Sub
 
     ''' <summary>
+    ''' Register Now (job 33): UserRegister creates the client in the order database; a distributor code left empty is stored as 0.
+    ''' </summary>
+    <Fact>
+    Public Sub RegisteringCreatesTheClient()
+        Exec("DELETE FROM Clients WHERE LoginName = 'reg.test@example.com'")
+        Dim flags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+        Using f As New UserRegister()
+            For Each field In {"txtEmail|reg.test@example.com", "txtPassword|pw1", "txtConfirm|pw1", "txtName|Reg Test"}
+                CType(GetType(UserRegister).GetField(field.Split("|"c)(0), flags).GetValue(f), System.Windows.Forms.TextBox).Text = field.Split("|"c)(1)
+            Next
+            GetType(UserRegister).GetMethod("btnOK_Click", flags).Invoke(f, {Nothing, EventArgs.Empty})
+            Assert.Equal(System.Windows.Forms.DialogResult.OK, f.DialogResult)
+        End Using
+        Assert.Equal("0|Reg Test|pw1", CStr(Scalar("SELECT CONCAT_WS('|', DistrCode, ClientName, Password) FROM Clients WHERE LoginName = 'reg.test@example.com'")))
+    End Sub
+
+    ''' <summary>
     ''' Job 32 through the program's classes: log in at the order service, choose the size, a cover and two copies,
     ''' upload the album's files and insert the order. Runs in an AppDomain with the program's own config (the service endpoint).
     ''' </summary>
