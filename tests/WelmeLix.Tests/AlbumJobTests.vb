@@ -71,4 +71,32 @@ Public Class AlbumJobTests
         GetType(MainForm).GetMethod("Main_DragDrop", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(frm, {frm, drop})
         File.Delete(pan)
     End Sub
+    <Fact>
+    Public Sub PagesGoInAndOutAsLeavesAndAThumbnailDragMovesItsSpread()
+        ' Job 14: Pages > Insert adds blank pages after the given one; Delete takes a whole leaf (the
+        ' odd page and its back); a Shift+drag of thumbnail 4-5 onto 8-9 puts that spread in front of 8-9.
+        Dim dir As String = Path.Combine(Path.GetTempPath(), "wlx-pg-" & Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(dir)
+        Dim album As New FlipPages()
+        album.InitPagesManagement()
+        album.AddPages(8, 2) ' the two pages the album starts with, and eight more
+        Dim flags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+        Dim pages As HT.HTPageSet = GetType(FlipPages).GetField("pagesSet", flags).GetValue(album)
+        For p As Integer = 1 To 10
+            Using b As New Drawing.Bitmap(40, 30)
+                b.Save(Path.Combine(dir, p & ".jpg"), Drawing.Imaging.ImageFormat.Jpeg)
+            End Using
+            pages.SetTemplate(p, 0, Path.Combine(dir, p & ".jpg"))
+        Next
+        album.SetPage(1, False)
+        Dim order = Function() String.Join(",", Enumerable.Range(1, album.PageCount).Select(Function(p) Path.GetFileNameWithoutExtension(pages.GetTemplate(p, 0))))
+
+        GetType(FlipPages).GetMethod("m_thumbList_ThumbChangePages", flags).Invoke(album, {"8-9", "4-5", True})
+        Assert.Equal("1,2,3,6,7,4,5,8,9,10", order())
+        album.AddPages(2, 3)
+        Assert.Equal("1,2,3,,,6,7,4,5,8,9,10", order())
+        album.DeletePages(2, 6)
+        Assert.Equal("1,2,3,,7,4,5,8,9,10", order())
+        Directory.Delete(dir, True)
+    End Sub
 End Class
