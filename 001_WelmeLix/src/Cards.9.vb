@@ -315,11 +315,6 @@ Partial Class Cards
     End Sub
 
     ''' <summary>
-    ''' Builds the items in the same order as the export: backgrounds, photos, foreground, text,
-    ''' paint file. It then writes the left and right thumbnail images for the spread starting
-    ''' at nPage.
-    ''' </summary>
-    ''' <summary>
     ''' Proof to PDF: each spread is rendered by MakeThumbPage at scale 2 into the scratch CH folder,
     ''' the two halves are joined into img###.png, and PdfUtil.CreatePdf puts one on each page.
     ''' </summary>
@@ -347,6 +342,11 @@ Partial Class Cards
         dlgProgress = Nothing
     End Sub
 
+    ''' <summary>
+    ''' Builds the items in the same order as the export: backgrounds, photos, foreground, text,
+    ''' paint file. It then writes the left and right thumbnail images for the spread starting
+    ''' at nPage.
+    ''' </summary>
     Private Sub MakeThumbPage(ByVal nPage As Integer, Optional ByVal thumbDir As String = Nothing, Optional ByVal scale As Single = 1)
         Dim arrPage = New ArrayList
         Dim i As Integer
