@@ -19,7 +19,7 @@ Partial Public Class Cards
 
 
     Private Sub m_thumbList_ThumbChangePages(ByVal page1 As String, ByVal page2 As String, ByVal isMove As Boolean) Handles m_thumbList.ThumbChangePages
-        If Me.Visible = False Then Exit Sub ' wrong tab
+        If Me.Visible = False OrElse FindForm() IsNot FindForm().MdiParent.ActiveMdiChild Then Exit Sub ' wrong tab or window
         If page1.Length = 0 OrElse page2.Length = 0 Then Exit Sub
         If page1 = page2 Then Exit Sub
         If page1.IndexOf("-") = -1 Then Exit Sub ' must be double page
@@ -209,12 +209,12 @@ Partial Public Class Cards
                     strText = ""
                 End If
                 SB.Items(1).Text = strText
-            End If
 
-            SB.Items(2).Text = Format(pgTempRightLeft.Left, "0.#") & ", " & Format(pgTempRightLeft.Top, "0.#") & " mm"
-            SB.Items(3).Text = Format(pgTempRightLeft.Width, "0.#") & " x " & Format(pgTempRightLeft.Height, "0.#") & " mm"
-            SB.Items(4).Text = Format(pgTempRightLeft.GetRotateAngle, "0.#") & "°"
-            SB.Items(5).Text = pgTempRightLeft.GetFlagLowres
+                SB.Items(2).Text = Format(pgTempRightLeft.Left, "0.#") & ", " & Format(pgTempRightLeft.Top, "0.#") & " mm"
+                SB.Items(3).Text = Format(pgTempRightLeft.Width, "0.#") & " x " & Format(pgTempRightLeft.Height, "0.#") & " mm"
+                SB.Items(4).Text = Format(pgTempRightLeft.GetRotateAngle, "0.#") & "°"
+                SB.Items(5).Text = pgTempRightLeft.GetFlagLowres
+            End If
             ' status bar
 
             If flagRuler = True Then

@@ -325,7 +325,7 @@ Partial Public Class FlipPages
             leftPageNumber = 1
             Me.PageCount = 2
         Else
-            leftPageNumber = Me.PageCount
+            leftPageNumber = Me.PageCount + 1
         End If
 
         ' The photos come from the album's photo strip, in tile order: imaList2 their file names,

@@ -159,7 +159,7 @@ Partial Public Class FlipPages
     End Sub
 
     Private Sub m_thumbList_ThumbChangePages(ByVal page1 As String, ByVal page2 As String, ByVal isMove As Boolean) Handles m_thumbList.ThumbChangePages
-        If Me.Visible = False Then Exit Sub
+        If Me.Visible = False OrElse FindForm() IsNot FindForm().MdiParent.ActiveMdiChild Then Exit Sub
 
         If page1.Length = 0 OrElse page2.Length = 0 OrElse page1 = page2 Then Exit Sub
         If page1.IndexOf("-") = -1 Then Exit Sub
@@ -256,6 +256,7 @@ Partial Public Class FlipPages
         Me.Cursor = Cursors.Arrow
         InitEffects()
         UndoRedo()
+        IsSaved = False
         Me.Refresh()
     End Sub
 

@@ -459,15 +459,16 @@ ErrHandl:
         Public Function GetTablesList() As String()
             Dim Loop1 As Integer
             ' Returns Nothing, not an empty array, when there is no DataSet or no table.
-            GetTablesList = Nothing
+            Dim Tables() As String = Nothing
             If DatSet IsNot Nothing Then
                 If DatSet.Tables.Count > 0 Then
-                    ReDim GetTablesList(DatSet.Tables.Count - 1)
-                    For Loop1 = 0 To GetTablesList.Length - 1
-                        GetTablesList(Loop1) = DatSet.Tables(Loop1).TableName
+                    ReDim Tables(DatSet.Tables.Count - 1)
+                    For Loop1 = 0 To Tables.Length - 1
+                        Tables(Loop1) = DatSet.Tables(Loop1).TableName
                     Next
                 End If
             End If
+            Return Tables
         End Function
 
         Public Delegate Sub RedrawEventHandler()

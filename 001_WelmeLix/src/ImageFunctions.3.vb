@@ -89,7 +89,7 @@ Partial Module ImageFunctions
             NewHeight = PicBMP.Height
 
         End If
-        MyBitMap2 = New Bitmap(NewWidth, NewHeight, PicBMP.PixelFormat)
+        MyBitMap2 = New Bitmap(NewWidth, NewHeight)
         PasteBitMap(PicBMP, MyBitMap2, 0, 0, NewWidth, NewHeight)
         MyBitMap2.SetResolution(PicBMP.Width, PicBMP.Height)
         SaveImage(ImagePath, MyBitMap2)

@@ -113,11 +113,11 @@ Partial Public Class MainForm
 
         Try
             ' The defaults are encoded too, so a missing key decodes to "0" or today's date. If
-            ' decoding or the implicit date conversion fails, lastorderID stays 0 and no reminder
+            ' decoding or the dd/MM/yyyy date conversion fails, lastorderID stays 0 and no reminder
             ' is shown.
             lastorderID = Val(DeCodeUTF32(GetSetting("CalvezaPro", "Config", "LastOrder", EnCodeUTF32("0"))))
-            lastOrderdate = DeCodeUTF32(GetSetting("CalvezaPro", "Config", "LastOrderDate", _
-                                            EnCodeUTF32(Now.ToString("dd/MM/yyyy"))))
+            lastOrderdate = Date.ParseExact(DeCodeUTF32(GetSetting("CalvezaPro", "Config", "LastOrderDate", _
+                                            EnCodeUTF32(Now.ToString("dd/MM/yyyy")))), "dd/MM/yyyy", Nothing)
         Catch ex As Exception
 
         End Try
@@ -425,7 +425,7 @@ Partial Public Class MainForm
 
             ' String.IndexOf compares case-sensitively and is not affected by Option Compare Text,
             ' so only the exact casing "\LOWRES\" is caught.
-            If FBD.SelectedPath.IndexOf("\LOWRES\") > 0 Then
+            If FBD.SelectedPath.Replace("/", "\").IndexOf("\LOWRES\") > 0 Then
                 MsgBox(TRE("The chosen directory contains low resolution images!"), MsgBoxStyle.Exclamation Or CType(IIf(Me.RightToLeft = Windows.Forms.RightToLeft.Yes, MsgBoxStyle.MsgBoxRtlReading, 0), MsgBoxStyle), "Photo Room designer")
                 Me.MIFileAddPhotos_Click(sender, e)
                 Exit Sub

@@ -291,7 +291,7 @@ Public Class OpenWizard
             Try
                 dSet.ReadXml(GetSaveAppDir() + "\RecentAlbums.dat", XmlReadMode.InferSchema)
             Catch er As Exception
-                LoadOldRecent()
+                If File.Exists(GetSaveAppDir() + "\RecentAlbums.dat") Then LoadOldRecent()
                 Try
                     dSet.ReadXml(GetSaveAppDir() + "\RecentAlbums.dat", XmlReadMode.InferSchema)
                 Catch er1 As Exception

@@ -78,8 +78,8 @@ Partial Public Class OrderWizard
             ' The defaults are encoded so that decoding gives "0" or today's date. Val turns
             ' unreadable text into 0, which means nothing is resumed. Read errors are ignored.
             uploadOrder = CLng(Val(DeCodeUTF32(GetSetting("CalvezaPro", "Config", "LastOrder", EnCodeUTF32("0")))))
-            ' CDate parses with the current culture, while the default is written as dd/MM/yyyy.
-            dtLastOrder = CDate(DeCodeUTF32(GetSetting("CalvezaPro", "Config", "LastOrderDate", EnCodeUTF32(Now.ToString("dd/MM/yyyy")))))
+            ' The date is read in the dd/MM/yyyy form it is written in.
+            dtLastOrder = Date.ParseExact(DeCodeUTF32(GetSetting("CalvezaPro", "Config", "LastOrderDate", EnCodeUTF32(Now.ToString("dd/MM/yyyy")))), "dd/MM/yyyy", Nothing)
         Catch ex As Exception
         End Try
 

@@ -151,7 +151,6 @@ Public Class ProofWizard
                 albumAudio = ""
             End If
             SaveSettings()
-            DialogResult = System.Windows.Forms.DialogResult.OK
         End If
         If (btnNext.Tag = "End" AndAlso (albumExport = 4 OrElse albumExport = 1)) Then
             If String.IsNullOrWhiteSpace(txtSaveBrowse.Text) Then

@@ -326,7 +326,7 @@ Partial Class TextToolbarForm
         '
         'tsTextTool
         '
-        Me.tsTextTool.AutoSize = False
+        Me.tsTextTool.AutoSize = True
         Me.tsTextTool.BackColor = System.Drawing.Color.Silver
         Me.tsTextTool.CanOverflow = False
         Me.tsTextTool.Dock = System.Windows.Forms.DockStyle.None

@@ -88,6 +88,7 @@ Public Class SlideShowMain
 
     Public Sub LoadSettings()
         Dim sName As String = SelfExtract(unPackPath)
+        If sName.Length = 0 Then End ' no show appended: SelfExtract has said so
         S.ImportSlideShow(sName)
         If S.m_albumAudioFileName.Length <> 0 Then
             ' Only the first audio entry is written out, so the player can open it by path.

@@ -74,11 +74,19 @@ Public Class AlbumJobTests
     <Fact>
     Public Sub PagesGoInAndOutAsLeavesAndAThumbnailDragMovesItsSpread()
         ' Job 14: Pages > Insert adds blank pages after the given one; Delete takes a whole leaf (the
-        ' odd page and its back); a Shift+drag of thumbnail 4-5 onto 8-9 puts that spread in front of 8-9.
+        ' odd page and its back); a Shift+drag of thumbnail 4-5 onto 8-9 puts that spread in front of 8-9,
+        ' in the album of the active window only, and leaves it unsaved.
         Dim dir As String = Path.Combine(Path.GetTempPath(), "wlx-pg-" & Guid.NewGuid().ToString("N"))
         Directory.CreateDirectory(dir)
         Dim album As New FlipPages()
-        album.InitPagesManagement()
+        Dim behind As New FlipPages() ' a 6-page album open in a window behind
+        Dim main As New Windows.Forms.Form With {.IsMdiContainer = True}
+        For Each a As FlipPages In {behind, album}
+            Dim child As New Windows.Forms.Form With {.MdiParent = main}
+            child.Controls.Add(a) : main.Show() : child.Show()
+            a.InitPagesManagement()
+        Next
+        behind.AddPages(4, 2)
         album.AddPages(8, 2) ' the two pages the album starts with, and eight more
         Dim flags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
         Dim pages As HT.HTPageSet = GetType(FlipPages).GetField("pagesSet", flags).GetValue(album)
@@ -91,12 +99,46 @@ Public Class AlbumJobTests
         album.SetPage(1, False)
         Dim order = Function() String.Join(",", Enumerable.Range(1, album.PageCount).Select(Function(p) Path.GetFileNameWithoutExtension(pages.GetTemplate(p, 0))))
 
-        GetType(FlipPages).GetMethod("m_thumbList_ThumbChangePages", flags).Invoke(album, {"8-9", "4-5", True})
+        album.IsSaved = True
+        For Each a As FlipPages In {behind, album}
+            GetType(FlipPages).GetMethod("m_thumbList_ThumbChangePages", flags).Invoke(a, {"8-9", "4-5", True})
+        Next
         Assert.Equal("1,2,3,6,7,4,5,8,9,10", order())
+        Assert.False(album.IsSaved)
         album.AddPages(2, 3)
         Assert.Equal("1,2,3,,,6,7,4,5,8,9,10", order())
         album.DeletePages(2, 6)
         Assert.Equal("1,2,3,,7,4,5,8,9,10", order())
+        main.Close()
+        Directory.Delete(dir, True)
+    End Sub
+    <Fact>
+    Public Sub RecentListStartsAnewWhenItsFileIsMissing()
+        ' Job 3: after Reset the list's file is gone; the next album put on it (as Browse All does) starts it.
+        Dim recent As String = CommonUtil.GetSaveAppDir() & "/RecentAlbums.dat"
+        If File.Exists(recent) Then File.Move(recent, recent & ".test")
+        Dim wizard As Object = Runtime.Serialization.FormatterServices.GetUninitializedObject(GetType(OpenWizard))
+        GetType(OpenWizard).GetMethod("SaveRecent", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(wizard, {"/tmp/Trip.pan"})
+        Dim ds As New Data.DataSet()
+        ds.ReadXml(recent)
+        File.Delete(recent)
+        If File.Exists(recent & ".test") Then File.Move(recent & ".test", recent)
+        Assert.Equal("/tmp/Trip.pan", ds.Tables("Recent").Rows(0)("FileName"))
+    End Sub
+    <Fact>
+    Public Sub AGreyPhotoKeepsItsGreysInItsLowresCopies()
+        ' Job 7: Add Photos writes LOWRES and LOWRESRESIZE copies; a grey (one-channel) JPEG loads as an
+        ' indexed picture, and its copies must not come out black.
+        Dim dir As String = Path.Combine(Path.GetTempPath(), "wlx-grey-" & Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(dir)
+        File.WriteAllBytes(Path.Combine(dir, "grey.jpg"), Convert.FromBase64String("/9j/4AAQSkZJRgABAQAAAQABAAD/2wBDAAMCAgMCAgMDAwMEAwMEBQgFBQQEBQoHBwYIDAoMDAsKCwsNDhIQDQ4RDgsLEBYQERMUFRUVDA8XGBYUGBIUFRT/wAALCAAMABABAREA/8QAHwAAAQUBAQEBAQEAAAAAAAAAAAECAwQFBgcICQoL/8QAtRAAAgEDAwIEAwUFBAQAAAF9AQIDAAQRBRIhMUEGE1FhByJxFDKBkaEII0KxwRVS0fAkM2JyggkKFhcYGRolJicoKSo0NTY3ODk6Q0RFRkdISUpTVFVWV1hZWmNkZWZnaGlqc3R1dnd4eXqDhIWGh4iJipKTlJWWl5iZmqKjpKWmp6ipqrKztLW2t7i5usLDxMXGx8jJytLT1NXW19jZ2uHi4+Tl5ufo6erx8vP09fb3+Pn6/9oACAEBAAA/ACiiiv/Z"))
+        Dim strip As New ImageLstImages()
+        strip.AddFromFiles(dir, False, -1)
+        For Each copy As String In {"LOWRES/grey.jpg", "LOWRES/LOWRESRESIZE/grey.jpg"}
+            Using b As New Drawing.Bitmap(Path.Combine(dir, copy))
+                Assert.InRange(b.GetPixel(b.Width \ 2, b.Height \ 2).G, 118, 138)
+            End Using
+        Next
         Directory.Delete(dir, True)
     End Sub
 End Class

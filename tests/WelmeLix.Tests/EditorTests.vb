@@ -178,4 +178,13 @@ Public Class EditorTests
         Assert.True(bmp.GetPixel(160, 50).A < 15)
         Assert.Equal(120, CInt(bmp.GetPixel(40, 50).G))
     End Sub
+
+    <Fact>
+    Public Sub TextTabListsTheSavedTextSettingsByName()
+        ' Job 17: the Text tab lists the settings saved in TxtImgData.xml by their names.
+        Dim text As New ImageClasses.TextImage
+        text.CreateNewXMLTable("Title")
+        text.SaveTxtSettings("Title")
+        Assert.Contains("Title", text.GetTablesList())
+    End Sub
 End Class

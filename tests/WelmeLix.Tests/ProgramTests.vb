@@ -49,6 +49,9 @@ Public Class ProgramTests
         ' Two photos a page: 5 photos fill pages 1 and 2 and the first frame of page 3; the background is the sixth file.
         Assert.Equal(6, album.GetAllImages().Count)
         Assert.Equal(4, album.PageCount)
+        ' "Leave existing pages and add new ones": the photos start on the page after the last, 5, so pages 5-7 fill.
+        album.OrganizerAlbum(perPage, OrganizerExistingPages.LeavePages, OrganizerImagesToUse.AllImages, False, "")
+        Assert.Equal(8, album.PageCount)
         Directory.Delete(dir, True)
     End Sub
 
