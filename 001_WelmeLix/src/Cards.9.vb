@@ -484,6 +484,7 @@ Partial Class Cards
     ''' A thumbnail click opens the page it stands for.
     ''' </summary>
     Private Sub m_thumbList_ThumbMouseDown(ByVal page As Integer) Handles m_thumbList.ThumbMouseDown
+        If FindForm() IsNot FindForm().MdiParent.ActiveMdiChild Then Exit Sub
         SetPage(page, True)
     End Sub
 End Class

@@ -155,6 +155,7 @@ Partial Public Class FlipPages
     End Sub
 
     Private Sub m_thumbList_ThumbMouseDown(ByVal page As Integer) Handles m_thumbList.ThumbMouseDown
+        If FindForm() IsNot FindForm().MdiParent.ActiveMdiChild Then Exit Sub
         SetPage(page, True)
     End Sub
 

@@ -1202,6 +1202,7 @@ Partial Class MainForm
         '
         'MainForm
         '
+        Me.AllowDrop = True
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.None
         Me.ClientSize = New System.Drawing.Size(1481, 461)
         Me.Controls.Add(Me.lblInitialize)
