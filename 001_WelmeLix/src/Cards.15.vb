@@ -378,14 +378,14 @@ Partial Public Class Cards
         path = path.Remove(LastIndexOf(path, "LOWRES\"), "LOWRES\".Length)
         If System.IO.File.Exists(path) = True Then
             ' "/select," opens the folder with the file highlighted.
-            System.Diagnostics.Process.Start("Explorer", "/select," & path)
+            System.Diagnostics.Process.Start("Explorer", "/select," & path.Replace("\", System.IO.Path.DirectorySeparatorChar))
         Else
             MsgBox(TRE("The program can't find the file:") & " " & path, MsgBoxStyle.Critical, "Photo Room designer")
 
             ' Keeps everything up to and including the last backslash, so Explorer opens the
             ' folder the file was expected in.
             path = path.Substring(0, path.LastIndexOf("\") + 1)
-            System.Diagnostics.Process.Start("Explorer", path)
+            System.Diagnostics.Process.Start("Explorer", path.Replace("\", System.IO.Path.DirectorySeparatorChar))
         End If
     End Sub
 
@@ -412,12 +412,12 @@ Partial Public Class Cards
         ' Same LOWRES stripping as above: "D:\Pics\LOWRES\a.jpg" becomes "D:\Pics\a.jpg".
         path = path.Remove(LastIndexOf(path, "LOWRES\"), "LOWRES\".Length)
         If System.IO.File.Exists(path) = True Then
-            System.Diagnostics.Process.Start("Explorer", "/select," & path)
+            System.Diagnostics.Process.Start("Explorer", "/select," & path.Replace("\", System.IO.Path.DirectorySeparatorChar))
         Else
             MsgBox(TRE("The program can't find the file:") & " " & path, MsgBoxStyle.Critical, "Photo Room designer")
 
             path = path.Substring(0, path.LastIndexOf("\") + 1)
-            System.Diagnostics.Process.Start("Explorer", path)
+            System.Diagnostics.Process.Start("Explorer", path.Replace("\", System.IO.Path.DirectorySeparatorChar))
         End If
     End Sub
 

@@ -76,13 +76,13 @@ Partial Public Class FlipPages
         If filName.Contains("LOWRES\") Then filName = filName.Remove(LastIndexOf(filName, "LOWRES\"), "LOWRES\".Length)
         If System.IO.File.Exists(filName) Then
             ' "/select," makes Explorer open the folder with the file highlighted.
-            Process.Start("Explorer", "/select," & filName)
+            Process.Start("Explorer", "/select," & filName.Replace("\", IO.Path.DirectorySeparatorChar))
         Else
             MsgBox(TRE("The program can't find the file:") & " " & filName, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Photo Room designer")
             ' Falls back to the parent folder, keeping the trailing backslash. A name with no
             ' backslash gives an empty string.
             filName = filName.Substring(0, filName.LastIndexOf("\") + 1)
-            Process.Start("Explorer", filName)
+            Process.Start("Explorer", filName.Replace("\", IO.Path.DirectorySeparatorChar))
         End If
     End Sub
 
@@ -95,11 +95,11 @@ Partial Public Class FlipPages
         If IndexOf(filName, GetSaveAppDir()) >= 0 Then Exit Sub
         If filName.Contains("LOWRES\") Then filName = filName.Remove(LastIndexOf(filName, "LOWRES\"), "LOWRES\".Length)
         If System.IO.File.Exists(filName) Then
-            Process.Start("Explorer", "/select," & filName)
+            Process.Start("Explorer", "/select," & filName.Replace("\", IO.Path.DirectorySeparatorChar))
         Else
             MsgBox(TRE("The program can't find the file:") & " " & filName, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Photo Room designer")
             filName = filName.Substring(0, filName.LastIndexOf("\") + 1)
-            Process.Start("Explorer", filName)
+            Process.Start("Explorer", filName.Replace("\", IO.Path.DirectorySeparatorChar))
         End If
     End Sub
 

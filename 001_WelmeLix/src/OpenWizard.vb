@@ -169,7 +169,7 @@ Public Class OpenWizard
         Dim cpath = ltvProjects.SelectedItems(0).SubItems(7).Text
         ' Keeps the folder part of the path, including its trailing backslash.
         cpath = cpath.Substring(0, cpath.LastIndexOf("\") + 1)
-        Process.Start("Explorer", "/select," & cpath)
+        Process.Start("Explorer", "/select," & cpath.Replace("\", IO.Path.DirectorySeparatorChar))
     End Sub
 
     Private Sub btnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancel.Click
