@@ -39,6 +39,7 @@ Public Class AddFrameControl
         OuterLine
     End Enum
     Private mSelColMode As SelectColorMode
+    Private mPointCursor As System.Windows.Forms.Cursor = Nothing
     ''' <summary>
     ''' Call this before any other member, because every handler uses mFrameAdd. It works on a clone
     ''' of the caller's bitmap, so the caller's image is not changed until InsertImage is raised.
@@ -161,8 +162,8 @@ Public Class AddFrameControl
         isApplied = True
         Dim ifApplyForPage As Boolean = False
         ' The effect list is previewed from the LOWRES folder, so the full-size file is chosen for
-        ' the final result. An effect item must be selected at this point.
-        If tabFrames.SelectedIndex = 2 Then
+        ' the final result when an effect item is selected.
+        If tabFrames.SelectedIndex = 2 AndAlso lvwEffectList.SelectedItems.Count > 0 Then
             mFrameAdd.selectedFrame = EffectsPath + lvwEffectList.SelectedItems(0).Text + ".png"
         End If
         ' Only the first checked option is confirmed. A "No" clears it, so the raised event
@@ -213,6 +214,7 @@ Public Class AddFrameControl
         ElseIf tabFrames.SelectedIndex = 2 Then
             mFrameAdd.DrawEffect(g, New Size(PictureBitMap.Width, PictureBitMap.Height), mFrameAdd.selectedSize)
         End If
+        g.Dispose()
         RaiseEvent InsertImage(PictureBitMap)
     End Sub
     ''' <summary>
@@ -533,7 +535,8 @@ Public Class AddFrameControl
         If Not mFrameAdd.isActive Then Exit Sub
         If tabFrames.SelectedIndex = 1 Then
             ' The cursor is loaded from an icon resource embedded next to this type.
-            pbPicture.Cursor = New System.Windows.Forms.Cursor(Me.GetType(), "POINT.ICO")
+            If mPointCursor Is Nothing Then mPointCursor = New System.Windows.Forms.Cursor(Me.GetType(), "POINT.ICO")
+            pbPicture.Cursor = mPointCursor
         Else
             pbPicture.Cursor = Cursors.Default
         End If
