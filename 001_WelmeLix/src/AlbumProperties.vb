@@ -61,7 +61,10 @@ Public Class AlbumProperties
 
         ' Only an empty date box resets the calendar to today; otherwise it keeps its last
         ' selection and never parses txtDate.
-        If txtDate.Text.Length = 0 Then mncDate.SetDate(Date.Today)
+        If txtDate.Text.Length = 0 Then
+            If Date.Today > mncDate.MaxDate Then mncDate.MaxDate = Date.Today
+            mncDate.SetDate(Date.Today)
+        End If
 
     End Sub
 
