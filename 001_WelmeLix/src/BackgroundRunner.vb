@@ -33,6 +33,7 @@ Public Class BackgroundRunner
     Private Sub InitBackgroundProcessWindow()
         If _backgroundRunnerForm IsNot Nothing Then
             Try
+                _backgroundRunnerForm.Dispose()
                 _backgroundRunnerForm = Nothing
             Catch ex As Exception
 
@@ -128,7 +129,19 @@ Public Class BackgroundRunner
                                      ' Completed leaves canceled items alone, so a "Canceled"
                                      ' status is not overwritten.
                                      RunNextTaskInQueue()
-                                     Completed(CType(baseForm.ActiveObject, FlipPages), runAction)
+                                     If x.IsFaulted Then
+                                         Dim failedIndex As Integer = GetIndex(baseForm.ActiveObject, runAction)
+                                         If failedIndex < 0 OrElse Not _backgroundRunnerItemList.Item(failedIndex).IsCanceled Then
+                                             If failedIndex >= 0 Then
+                                                 _backgroundRunnerForm.Completed(failedIndex, "Failed")
+                                                 _backgroundRunnerItemList.Item(failedIndex).IsCompleted = True
+                                                 _backgroundRunnerItemList.Item(failedIndex).CompletedStatus = "Failed"
+                                             End If
+                                             MessageBox.Show(x.Exception.GetBaseException().Message, GetActionNameByType(runAction))
+                                         End If
+                                     Else
+                                         Completed(CType(baseForm.ActiveObject, FlipPages), runAction)
+                                     End If
                                  End Sub, TaskScheduler.FromCurrentSynchronizationContext())
             AddBaseForm(baseForm, runAction, runTask)
             ' This starts the first item not yet started, which is the new one unless an earlier
@@ -163,7 +176,9 @@ Public Class BackgroundRunner
             RemoveBaseForm(backgroundRunnerItem.BaseForm, runAction)
         End If
 
-        AddHandlers(baseForm)
+        If Not _backgroundRunnerItemList.Any(Function(x) x.BaseForm.ActiveObject Is baseForm.ActiveObject) Then
+            AddHandlers(baseForm)
+        End If
 
         ' The row shows the form text without its extension. Blank or whitespace text is used
         ' unchanged.
@@ -181,7 +196,9 @@ Public Class BackgroundRunner
         ' is not found and the index is -1.
         Dim backgroundRunnerIndex As Integer = GetIndex(CType(baseForm.ActiveObject, FlipPages), runAction)
         _backgroundRunnerForm.RemoveItem(backgroundRunnerIndex)
-        RemoveHandlers(baseForm)
+        If Not _backgroundRunnerItemList.Any(Function(x) x.BaseForm.ActiveObject Is baseForm.ActiveObject AndAlso Not Equals(x.ActionType, runAction)) Then
+            RemoveHandlers(baseForm)
+        End If
 
         Try
             ' This is wrapped in Try because the index is -1 when no item matched.
