@@ -53,6 +53,7 @@ Public Class BackgroundRunnerForm
             Dim backgroundProcessItem As BackgroundProcessItem = _backgroundProcessCollection(index)
             pnlBackgroundProcessCollection.Controls.Remove(backgroundProcessItem)
             _backgroundProcessCollection.RemoveAt(index)
+            backgroundProcessItem.Dispose()
             UpdateLinkClearCompletedVisible()
         End If
     End Sub
