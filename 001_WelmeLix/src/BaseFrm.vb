@@ -479,6 +479,10 @@ Public Class BaseFrm
             ' This path returns the default 0, so closing goes on after the files are moved.
             MoveDirectoryFromTempSaveAndReimport(False)
         Else
+            If Me.ActiveObject.FileName.Length > 0 Then
+                Me.ActiveObject.SaveAlbum()
+                Return MsgBoxResult.Yes
+            End If
             ' An empty name, which is also what InputBox returns when cancelled, gives Cancel.
             ' FormClosing then keeps the window open.
             Dim answer As String = InputBox(modTranslate.TRE("Project name:") & " ", modTranslate.TRE("Save As"), "")
@@ -547,7 +551,7 @@ Public Class BaseFrm
                     Call ILTTempl.AddTemplates(False, "HorizontalGroup9.tml")
                     Call ILTTemplDbl.AddTemplates(True, "HorizontalGroup9Dbl.tml")
                 ElseIf MainDataManager.AlbumMainProperty.TmplHrzSelectedGroup = Groups.GroupAll Then
-                    Call ILTTempl.AddTemplates(False, "AlbumTemplates13Eng.tml", "HorizontalGroup2.tml", "HorizontalGroup3.tml", "HorizontalGroup5.tml", "HorizontalGroup9.tml")
+                    Call ILTTempl.AddTemplates(False, "AlbumTemplates13Eng.tml", "HorizontalGroup2.tml", "HorizontalGroup3.tml", "HorizontalGroup5.tml", "HorizontalGroup6.tml", "HorizontalGroup9.tml")
                     Call ILTTemplDbl.AddTemplates(True, "AlbumTemplates13DblEng.tml", "HorizontalGroup2Dbl.tml", "HorizontalGroup3Dbl.tml", "HorizontalGroup5Dbl.tml", "HorizontalGroup6Dbl.tml", "HorizontalGroup9Dbl.tml")
                 End If
             ElseIf albumID = 11 Then
