@@ -136,7 +136,7 @@ Partial Public Class Cards
 
         ' Of all hits, the smallest area wins, so a small element on top of a larger one can be
         ' picked. With "<=", a tie goes to the later entry, and text is added last.
-        Dim pgMax As Single = Width * Height
+        Dim pgMax As Single = Single.MaxValue
 
         For i = 0 To arrLst.Count - 1
             pg = arrLst.Item(i)
@@ -205,6 +205,7 @@ Partial Public Class Cards
                 ' The corner is normalised so dragging up or left still gives positive sizes.
                 pE.Graphics.FillRectangle(selPen.Brush, CSng(IIf(delwidth < 0, pnt.X, indexMoveX)), CSng(IIf(delheight < 0, pnt.Y, indexMoveY)), Math.Abs(delwidth), Math.Abs(delheight))
                 pE.Graphics.DrawRectangle(Pens.LightGreen, CSng(IIf(delwidth < 0, pnt.X, indexMoveX)), CSng(IIf(delheight < 0, pnt.Y, indexMoveY)), Math.Abs(delwidth), Math.Abs(delheight))
+                selPen.Dispose()
             End If
         End If
 
