@@ -217,7 +217,13 @@ Partial Public Class Cards
         Dim Path As String
         ' Removes the last "LOWRES\" segment to get the full-resolution path. For example,
         ' "C:\P\LOWRES\a.jpg" becomes "C:\P\a.jpg".
-        Path = LowResPath.Remove(LastIndexOf(LowResPath, "LOWRES\"), "LOWRES\".Length)
+        ' A path without that segment is used as it is.
+        Dim LowResIndex As Integer = LastIndexOf(LowResPath, "LOWRES\")
+        If LowResIndex >= 0 Then
+            Path = LowResPath.Remove(LowResIndex, "LOWRES\".Length)
+        Else
+            Path = LowResPath
+        End If
         AutoTemplateCrop(Path, PageSimpleControl.GetTemplateData, 10.0F)
         Dim NewPath As String = SavePathArray(0)
         ' Maps the first saved path back into its LOWRES subfolder. For example, "C:\Out\a.jpg"
@@ -380,26 +386,33 @@ Partial Public Class Cards
         ' whatever image it had before.
         If CMTemplateColorCustom.Checked Then
             G.Clear(PageSimpleControl.GetBackColor)
-            CMTemplateColorCustom.Image = Bitmap.Clone()
+            ReplaceSwatch(CMTemplateColorCustom, Bitmap.Clone())
         End If
         G.Clear(Color.Black)
-        CMTemplateColorBlack.Image = Bitmap.Clone()
+        ReplaceSwatch(CMTemplateColorBlack, Bitmap.Clone())
         G.Clear(Color.Blue)
-        CMTemplateColorBlue.Image = Bitmap.Clone()
+        ReplaceSwatch(CMTemplateColorBlue, Bitmap.Clone())
         G.Clear(Color.Green)
-        CMTemplateColorGreen.Image = Bitmap.Clone()
+        ReplaceSwatch(CMTemplateColorGreen, Bitmap.Clone())
         G.Clear(Color.Aqua)
-        CMTemplateColorAqua.Image = Bitmap.Clone()
+        ReplaceSwatch(CMTemplateColorAqua, Bitmap.Clone())
         G.Clear(Color.Red)
-        CMTemplateColorRed.Image = Bitmap.Clone()
+        ReplaceSwatch(CMTemplateColorRed, Bitmap.Clone())
         G.Clear(Color.Yellow)
-        CMTemplateColorYellow.Image = Bitmap.Clone()
+        ReplaceSwatch(CMTemplateColorYellow, Bitmap.Clone())
         G.Clear(Color.White)
-        CMTemplateColorWhite.Image = Bitmap.Clone()
+        ReplaceSwatch(CMTemplateColorWhite, Bitmap.Clone())
         G.Clear(Color.Gray)
-        CMTemplateColorGray.Image = Bitmap.Clone()
+        ReplaceSwatch(CMTemplateColorGray, Bitmap.Clone())
+        G.Dispose()
         Bitmap.Dispose()
         Bitmap = Nothing
+    End Sub
+
+    Private Sub ReplaceSwatch(Item As ToolStripItem, NewImage As Image)
+        Dim OldImage As Image = Item.Image
+        Item.Image = NewImage
+        If OldImage IsNot Nothing Then OldImage.Dispose()
     End Sub
 
 End Class
