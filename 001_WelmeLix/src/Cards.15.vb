@@ -375,7 +375,8 @@ Partial Public Class Cards
 
         ' Points back from the low-resolution copy to the source file. Example:
         ' "D:\Pics\LOWRES\a.jpg" becomes "D:\Pics\a.jpg".
-        path = path.Remove(LastIndexOf(path, "LOWRES\"), "LOWRES\".Length)
+        Dim lowResIndex As Integer = LastIndexOf(path, "LOWRES\")
+        If lowResIndex >= 0 Then path = path.Remove(lowResIndex, "LOWRES\".Length)
         If System.IO.File.Exists(path) = True Then
             ' "/select," opens the folder with the file highlighted.
             System.Diagnostics.Process.Start("Explorer", "/select," & path.Replace("\", System.IO.Path.DirectorySeparatorChar))
@@ -410,7 +411,8 @@ Partial Public Class Cards
         End If
 
         ' Same LOWRES stripping as above: "D:\Pics\LOWRES\a.jpg" becomes "D:\Pics\a.jpg".
-        path = path.Remove(LastIndexOf(path, "LOWRES\"), "LOWRES\".Length)
+        Dim lowResIndex As Integer = LastIndexOf(path, "LOWRES\")
+        If lowResIndex >= 0 Then path = path.Remove(lowResIndex, "LOWRES\".Length)
         If System.IO.File.Exists(path) = True Then
             System.Diagnostics.Process.Start("Explorer", "/select," & path.Replace("\", System.IO.Path.DirectorySeparatorChar))
         Else
