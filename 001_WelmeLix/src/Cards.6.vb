@@ -148,7 +148,7 @@ Partial Public Class Cards
             If t <> p.TemplateForegroundCount Then tData.FileName = ""
             pgeLeft.AddForegroundTemplate(tData)
         Next
-        For t = 0 To p.TemplateTextCount
+        For t = 1 To p.TemplateTextCount
             tData = p.TemplateTextList(t)
             pgeLeft.AddText(tData)
         Next
