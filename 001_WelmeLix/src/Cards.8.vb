@@ -50,7 +50,7 @@ Partial Public Class Cards
         End If
         Directory.CreateDirectory(CommonUtil.GetTempDir & "\CH")
 
-        For Pg = 1 To PageCount
+        For Pg = 1 To PageCount Step 2
             If prgf.IsExit Then
                 Exit For
             End If
