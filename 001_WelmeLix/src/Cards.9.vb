@@ -153,6 +153,7 @@ Partial Class Cards
                 ' The paint file is looked up by spread index, covers the whole page from 0,0,
                 ' and has its crop equal to its full size.
                 If System.IO.File.Exists(projectDir & "Paint" & (i + j) & ".pfx") Then
+                    pagedata = New TemplateProperty()
                     pagedata.ImageView = TemplatesImageView.Crop
                     pagedata.RotateAngle = 0
                     pagedata.Flip = TemplatesImageFlip.None
@@ -439,6 +440,7 @@ Partial Class Cards
         For i = 0 To 1
             'harmony pic
             If System.IO.File.Exists(projectDir & "Paint" & (nPage + i) & ".pfx") Then
+                pagedata = New TemplateProperty()
                 pagedata.ImageView = TemplatesImageView.Crop
                 pagedata.RotateAngle = 0
                 pagedata.Flip = TemplatesImageFlip.None
