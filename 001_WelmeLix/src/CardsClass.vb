@@ -442,7 +442,7 @@ Partial Public Class Cards
             templateSet.Add(templateSet.Count, pageData)
 
             With albumData
-                .AlbumID = .AlbumID
+                .AlbumID = albumMain.AlbumID
                 .Version = AlbumVersion
                 .AlbumDirection = AlbumDirection
                 .AlbumHeight = m_pageHeight
