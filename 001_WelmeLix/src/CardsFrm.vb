@@ -20,7 +20,7 @@ Partial Public Class CardsFrm
         ' Snap is shown checked only when the ruler is also on.
         MIViewSnapToRuler.Checked = flagRuler And flagSnapRuler
         MIViewSnapToRuler.Enabled = flagRuler
-        MIViewGrid.Enabled = flagGrid
+        MIViewGrid.Checked = flagGrid
         MIViewToolbarText.Checked = CBool(ActiveObject.IsTemplateToolBarVisible)
         MIViewToolbarPaint.Checked = CBool(ActiveObject.IsPaintToolBarVisible)
     End Sub
@@ -132,7 +132,7 @@ Partial Public Class CardsFrm
                 ' description is replaced.
                 Dim currentPage As Integer = ActiveObject.CurentRightPage
                 ActiveObject.SetPage(currentPage, True)
-                ActiveObject.AlbumDescription = New AlbumProperty(False, False, frm.albumName, frm.albumLocation, frm.albumDate, frm.albumPhotographer)
+                ActiveObject.AlbumDescription = New AlbumProperty(frm.albumFirstTransparent, frm.albumLastTransparent, frm.albumName, frm.albumLocation, frm.albumDate, frm.albumPhotographer)
                 ActiveObject.SetPage(currentPage, False)
             End If
             ' A form shown with ShowDialog is not disposed when it closes, so it is released here
