@@ -684,12 +684,21 @@ Public Class ColorControl
             bmA_Ptr = CType(bmA_Ptr.ToInt64 + bmA_Stride, IntPtr)
         Next
         bmpA.UnlockBits(bmData)
+        bmData = Nothing
         pbPicture.Image.Dispose()
         pbPicture.Image = Nothing
         pbPicture.Image = CType(bmpA.Clone, Bitmap) 'set bmpA to the picbox picture as a preview image
         bmpA.Dispose()
         bmpA = Nothing
 L0:
+        If bmpA IsNot Nothing Then
+            If bmData IsNot Nothing Then
+                bmpA.UnlockBits(bmData)
+                bmData = Nothing
+            End If
+            bmpA.Dispose()
+            bmpA = Nothing
+        End If
         AllreadyHere = True
     End Sub
 
