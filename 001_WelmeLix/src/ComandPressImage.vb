@@ -25,6 +25,14 @@ Public Class ComandPressImage
 
         pnlBasis.Left = OutBorderWidth
         pnlBasis.Top = OutBorderWidth
+        If ifMouseEnter Then
+            pnlBasis.Left -= 1
+            pnlBasis.Top -= 1
+        End If
+        If ifMousePress And Not ifMouseUp Then
+            pnlBasis.Left += 2
+            pnlBasis.Top += 2
+        End If
 
         pbImage.Top = BorderWidth
         pbImage.Left = BorderWidth
@@ -126,6 +134,7 @@ Public Class ComandPressImage
         pnlBasis.Left += 2
         ' Repaints the sunken look before the event handlers run.
         Application.DoEvents()
+        On Error GoTo 0
         RaiseEvent MouseDown()
     End Sub
 
