@@ -114,6 +114,7 @@ Public Class ComandPressImageSquare
         Application.DoEvents()
 
         ' Raised after DoEvents so the pressed look is already painted when the host reacts.
+        On Error GoTo 0
         RaiseEvent MouseDown()
     End Sub
 
