@@ -97,7 +97,7 @@ Public Class CropControl
         FrameX = CInt((pbPicture.Width - FrameW) / 2)
         If NoProp Then mCropFrame.SetFrame(pbPicture, FrameX, FrameY, FrameW, FrameH, 0, True, isVisible) Else mCropFrame.SetFrame(pbPicture, FrameX, FrameY, FrameW, FrameH, FrameProp, True, isVisible)
         If isDrawTemplates Then mCropFrame.AddTemplates(TemplatesArray)
-        If (Not NoProp) And mTemplateProp Then
+        If (Not NoProp) AndAlso mTemplateProp > 0 Then
             ' The flag is cleared while the boxes are filled, so TextChanged does not apply the
             ' shown values back to the frame.
             isMayChangeProp = False
@@ -211,7 +211,7 @@ Public Class CropControl
                 ' An empty box is accepted here. A non-numeric value or one below 1 is replaced by
                 ' the last accepted text for that box. That change raises TextChanged again with
                 ' the stored value.
-                If Not IsNumeric(curtxt.Text) OrElse CInt(curtxt.Text) < 1 Then
+                If Not IsNumeric(curtxt.Text) OrElse CDbl(curtxt.Text) < 1 Then
                     If curtxt.Name Is "txtProp1" Then curtxt.Text = cc
                     If curtxt.Name Is "txtProp2" Then curtxt.Text = cd
                     Exit Sub
