@@ -13,12 +13,13 @@ Public Class DAL
     Public Shared Function GetClientDataByLoginAndPassword(ByVal login As String, ByVal password As String) As String
         Dim result As String = Nothing
         Try
-            Dim client As New CalvezaServReference.ServiceCalvezaClient
+            Using client As New CalvezaServReference.ServiceCalvezaClient
             ' Login and password travel as one argument, joined with ARGUMENTS_DELIMITER.
             Dim data = client.DownloadData(CONST_PASSWORD, GET_CLIENT_DATA_BY_LOGIN_AND_PASSWORD, login & ARGUMENTS_DELIMITER & password)
             ' Nothing is returned only when the call threw. String.Empty means the service
             ' answered with no data.
             result = If(data IsNot Nothing, data.ToString, String.Empty)
+            End Using
         Catch ex As Exception
 
         End Try
@@ -28,9 +29,10 @@ Public Class DAL
     Public Shared Function GetOrdersByClientCode(ByVal clientCode As String) As String
         Dim result As String = Nothing
         Try
-            Dim client As New CalvezaServReference.ServiceCalvezaClient
+            Using client As New CalvezaServReference.ServiceCalvezaClient
             Dim data = client.DownloadData(CONST_PASSWORD, GET_ORDERS_BY_CLIENT_CODE, clientCode)
             result = If(data IsNot Nothing, data.ToString, String.Empty)
+            End Using
         Catch ex As Exception
 
         End Try
@@ -57,9 +59,10 @@ Public Class DAL
     Public Shared Function AddOrder(ByVal orderXml As String) As Boolean
         Dim result As Boolean = False
         Try
-            Dim client As New CalvezaServReference.ServiceCalvezaClient
+            Using client As New CalvezaServReference.ServiceCalvezaClient
             Dim isSuccess = client.UploadData(CONST_PASSWORD, INSERT_ORDER_INTO_DB, orderXml)
             result = isSuccess
+            End Using
         Catch ex As Exception
 
         End Try
@@ -69,11 +72,12 @@ Public Class DAL
     Private Shared Function UploadFileBytes(ByVal dstDirAndFilePath As String, ByVal bytes As Byte()) As Boolean
         Dim result As Boolean = False
         Try
-            Dim client As New CalvezaServReference.ServiceCalvezaClient
+            Using client As New CalvezaServReference.ServiceCalvezaClient
             Dim byteNum = bytes.Length
             ' The byte count is sent alongside the bytes themselves.
             Dim isSuccess = client.UploadFileBytesWithByteNum(CONST_PASSWORD, UPLOAD_ORDER_FILE, dstDirAndFilePath, bytes, byteNum)
             result = isSuccess
+            End Using
         Catch ex As Exception
 
         End Try
