@@ -1,5 +1,6 @@
 Option Compare Text
 
+Imports System.Globalization
 Imports MySql.Data.MySqlClient
 
 Public Class DBConnection
@@ -110,7 +111,7 @@ Public Class DBConnection
                     .ProColorAutoID = CType(r.Item("ProColorAutoID"), Integer)
                     .PrintState = CType(r.Item("PrintState"), Integer)
                     .Priority = CType(r.Item("Priority"), Integer)
-                    .IsClose = (r.Item("IsClose") = 0)
+                    .IsClose = (r.Item("IsClose") = 1)
                     .ErrMsg = CType(r.Item("ErrMsg"), String)
                     .Status = CType(r.Item("Status"), Integer)
 
@@ -268,10 +269,10 @@ Public Class DBConnection
                                          "@DateIn," & _
                                          "@DateOut," & _
                                          "" & ud.ShippingID & "," & _
-                                         "'" & ud.ShippingPrice & "'," & _
-                                         "" & ud.SubPrice & "," & _
-                                         "" & ud.TotalPrice & "," & _
-                                         "" & ud.Pay & "," & _
+                                         "'" & ud.ShippingPrice.ToString(CultureInfo.InvariantCulture) & "'," & _
+                                         "" & ud.SubPrice.ToString(CultureInfo.InvariantCulture) & "," & _
+                                         "" & ud.TotalPrice.ToString(CultureInfo.InvariantCulture) & "," & _
+                                         "" & ud.Pay.ToString(CultureInfo.InvariantCulture) & "," & _
                                          "@Notes," & _
                                          "@TaxInvoice," & _
                                          "@SourcePath," & _
@@ -493,7 +494,7 @@ Public Class DBConnection
 
         ' 3) Update the order pay table
         sSql = " UPDATE Orders"
-        sSql += " SET Pay = " + orderPay.ToString
+        sSql += " SET Pay = " + orderPay.ToString(CultureInfo.InvariantCulture)
         sSql += " WHERE OrderID = " + orderID.ToString
         cmd.CommandText = sSql
 
@@ -506,7 +507,7 @@ Public Class DBConnection
 
         ' 4) Update the prepay card table
         sSql = " UPDATE PrepayCards"
-        sSql += " SET MoneyBag = " + moneyBag.ToString
+        sSql += " SET MoneyBag = " + moneyBag.ToString(CultureInfo.InvariantCulture)
         sSql += " ,LastAccess = DATE_FORMAT(NOW(), '%d/%m/%Y %H:%i')"
         sSql += " WHERE CardNumber = @CardNumber"
         cmd.CommandText = sSql
@@ -523,7 +524,7 @@ Public Class DBConnection
                "DATE_FORMAT(NOW(), '%d/%m/%Y %H:%i')," &
                "'" + orderID.ToString + "'," + _
                "@CardNumber," + _
-                payN.ToString + "," + _
+                payN.ToString(CultureInfo.InvariantCulture) + "," + _
                 "'')"
 
         cmd.CommandText = sSql
