@@ -517,7 +517,7 @@ Public Class EffectControl
         If tabOptionsEffects.SelectedTab.Name = "TabPageBlur" Then
             BlurPreview()
         ElseIf tabOptionsEffects.SelectedTab.Name = "TabPageSharpen" Then
-            SharpenPreview()
+            SharpenPreview(trbSharpenVal.Value = 11)
         ElseIf tabOptionsEffects.SelectedTab.Name = "TabPageEmboss" Then
             EmbossPreview()
         ElseIf tabOptionsEffects.SelectedTab.Name = "TabPagePixelate" Then
@@ -571,8 +571,8 @@ Public Class EffectControl
             pbPreview.Top += iY
             prev_X = MousePosition.X
             prev_Y = MousePosition.Y
-            Static kW As Double = PictureBitMap.Width / pbPicture.Width
-            Static kH As Double = PictureBitMap.Height / pbPicture.Height
+            Dim kW As Double = PictureBitMap.Width / pbPicture.Width
+            Dim kH As Double = PictureBitMap.Height / pbPicture.Height
             Dim nMinX, nMinY As Integer
             nMinX = -pbPreview.Left / kW
             nMinY = -pbPreview.Top / kH
@@ -596,8 +596,8 @@ Public Class EffectControl
     ''' pbPreview.Left at −200.
     ''' </summary>
     Private Sub mPreviewFrame_Dragging() Handles mPreviewFrame.Dragging
-        Static kW As Double = PictureBitMap.Width / pbPicture.Width
-        Static kH As Double = PictureBitMap.Height / pbPicture.Height
+        Dim kW As Double = PictureBitMap.Width / pbPicture.Width
+        Dim kH As Double = PictureBitMap.Height / pbPicture.Height
 
         pbPreview.Left = -mPreviewFrame.GetMinX() * kW
         pbPreview.Top = -mPreviewFrame.GetMinY() * kH
@@ -1378,7 +1378,7 @@ Public Class EffectControl
             For x = 0 To bWidth - 1
                 ix = pixelVal - (x Mod pixelVal)
                 If ix = pixelVal Then
-                    xu = -x
+                    xu = 0
                 ElseIf (x + ix > 0) And (x + ix < bWidth) Then
                     xu = ix
                 Else
@@ -1386,7 +1386,7 @@ Public Class EffectControl
                 End If
                 iy = pixelVal - (y Mod pixelVal)
                 If iy = pixelVal Then
-                    yu = -y
+                    yu = 0
                 ElseIf (y + iy > 0) And (y + iy < bHeight) Then
                     yu = iy
                 Else
@@ -1571,7 +1571,7 @@ Public Class EffectControl
 
                 ' Grey Scale replaces each channel with the rounded mean of the three. For
                 ' example, 200, 100 and 0 all become 100.
-                If isBlkWht Then
+                If isBlkWht AndAlso tabOptionsEffects.SelectedTab.Name = "TabPageEmboss" Then
 
                     Dim nRes As Integer = R2
                     nRes = nRes + G2
@@ -1586,7 +1586,7 @@ Public Class EffectControl
                 Marshal.WriteByte(Scan0, 4 + stride, CType(B2, Byte))
                 Marshal.WriteByte(Scan0, 5 + stride, CType(G2, Byte))
                 Marshal.WriteByte(Scan0, 6 + stride, CType(R2, Byte))
-                Marshal.WriteByte(Scan0, 3, Marshal.ReadByte(Scan0_R, 3))
+                Marshal.WriteByte(Scan0, 7 + stride, Marshal.ReadByte(Scan0_R, 7 + stride))
 
                 Scan0 = CType(Scan0.ToInt64 + 4, IntPtr)
                 Scan0_R = CType(Scan0_R.ToInt64 + 4, IntPtr)
@@ -1783,7 +1783,7 @@ Public Class EffectControl
                 Marshal.WriteByte(Scan0, 4 + stride, red)
                 Marshal.WriteByte(Scan0, 5 + stride, green)
                 Marshal.WriteByte(Scan0, 6 + stride, blue)
-                Marshal.WriteByte(Scan0, 3, Marshal.ReadByte(Scan0_R, 3))
+                Marshal.WriteByte(Scan0, 7 + stride, Marshal.ReadByte(Scan0_R, 7 + stride))
                 Scan0 = CType(Scan0.ToInt64 + 4, IntPtr)
                 Scan0_R = CType(Scan0_R.ToInt64 + 4, IntPtr)
             Next
@@ -1854,6 +1854,7 @@ Public Class EffectControl
                                 ByVal bSrc As Bitmap, _
                                 Optional ByVal _mrgVal As Integer = 100)
         Dim mrg As Integer = _mrgVal
+        If mrg > b.Height Then mrg = b.Height
         Dim bmData, rmData As BitmapData
         Dim ddx, ddy, ddx_r, ddy_r As Integer
         Dim Scan0, Scan0_R As IntPtr
@@ -1900,6 +1901,7 @@ Public Class EffectControl
                                ByVal SVal As Integer)
         Dim TrR As Byte
         Dim mrg As Integer = 100
+        If mrg > b.Height Then mrg = b.Height
         Dim bmData, rmData As BitmapData
         Dim ddx, ddy, ddx_r, ddy_r As Integer
         Dim Scan0, Scan0_R As IntPtr
