@@ -62,7 +62,7 @@ Public Class ExportWizard
         If btnNext.Tag = "End" Then
             If Directory.Exists(txtTransferBrowse.Text & "\" & txtTransferName.Text) Then
                 ' Answering No keeps the wizard open on the same page.
-                If MsgBox(TRE("This folder already contains a folder named") & " '" & txtTransferName.Text & "'" & Chr(13) & Chr(10) & Chr(13) & Chr(10) & TRE("Would you like to replace the existing folder?"), MsgBoxStyle.Critical + MsgBoxStyle.YesNo + MsgBoxStyle.Question, "Photo Room designer") = MsgBoxResult.No Then
+                If MsgBox(TRE("This folder already contains a folder named") & " '" & txtTransferName.Text & "'" & Chr(13) & Chr(10) & Chr(13) & Chr(10) & TRE("Would you like to replace the existing folder?"), MsgBoxStyle.YesNo + MsgBoxStyle.Question, "Photo Room designer") = MsgBoxResult.No Then
                     Return
                 End If
             End If
