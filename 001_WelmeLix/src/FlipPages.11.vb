@@ -121,8 +121,8 @@ Partial Public Class FlipPages
 			If i <> p.TemplateForegroundCount Then img.FileName = ""
 			pgeRight.AddForegroundTemplate(img)
 		Next
-		' Text items are read from index 0, unlike the other lists, which start at 1.
-		For i = 0 To p.TemplateTextCount
+		' Text items are read from index 1, like the other lists.
+		For i = 1 To p.TemplateTextCount
 			img = p.TemplateTextList(i)
 			pgeRight.AddText(img)
 		Next
@@ -156,7 +156,7 @@ Partial Public Class FlipPages
 			If i <> p.TemplateForegroundCount Then img.FileName = ""
 			pgeLeft.AddForegroundTemplate(img)
 		Next
-		For i = 0 To p.TemplateTextCount
+		For i = 1 To p.TemplateTextCount
 			img = p.TemplateTextList(i)
 			pgeLeft.AddText(img)
 		Next
@@ -229,6 +229,7 @@ Partial Public Class FlipPages
         End If
         InitEffects()
         UndoRedo()
+        IsSaved = False
     End Sub
 
     ''' <summary>
@@ -303,13 +304,21 @@ Partial Public Class FlipPages
             pages.Insert(i, page)
         Next
 
-        ' Every page after the insertion point has shifted, so each page and its background are
+        ' Every page after the insertion point has shifted, so each page and its templates are
         ' renumbered 1..n from list order.
+        Dim j As Integer
         For i = 0 To pages.Count - 1
             page = pages(i)
-            template = page.TemplateList(0)
-            template.PageIndex = i + 1
-            page.TemplateList(0) = template
+            For j = 0 To page.TemplateCount
+                template = page.TemplateList(j)
+                template.PageIndex = i + 1
+                page.TemplateList(j) = template
+            Next
+            For j = 1 To page.TemplateForegroundCount
+                template = page.TemplateForegroundList(j)
+                template.PageIndex = i + 1
+                page.TemplateForegroundList(j) = template
+            Next
             page.PageIndex = i + 1
             pages(i) = page
         Next
