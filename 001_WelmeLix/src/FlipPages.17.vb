@@ -199,8 +199,8 @@ Partial Public Class FlipPages
                 Case 10
                     If flagRuler AndAlso flagSnapRuler Then
                         Dim offset As Single = CType(IIf(tempActive.PageIndex = Me.RightPage(m_curentPage), Me.Width / 2, 0), Single)
-                        Dim xp As Integer = CType(tempActive.Left / Xcoeff + offset + Xoffset, Integer)
-                        Dim yp As Integer = CType(tempActive.Top / Ycoeff + Yoffset, Integer)
+                        Dim xp As Integer = CType(tempActive.Left / Xcoeff + offset + Xoffset / Xcoeff, Integer)
+                        Dim yp As Integer = CType(tempActive.Top / Ycoeff + Yoffset / Ycoeff, Integer)
                         Dim wp As Integer = CType(tempActive.Width / Xcoeff, Integer)
                         Dim hp As Integer = CType(tempActive.Height / Ycoeff, Integer)
                         Dim xp0 As Integer = xp
