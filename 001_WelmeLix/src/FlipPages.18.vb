@@ -160,14 +160,14 @@ Partial Public Class FlipPages
             End If
 
         End If
-        Dim minSize As Single = CSng(Me.Width * Me.Height)
+        Dim minSize As Single = Single.MaxValue
         For i = 0 To list.Count - 1
             obj = DirectCast(list.Item(i), PageSimpleControl)
             width = obj.Width
             height = obj.Height
             ' Picks the smallest hit area. With <= a tie goes to the later entry, so text beats
-            ' foregrounds and foregrounds beat images. Areas are in page units, and the control's
-            ' pixel area is only the starting bound.
+            ' foregrounds and foregrounds beat images. Areas are in page units, and the starting
+            ' bound is the largest Single, so one entry is always picked.
             If width * height <= minSize Then
                 index = i
                 minSize = width * height
@@ -192,6 +192,8 @@ Partial Public Class FlipPages
             CInt(obj.Height / magnifyH))
         End If
 
+        m.Dispose()
+        reg.Dispose()
         Return obj
     End Function
     Private Function GetHitControlMenu(ByRef pageIndex As Integer, ByRef index As Integer) As Object
