@@ -102,8 +102,8 @@ Partial Public Class FlipPages
     End Sub
 
     ''' <summary>
-    ''' This always returns True, so every key is consumed here, including keys with no case, and
-    ''' none reach default processing.
+    ''' Keys listed in a case, including cases with no body, are consumed here. Any other key is
+    ''' passed on to default processing.
     ''' </summary>
     Protected Overrides Function ProcessCmdKey(ByRef msg As System.Windows.Forms.Message, ByVal keyData As System.Windows.Forms.Keys) As Boolean
         keyMainData = keyData
@@ -138,6 +138,8 @@ Partial Public Class FlipPages
 
                 Case Keys.X
 
+                Case Else
+                    Return MyBase.ProcessCmdKey(msg, keyData)
             End Select
         ElseIf (keyData And Keys.Shift) <> 0 Then ' Shift key was pressed
             ' Now use bitmasking to get the actual value of the key that was pressed
@@ -147,8 +149,10 @@ Partial Public Class FlipPages
 
                 Case Keys.Escape
 
+                Case Else
+                    Return MyBase.ProcessCmdKey(msg, keyData)
             End Select
-            ' The Shift branch repaints even though none of its cases do anything.
+            ' The Shift branch repaints for its listed keys even though none of its cases do anything.
             Me.Invalidate()
 
         ElseIf (keyData And Keys.Alt) <> 0 Then ' Alt key was pressed
@@ -174,6 +178,8 @@ Partial Public Class FlipPages
                     pgeLeft.SetTemplatesLocateOffset(0.0, 1.0, 1.0, 1.0)
                     Me.Invalidate()
 
+                Case Else
+                    Return MyBase.ProcessCmdKey(msg, keyData)
             End Select
         Else
             Select Case keyData
@@ -239,6 +245,8 @@ Partial Public Class FlipPages
                 Case Keys.F10
                     CMTemplateOpenEffects_Click(Nothing, Nothing)
 
+                Case Else
+                    Return MyBase.ProcessCmdKey(msg, keyData)
             End Select
         End If
         Return True
