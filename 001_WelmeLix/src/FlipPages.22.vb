@@ -242,7 +242,8 @@ Partial Public Class FlipPages
         g2.Clear(Color.Yellow) : CMTemplateColorYellow.Image = TmpBitmap.Clone
         g2.Clear(Color.White) : CMTemplateColorWhite.Image = TmpBitmap.Clone
         g2.Clear(Color.Gray) : CMTemplateColorGray.Image = TmpBitmap.Clone
-        ' The clones belong to the menu items, so only the shared bitmap is released here.
+        ' The clones belong to the menu items, so only the shared bitmap and its graphics are released here.
+        g2.Dispose() : g2 = Nothing
         TmpBitmap.Dispose() : TmpBitmap = Nothing
     End Sub
 
