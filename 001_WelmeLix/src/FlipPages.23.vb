@@ -351,7 +351,7 @@ Partial Public Class FlipPages
         Else
             ' Otherwise the side comes from the pointer: an X past half the control width
             ' picks the right page.
-            If MousePosition.X > (Width / 2) Then
+            If PointToClient(MousePosition).X > (Width / 2) Then
                 Dim template As ArrayList = pgeRight.GetSelectedProportion(iVertSelectImage, iHorizSelectImage)
                 m_imgList_RefreshTemplates(iVertSelectImage, iHorizSelectImage)
                 m_imgList.SelectImages(template)
