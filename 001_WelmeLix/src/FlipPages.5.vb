@@ -209,7 +209,7 @@ Partial Public Class FlipPages
                     w = Me.Width
                 Else
                     x = 0
-                    w = Me.Width * 2
+                    w = Me.Width
                 End If
             End If
             ' The canvas is two pages wide at five times page size, e.g. 200 x 300 gives 2000 x
@@ -541,7 +541,9 @@ Partial Public Class FlipPages
         ' gives 2.
         If usedFiles - h.Count > 0 Then
             For Each de As DictionaryEntry In h
-                logWarning.Items.Add(TRE("Double used:") & "  -> " & de.Key)
+                If CInt(de.Value) > 1 Then
+                    logWarning.Items.Add(TRE("Double used:") & "  -> " & de.Key)
+                End If
             Next
         End If
         logProgress.Visible = False
