@@ -487,7 +487,7 @@ Partial Public Class FlipPages
 
 
         myPageSet.Add(myPageSet.Count, i)
-        tmpAlbum.AlbumID = tmpAlbum.AlbumID
+        tmpAlbum.AlbumID = albumMain.AlbumID
         tmpAlbum.Version = AlbumVersion
         tmpAlbum.AlbumDirection = AlbumDirection
         tmpAlbum.AlbumHeight = m_pageHeight
