@@ -96,11 +96,11 @@ Partial Public Class FlipPages
             sr.Close()
             Dim i As Integer
             For i = 0 To ar.Count - 1
-                ' Only lines that occur exactly once in the file become rows, so a path listed
-                ' twice is dropped in every copy. With lines A, B, A only B is kept.
+                ' Only the first occurrence of each line becomes a row, so a path listed
+                ' twice is kept once. With lines A, B, A the rows are A and B.
                 ' ArrayList.IndexOf compares case-sensitively, unlike the Text comparison used
                 ' elsewhere in this file.
-                If ar.IndexOf(ar(i)) = ar.LastIndexOf(ar(i)) Then
+                If ar.IndexOf(ar(i)) = i Then
                     'new file need to be added
                     Try
                         alrow = recentSet.Tables("Recent").NewRow
