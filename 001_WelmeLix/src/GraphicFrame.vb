@@ -64,6 +64,8 @@ Public Class GraphicFrame
     Private CursorNESW As Cursor
     Private CursorNS As Cursor
     Private CursorWE As Cursor
+    Private CursorRotate As Cursor
+    Private CursorMove As Cursor
 
     ''' <summary>
     ''' Degrees about the frame centre. MouseMove keeps it in 0..359.
@@ -166,6 +168,8 @@ Public Class GraphicFrame
         If RotArCursBL IsNot Nothing Then RotArCursBL.Dispose()
         If RotArCursTL IsNot Nothing Then RotArCursTL.Dispose()
         If RotArCursTR IsNot Nothing Then RotArCursTR.Dispose()
+        If CursorRotate IsNot Nothing Then CursorRotate.Dispose()
+        If CursorMove IsNot Nothing Then CursorMove.Dispose()
 
         mPenY.Dispose()
         mPenB.Dispose()
@@ -661,7 +665,7 @@ L0:
                     ' 1.5 gives 1 and 3 gives 0, raised to 1. FrameProp must not be 0, or CInt
                     ' gets an infinite value.
                     DltV = CInt(Amplitude / FrameProp - 1)      ' Начальная высота фрейма
-                    If DltV = 0 Then DltV = 1
+                    If DltV <= 0 Then DltV = 1
                     StartPoint = New Point(e.X, e.Y)
                     ' isProp here is still the previous frame's setting.
                     If isProp Then
@@ -701,10 +705,14 @@ L0:
                 Dim pClick As New Point(e.X, e.Y)
                 xAngle = GetAngleManualRotate(pO, pTop, pClick)
                 deltaAngle = xAngle - prev_Ang
-                _cur = New Cursor(New System.IO.MemoryStream(My.Resources.ROTATE))
+                If CursorRotate Is Nothing Then CursorRotate = New Cursor(New System.IO.MemoryStream(My.Resources.ROTATE))
+                _cur = CursorRotate
             Else
                 If isNowInFrame Then
-                    If e.Button = Windows.Forms.MouseButtons.None Then _cur = New Cursor(New System.IO.MemoryStream(My.Resources._move_l))
+                    If e.Button = Windows.Forms.MouseButtons.None Then
+                        If CursorMove Is Nothing Then CursorMove = New Cursor(New System.IO.MemoryStream(My.Resources._move_l))
+                        _cur = CursorMove
+                    End If
                 ElseIf Not isInRotateZone(e.X, e.Y, _cur) Then
                     _cur = Cursors.Default
                 End If
@@ -1128,6 +1136,8 @@ L0:
         Dim grph As Graphics = Graphics.FromImage(bmp)
         GraphicsSettings(grph)
         grph.FillPath(Brushes.Aqua, GrPath)
+        grph.Dispose()
+        GrPath.Dispose()
 
         'Lock the bitmap's bits.
         Dim bmData As System.Drawing.Imaging.BitmapData = bmp.LockBits(New System.Drawing.Rectangle(0, 0, bmp.Width, bmp.Height), Drawing.Imaging.ImageLockMode.ReadWrite, Drawing.Imaging.PixelFormat.Format32bppArgb)
@@ -1177,6 +1187,7 @@ L0:
     Public Sub UpdShapeMaskBMP(ByVal BlurDist As Integer)
 
         ' FrameBMP becomes the full-size shape mask, which FillEffectMatrix scales to the frame.
+        If FrameBMP IsNot Nothing Then FrameBMP.Dispose()
         FrameBMP = GetShapeMaskBMP(BlurDist)
 
     End Sub
@@ -1204,6 +1215,8 @@ L0:
         Dim grph As Graphics = Graphics.FromImage(ShapeMaskBMP)
         GraphicsSettings(grph)
         grph.FillPath(Brushes.Aqua, GrPath)
+        grph.Dispose()
+        GrPath.Dispose()
 
         'Lock the bitmap's bits.
         Dim bmData As System.Drawing.Imaging.BitmapData = ShapeMaskBMP.LockBits(New System.Drawing.Rectangle(0, 0, ShapeMaskBMP.Width, ShapeMaskBMP.Height), Drawing.Imaging.ImageLockMode.ReadWrite, Drawing.Imaging.PixelFormat.Format32bppArgb)
@@ -1826,16 +1839,18 @@ L0:
         _rotateCursor.DrawStretched(grphCursorSize, New Rectangle(0, 0, bmCursorSize.Width, bmCursorSize.Height))
 
         'Создаем изображение маркера и курсоры
+        If RotArrow IsNot Nothing Then RotArrow.Dispose()
         RotArrow = CType(bmCursorSize.Clone, Bitmap)
         If RotArCursTR IsNot Nothing Then RotArCursTR.Dispose() : RotArCursTR = Nothing
         If RotArCursBR IsNot Nothing Then RotArCursBR.Dispose() : RotArCursBR = Nothing
         If RotArCursBL IsNot Nothing Then RotArCursBL.Dispose() : RotArCursBL = Nothing
         If RotArCursTL IsNot Nothing Then RotArCursTL.Dispose() : RotArCursTL = Nothing
-        RotArCursTR = New Cursor(ImageFunctions.GetRotatedImage(bmCursorSize, 45).GetHicon)
-        RotArCursBR = New Cursor(ImageFunctions.GetRotatedImage(bmCursorSize, 135).GetHicon)
-        RotArCursBL = New Cursor(ImageFunctions.GetRotatedImage(bmCursorSize, 225).GetHicon)
-        RotArCursTL = New Cursor(ImageFunctions.GetRotatedImage(bmCursorSize, 315).GetHicon)
+        RotArCursTR = CursorFromBitmap(ImageFunctions.GetRotatedImage(bmCursorSize, 45))
+        RotArCursBR = CursorFromBitmap(ImageFunctions.GetRotatedImage(bmCursorSize, 135))
+        RotArCursBL = CursorFromBitmap(ImageFunctions.GetRotatedImage(bmCursorSize, 225))
+        RotArCursTL = CursorFromBitmap(ImageFunctions.GetRotatedImage(bmCursorSize, 315))
 
+        grphCursorSize.Dispose()
         bmCursorSize.Dispose()
         bmCursorSize = Nothing
         _rotateCursor.Dispose()
@@ -1848,11 +1863,16 @@ L0:
         bmCursorSize = New Bitmap(32, 32, Drawing.Imaging.PixelFormat.Format32bppPArgb)
         grphCursorSize = Graphics.FromImage(bmCursorSize)
         _rotateCursor.DrawStretched(grphCursorSize, New Rectangle(0, 0, bmCursorSize.Width, bmCursorSize.Height))
+        If CursorNS IsNot Nothing Then CursorNS.Dispose()
+        If CursorWE IsNot Nothing Then CursorWE.Dispose()
+        If CursorNESW IsNot Nothing Then CursorNESW.Dispose()
+        If CursorNWSE IsNot Nothing Then CursorNWSE.Dispose()
         CursorNS = New Cursor(bmCursorSize.GetHicon)
-        CursorWE = New Cursor(ImageFunctions.GetRotatedImage(bmCursorSize, 90).GetHicon)
-        CursorNESW = New Cursor(ImageFunctions.GetRotatedImage(bmCursorSize, 45).GetHicon)
-        CursorNWSE = New Cursor(ImageFunctions.GetRotatedImage(bmCursorSize, 135).GetHicon)
+        CursorWE = CursorFromBitmap(ImageFunctions.GetRotatedImage(bmCursorSize, 90))
+        CursorNESW = CursorFromBitmap(ImageFunctions.GetRotatedImage(bmCursorSize, 45))
+        CursorNWSE = CursorFromBitmap(ImageFunctions.GetRotatedImage(bmCursorSize, 135))
 
+        grphCursorSize.Dispose()
         bmCursorSize.Dispose()
         bmCursorSize = Nothing
         _rotateCursor.Dispose()
@@ -1866,19 +1886,19 @@ L0:
     ' Обновить курсоры, имеющие отношение к вращению объекта
     Private Sub UpdateRotateCursors()
         ' Each cursor is the base image at RotateAngle plus its fixed offset. Example: at angle 30
-        ' the TR arrow points at 75°. Nothing is rebuilt at angle 0.
+        ' the TR arrow points at 75°. At angle 0 the unrotated set is rebuilt.
         On Error GoTo L0
 
-        If RotateAngle = 0 OrElse RotArrow Is Nothing Then Exit Sub
+        If RotArrow Is Nothing Then Exit Sub
 
         If RotArCursTR IsNot Nothing Then RotArCursTR.Dispose() : RotArCursTR = Nothing
         If RotArCursBR IsNot Nothing Then RotArCursBR.Dispose() : RotArCursBR = Nothing
         If RotArCursBL IsNot Nothing Then RotArCursBL.Dispose() : RotArCursBL = Nothing
         If RotArCursTL IsNot Nothing Then RotArCursTL.Dispose() : RotArCursTL = Nothing
-        RotArCursTR = New Cursor(ImageFunctions.GetRotatedImage(RotArrow, RotateAngle + 45).GetHicon)
-        RotArCursBR = New Cursor(ImageFunctions.GetRotatedImage(RotArrow, RotateAngle + 45 + 90).GetHicon)
-        RotArCursBL = New Cursor(ImageFunctions.GetRotatedImage(RotArrow, RotateAngle + 45 + 180).GetHicon)
-        RotArCursTL = New Cursor(ImageFunctions.GetRotatedImage(RotArrow, RotateAngle + 45 + 270).GetHicon)
+        RotArCursTR = CursorFromBitmap(ImageFunctions.GetRotatedImage(RotArrow, RotateAngle + 45))
+        RotArCursBR = CursorFromBitmap(ImageFunctions.GetRotatedImage(RotArrow, RotateAngle + 45 + 90))
+        RotArCursBL = CursorFromBitmap(ImageFunctions.GetRotatedImage(RotArrow, RotateAngle + 45 + 180))
+        RotArCursTL = CursorFromBitmap(ImageFunctions.GetRotatedImage(RotArrow, RotateAngle + 45 + 270))
 
         'Обновление обычных курсоров
         Dim _rotateCursor As New Cursor(New System.IO.MemoryStream(My.Resources._ns_l))
@@ -1888,11 +1908,16 @@ L0:
 
         _rotateCursor.DrawStretched(grphCursorSize, New Rectangle(0, 0, bmCursorSize.Width, bmCursorSize.Height))
 
-        CursorNS = New Cursor(ImageFunctions.GetRotatedImage(bmCursorSize, RotateAngle).GetHicon)
-        CursorWE = New Cursor(ImageFunctions.GetRotatedImage(bmCursorSize, RotateAngle + 90).GetHicon)
-        CursorNESW = New Cursor(ImageFunctions.GetRotatedImage(bmCursorSize, RotateAngle + 45).GetHicon)
-        CursorNWSE = New Cursor(ImageFunctions.GetRotatedImage(bmCursorSize, RotateAngle + 45 + 90).GetHicon)
+        If CursorNS IsNot Nothing Then CursorNS.Dispose()
+        If CursorWE IsNot Nothing Then CursorWE.Dispose()
+        If CursorNESW IsNot Nothing Then CursorNESW.Dispose()
+        If CursorNWSE IsNot Nothing Then CursorNWSE.Dispose()
+        CursorNS = CursorFromBitmap(ImageFunctions.GetRotatedImage(bmCursorSize, RotateAngle))
+        CursorWE = CursorFromBitmap(ImageFunctions.GetRotatedImage(bmCursorSize, RotateAngle + 90))
+        CursorNESW = CursorFromBitmap(ImageFunctions.GetRotatedImage(bmCursorSize, RotateAngle + 45))
+        CursorNWSE = CursorFromBitmap(ImageFunctions.GetRotatedImage(bmCursorSize, RotateAngle + 45 + 90))
 
+        grphCursorSize.Dispose()
         bmCursorSize.Dispose()
         bmCursorSize = Nothing
         _rotateCursor.Dispose()
@@ -1903,6 +1928,15 @@ L0:
 L0:
 
     End Sub
+
+    ' Builds a cursor from a temporary image and frees the image.
+    Private Function CursorFromBitmap(ByVal bmp As Bitmap) As Cursor
+        Try
+            Return New Cursor(bmp.GetHicon)
+        Finally
+            bmp.Dispose()
+        End Try
+    End Function
 
     ''' <summary>
     ''' Corners are tried in the order BR, BL, TR, TL, and the first hit sets the cursor. MouseDown
