@@ -883,6 +883,7 @@ Module HT
                 ts.CropHeight = ts.Height
                 ts.CropX = 0
                 ts.CropY = 0
+                Me(page).TemplateList(index) = ts
             Else
                 'calculations: check padding
                 sw = img.Width * 30  'Image Width
@@ -962,10 +963,11 @@ Module HT
             ind_2 = Me(page).TemplateCount
             tm = Me(page).TemplateList
             If isForeground = True Then
-                ind_2 = Me(page).TemplateForegroundCount - 1
+                ind_2 = Me(page).TemplateForegroundCount
                 tm = Me(page).TemplateForegroundList
+                ' Foreground keys start at 1, so item 0 is the background, as in the frames' list.
                 For ind = 0 To ind_2
-                    tp = tm(ind)
+                    tp = If(ind = 0, Me(page).TemplateList(0), tm(ind))
                     If LastIndexOf(tp.FileName, "LOWRES\") > -1 Then
                         tp.FileName = tp.FileName.Remove(LastIndexOf(tp.FileName, "LOWRES\"), "LOWRES\".Length)
                     End If
@@ -1292,7 +1294,7 @@ Module HT
                         If System.IO.File.Exists(fName) Then
                             c = 1
                             While c <= 1000
-                                If System.IO.File.Exists(path & "\Cover" & Format(c, "0000") & System.IO.Path.GetExtension(fName)) = False Then
+                                If System.IO.File.Exists(path & "\Cover" & Format(c, "0000") & IIf(Not aUpload Is Nothing AndAlso IO.Path.GetExtension(fName).ToLower = ".bmp", ".jpg", System.IO.Path.GetExtension(fName))) = False Then
                                     Exit While
                                 End If
                                 c = c + 1
@@ -1374,7 +1376,12 @@ Module HT
             Next
 
             For i = 1 To page
-                If cancelFlag Then Exit Sub
+                If cancelFlag Then
+                    zip.AbortUpdate()
+                    zip.Close()
+                    IO.File.Delete(path & "\Fonts.dat")
+                    Exit Sub
+                End If
                 j = Me(i).TemplateTextCount
                 For index = 1 To j
                     tp = Me(i).TemplateTextList(index)
