@@ -92,7 +92,7 @@ Partial Module ImageClasses
             Next
 
             ' The pointer is marked on all four rulers only while it is inside the work area.
-            If (MouseX > hLeft) And (MouseY > hTop) And (MouseX < hWidth And MouseY < vHeight) Then
+            If (MouseX > hLeft) And (MouseY > hTop) And (MouseX < hLeft + hWidth And MouseY < vHeight) Then
                 g.DrawLine(mPen, MouseX, hTop, MouseX, hTop + hHeight)
                 g.DrawLine(mPen, MouseX, hTop + vHeight - hHeight, MouseX, hTop + vHeight)
                 g.DrawLine(mPen, vLeft, MouseY, vLeft + vWidth, MouseY)
@@ -186,13 +186,13 @@ Partial Module ImageClasses
             Dim i As Integer
             If Not isShowGuide OrElse VertGuide Is Nothing Or HorzGuide Is Nothing Then Exit Sub
             For i = 0 To HorzGuide.Length - 2
-                g.DrawLine(New Pen(GuideCol), hLeft, HorzGuide(i), hLeft + hWidth, HorzGuide(i))
+                g.DrawLine(mPen, hLeft, HorzGuide(i), hLeft + hWidth, HorzGuide(i))
             Next
             For i = 0 To VertGuide.Length - 2
                 ' Vertical guides outside the horizontal ruler span are not drawn, but they still
                 ' snap and hit-test.
                 If hLeft <= VertGuide(i) And hLeft + hWidth >= VertGuide(i) Then
-                    g.DrawLine(New Pen(GuideCol), VertGuide(i), vTop, VertGuide(i), vHeight)
+                    g.DrawLine(mPen, VertGuide(i), vTop, VertGuide(i), vHeight)
                 End If
             Next
         End Sub
