@@ -51,7 +51,7 @@ Partial Module ImageClasses
             Static mDirectionAngle As Single
             'пока наводка на тот же пиксел возвращаем угол предыдущего направления
             'иначе пересчет (!но при каждом 5 изменении координаты)
-            If Not mPrevX = cur_X And (Math.Abs(mPrevX - cur_X) > 5 OrElse Math.Abs(mPrevY - cur_Y) > 5) Then
+            If Math.Abs(mPrevX - cur_X) > 5 OrElse Math.Abs(mPrevY - cur_Y) > 5 Then
                 'tg(a)=(sub_y/sub_x)
                 mDirectionAngle = Math.Atan((cur_Y - mPrevY) / (cur_X - mPrevX)) * (180 / Math.PI)
                 mPrevX = cur_X
@@ -181,8 +181,8 @@ Partial Module ImageClasses
                     'Рисуем "неявно сглаженные отрезки" (т.е. рэйвом) квадратами
                     Dim x0, x1, y0, y1 As Integer, xi, yi As Integer
                     ' The square brush steps along the longer axis, one square per pixel, so the
-                    ' stroke has no gaps. In this branch |dx| > |dy|, so x1 - x0 is never zero.
-                    If Math.Abs(cur_X - prv_X) > Math.Abs(cur_Y - prv_Y) Then
+                    ' stroke has no gaps. In this branch |dx| >= |dy| and dx is nonzero, so x1 - x0 is never zero.
+                    If Math.Abs(cur_X - prv_X) >= Math.Abs(cur_Y - prv_Y) AndAlso cur_X <> prv_X Then
                         If prv_X < cur_X Then
                             x0 = prv_X
                             x1 = cur_X
@@ -566,7 +566,9 @@ Partial Module ImageClasses
             GraphicsSettings(g)
             ' Alpha is 255*FillCoef/100. For example, FillCoef 40 gives 102. FillCoef must stay
             ' within 0..100, or Color.FromArgb throws.
-            g.FillRectangle(New SolidBrush(Color.FromArgb((255 * FillCoef / 100), mPen.Color.R, mPen.Color.G, mPen.Color.B)), 0, 0, ImgBMP.Width, ImgBMP.Height)
+            Using fillBrush As New SolidBrush(Color.FromArgb((255 * FillCoef / 100), mPen.Color.R, mPen.Color.G, mPen.Color.B))
+                g.FillRectangle(fillBrush, 0, 0, ImgBMP.Width, ImgBMP.Height)
+            End Using
             g.Dispose()
             System.GC.Collect()
         End Sub
