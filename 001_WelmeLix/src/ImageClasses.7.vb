@@ -263,6 +263,7 @@ Partial Module ImageClasses
             If e.Button = System.Windows.Forms.MouseButtons.Left Then
                 If isInText(e.X, e.Y) Then
                     isMouseDown = True
+                    GridStepPos = New System.Drawing.Point(Left, Top)
                 ElseIf isInRotateZone(e.X, e.Y, _cur) Then
                     isRotate = True
                     ' Width / 2 is floating division, rounded when the Point is built. With Left
@@ -311,7 +312,8 @@ Partial Module ImageClasses
             'Реагируем на движение курсора
             If e.Button = System.Windows.Forms.MouseButtons.Left Then
                 If isMouseDown Then
-                    ' GridStepPos collects the raw mouse deltas. In grid mode Left and Top change
+                    ' GridStepPos starts at the text position on mouse down and collects the raw
+                    ' mouse deltas. In grid mode Left and Top change
                     ' only when that running sum lands exactly on a multiple of 5, e.g. 103 + 2 =
                     ' 105 sets Left, but 107 leaves it.
                     GridStepPos.X += dx
