@@ -195,6 +195,7 @@ ErrHandl:
             gr = Graphics.FromImage(_img)
             GraphicsSettings(gr)
             rotCursor.DrawStretched(gr, New Rectangle(0, 0, _img.Width, _img.Height))
+            gr.Dispose() : gr = Nothing
             RotArrow = _img.Clone
             ' Earlier cursors are disposed before being replaced so their handles are released.
             If RotArCursTR IsNot Nothing Then RotArCursTR.Dispose() : RotArCursTR = Nothing
@@ -202,10 +203,10 @@ ErrHandl:
             If RotArCursBL IsNot Nothing Then RotArCursBL.Dispose() : RotArCursBL = Nothing
             If RotArCursTL IsNot Nothing Then RotArCursTL.Dispose() : RotArCursTL = Nothing
             ' The corner cursors are 90 degrees apart, starting at 45 for top-right.
-            RotArCursTR = New Cursor(GetRotatedImage(_img, 45).GetHicon)
-            RotArCursBR = New Cursor(GetRotatedImage(_img, 135).GetHicon)
-            RotArCursBL = New Cursor(GetRotatedImage(_img, 225).GetHicon)
-            RotArCursTL = New Cursor(GetRotatedImage(_img, 315).GetHicon)
+            RotArCursTR = CursorFromImage(GetRotatedImage(_img, 45))
+            RotArCursBR = CursorFromImage(GetRotatedImage(_img, 135))
+            RotArCursBL = CursorFromImage(GetRotatedImage(_img, 225))
+            RotArCursTL = CursorFromImage(GetRotatedImage(_img, 315))
             _img.Dispose() : _img = Nothing
             rotCursor.Dispose() : rotCursor = Nothing
 
@@ -217,10 +218,11 @@ ErrHandl:
             gr = Graphics.FromImage(_img)
             rotCursor.DrawStretched(gr, New Rectangle(0, 0, _img.Width, _img.Height))
 
+            gr.Dispose() : gr = Nothing
             CursorNS = New Cursor(_img.GetHicon)
-            CursorWE = New Cursor(GetRotatedImage(_img, 90).GetHicon)
-            CursorNESW = New Cursor(GetRotatedImage(_img, 45).GetHicon)
-            CursorNWSE = New Cursor(GetRotatedImage(_img, 135).GetHicon)
+            CursorWE = CursorFromImage(GetRotatedImage(_img, 90))
+            CursorNESW = CursorFromImage(GetRotatedImage(_img, 45))
+            CursorNWSE = CursorFromImage(GetRotatedImage(_img, 135))
             _img.Dispose() : _img = Nothing
             rotCursor.Dispose() : rotCursor = Nothing
             GC.Collect()
@@ -230,8 +232,8 @@ ErrHandl:
         Private Sub UpdateRotateCursors()
             Dim _img As Bitmap, rotCursor As Cursor, gr As Graphics
             On Error GoTo ErrHandl
-            ' Nothing is rebuilt at angle 0, or before InitRotateCursors has set RotArrow.
-            If TextDataSet.RotateAngle = 0 OrElse RotArrow Is Nothing Then Exit Sub
+            ' Nothing is rebuilt before InitRotateCursors has set RotArrow.
+            If RotArrow Is Nothing Then Exit Sub
 
             If RotArCursTR IsNot Nothing Then RotArCursTR.Dispose() : RotArCursTR = Nothing
             If RotArCursBR IsNot Nothing Then RotArCursBR.Dispose() : RotArCursBR = Nothing
@@ -240,10 +242,10 @@ ErrHandl:
 
             ' These are the same offsets as InitRotateCursors plus the current angle, so the
             ' cursors turn with the caption.
-            RotArCursTR = New Cursor(GetRotatedImage(RotArrow, TextDataSet.RotateAngle + 45).GetHicon)
-            RotArCursBR = New Cursor(GetRotatedImage(RotArrow, TextDataSet.RotateAngle + 45 + 90).GetHicon)
-            RotArCursBL = New Cursor(GetRotatedImage(RotArrow, TextDataSet.RotateAngle + 45 + 180).GetHicon)
-            RotArCursTL = New Cursor(GetRotatedImage(RotArrow, TextDataSet.RotateAngle + 45 + 270).GetHicon)
+            RotArCursTR = CursorFromImage(GetRotatedImage(RotArrow, TextDataSet.RotateAngle + 45))
+            RotArCursBR = CursorFromImage(GetRotatedImage(RotArrow, TextDataSet.RotateAngle + 45 + 90))
+            RotArCursBL = CursorFromImage(GetRotatedImage(RotArrow, TextDataSet.RotateAngle + 45 + 180))
+            RotArCursTL = CursorFromImage(GetRotatedImage(RotArrow, TextDataSet.RotateAngle + 45 + 270))
 
             rotCursor = New Cursor(New IO.MemoryStream(My.Resources._ns_l))
             _img = New Bitmap(32, 32, System.Drawing.Imaging.PixelFormat.Format32bppPArgb)
@@ -251,10 +253,11 @@ ErrHandl:
             GraphicsSettings(gr)
             rotCursor.DrawStretched(gr, New Rectangle(0, 0, _img.Width, _img.Height))
 
-            CursorNS = New Cursor(GetRotatedImage(_img, TextDataSet.RotateAngle).GetHicon)
-            CursorWE = New Cursor(GetRotatedImage(_img, TextDataSet.RotateAngle + 90).GetHicon)
-            CursorNESW = New Cursor(GetRotatedImage(_img, TextDataSet.RotateAngle + 45).GetHicon)
-            CursorNWSE = New Cursor(GetRotatedImage(_img, TextDataSet.RotateAngle + 45 + 90).GetHicon)
+            gr.Dispose() : gr = Nothing
+            CursorNS = CursorFromImage(GetRotatedImage(_img, TextDataSet.RotateAngle))
+            CursorWE = CursorFromImage(GetRotatedImage(_img, TextDataSet.RotateAngle + 90))
+            CursorNESW = CursorFromImage(GetRotatedImage(_img, TextDataSet.RotateAngle + 45))
+            CursorNWSE = CursorFromImage(GetRotatedImage(_img, TextDataSet.RotateAngle + 45 + 90))
 
             _img.Dispose() : _img = Nothing
             rotCursor.Dispose() : rotCursor = Nothing
@@ -262,6 +265,12 @@ ErrHandl:
             GC.Collect()
 ErrHandl:
         End Sub
+
+        Private Function CursorFromImage(ByVal _bmp As Bitmap) As Cursor
+            Dim hIcon As IntPtr = _bmp.GetHicon
+            _bmp.Dispose()
+            Return New Cursor(hIcon)
+        End Function
 
         Public Sub RotateText(ByVal _Angle As Integer)
             ' This keeps the angle in 0..359 for inputs from -360 upward. For example, -90 gives
