@@ -259,11 +259,11 @@ Partial Module ImageClasses
 
             Dim j As Integer
             For j = 0 To HorzGuide.Length - 2
-                g.DrawLine(New Pen(GuideCol), hLeft, HorzGuide(j), hWidth + hLeft, HorzGuide(j))
+                g.DrawLine(mPen, hLeft, HorzGuide(j), hWidth + hLeft, HorzGuide(j))
             Next
             For j = 0 To VertGuide.Length - 2
                 If hLeft <= VertGuide(j) And hLeft + hWidth >= VertGuide(j) Then
-                    g.DrawLine(New Pen(GuideCol), VertGuide(j), vTop, VertGuide(j), vHeight)
+                    g.DrawLine(mPen, VertGuide(j), vTop, VertGuide(j), vHeight)
                 End If
             Next
         End Sub
