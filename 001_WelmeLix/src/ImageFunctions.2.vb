@@ -294,6 +294,8 @@ Partial Module ImageFunctions
 
         objgraphic = Graphics.FromImage(PictureBitMap)
         DoDrawFrame(objgraphic, obmp, New Size(PictureBitMap.Width, PictureBitMap.Height), CInt(FrameSize))
+        objgraphic.Dispose()
+        objgraphic = Nothing
 
         If obmp IsNot Nothing Then
             obmp.Dispose()
@@ -484,6 +486,8 @@ Partial Module ImageFunctions
         objgraphic = Graphics.FromImage(PictureBitMap)
         DoDrawEffect(objgraphic, EffectBMP, EffectLeft, EffectTop, EffectWidth, EffectHeight,
                       RotateAngle)
+        objgraphic.Dispose()
+        objgraphic = Nothing
 
         If EffectBMP IsNot Nothing Then
             EffectBMP.Dispose()
@@ -590,6 +594,7 @@ Partial Module ImageFunctions
         ogr.FillRectangle(obr, New Rectangle(0, 0, obmp.Width, obmp.Height))
 
         If IsOuterLine Then
+            obr.Dispose()
             obr = New SolidBrush(OuterColor)
 
 
@@ -627,6 +632,7 @@ Partial Module ImageFunctions
         End If
 
         If IsInnerLine Then
+            obr.Dispose()
             obr = New SolidBrush(InnerColor)
 
             left = obmp.Width / 3 - LineThikness
@@ -648,6 +654,8 @@ Partial Module ImageFunctions
             ogr.FillRectangle(obr, New Rectangle(left, top, width, height))
         End If
 
+        obr.Dispose()
+        ogr.Dispose()
         Return obmp
     End Function
 
