@@ -283,6 +283,7 @@ Partial Module ImageFunctions
 
         gp.Dispose()
         gp = Nothing
+        gr_dest.Dispose()
         sBrush.Dispose()
         sBrush = Nothing
         Application.DoEvents()
@@ -400,6 +401,7 @@ Partial Module ImageFunctions
             TmpGraph.Transform = TmpMatrix
         End If
         TmpGraph.DrawImage(ForeGrndBitMap, iLeft, iTop, iWidth, iHeight)
+        TmpGraph.Dispose()
         TmpMatrix.Dispose()
         TmpMatrix = Nothing
         Application.DoEvents()
