@@ -9,6 +9,7 @@ Partial Module ImageFunctions
         GraphicsSettings(GrapDest)
         PathRect.AddRectangle(New RectangleF(iLeft, iTop, iWidth, iHeight))
         GrapDest.FillPath(BrushColor, PathRect)
+        GrapDest.Dispose()
         PathRect.Dispose()
         PathRect = Nothing
         BrushColor.Dispose()
@@ -138,6 +139,11 @@ Partial Module ImageFunctions
                 Catch ex2 As Exception
                 End Try
             End Try
+            If MyFont Is Nothing Then
+                StrFormat.Dispose()
+                GrapDest.Dispose()
+                Exit Sub
+            End If
             Dim TXmatrix As New Drawing2D.Matrix()
             ' Rotation is about the centre of the scaled text box. Because the transform is set on
             ' the Graphics, it applies to the shadow, the back fill and the text alike.
@@ -166,11 +172,21 @@ Partial Module ImageFunctions
                 End If
                 ' The shadow alpha is fixed at 90 and ShadowColor's own alpha is ignored. The
                 ' shadow is drawn before the back fill and the text.
-                GrapDest.DrawString(.TextString, MyFont, New SolidBrush(Color.FromArgb(SAlpha, .ShadowColor.R, .ShadowColor.G, .ShadowColor.B)), New RectangleF(.X * SCo + OFSX, .Y * SCo + OFSY, .Width * SCo, .Height * SCo), StrFormat)
+                Using ShadBrush As New SolidBrush(Color.FromArgb(SAlpha, .ShadowColor.R, .ShadowColor.G, .ShadowColor.B))
+                    GrapDest.DrawString(.TextString, MyFont, ShadBrush, New RectangleF(.X * SCo + OFSX, .Y * SCo + OFSY, .Width * SCo, .Height * SCo), StrFormat)
+                End Using
             End If
-            GrapDest.FillRectangle(New SolidBrush(txtProperty.BackColor), New RectangleF(.X * SCo, .Y * SCo, .Width * SCo, .Height * SCo))
-            GrapDest.DrawString(.TextString, MyFont, New SolidBrush(.FontColor), New RectangleF(.X * SCo, .Y * SCo, .Width * SCo, .Height * SCo), StrFormat)
+            Using BackBrush As New SolidBrush(txtProperty.BackColor)
+                GrapDest.FillRectangle(BackBrush, New RectangleF(.X * SCo, .Y * SCo, .Width * SCo, .Height * SCo))
+            End Using
+            Using TextBrush As New SolidBrush(.FontColor)
+                GrapDest.DrawString(.TextString, MyFont, TextBrush, New RectangleF(.X * SCo, .Y * SCo, .Width * SCo, .Height * SCo), StrFormat)
+            End Using
+            TXmatrix.Dispose()
+            MyFont.Dispose()
+            StrFormat.Dispose()
         End With
+        GrapDest.Dispose()
     End Sub
     Private Sub AddBottomStrip(ByRef ImgBMP As Bitmap, ByVal StripH As Integer, ByVal BackCol As Color, ByVal ForeCol As Color, ByVal StrL As String, ByVal StrR As String)
         Dim ImgNewBMP As Bitmap
@@ -194,6 +210,7 @@ Partial Module ImageFunctions
         ' The 5-pixel divider runs to the bottom, but the bands drawn after it cover the part
         ' below the strip.
         GraphPic.DrawLine(SolidPen, CInt(ImgNewBMP.Width / 2), ImgBMP.Height, CInt(ImgNewBMP.Width / 2), ImgNewBMP.Height)
+        SolidPen.Dispose()
         ' If font creation or drawing fails, the labels are left out and the strip and bands are
         ' still drawn.
         Try
@@ -216,6 +233,7 @@ Partial Module ImageFunctions
         GraphPic.FillRectangle(Brushes.White, 0, ImgBMP.Height + StripH + 9 + 6, newW, newH)
         GraphPic.FillRectangle(Brushes.Black, 0, ImgBMP.Height + StripH + 9 + 6 + 5, newW, newH)
         GraphPic.FillRectangle(Brushes.White, 0, ImgBMP.Height + StripH + 9 + 6 + 5 + 6, newW, newH)
+        GraphPic.Dispose()
         ' The caller's bitmap is disposed and the ByRef argument now points to the new, taller
         ' bitmap. Any other reference to the old one is no longer usable.
         ImgBMP.Dispose()
