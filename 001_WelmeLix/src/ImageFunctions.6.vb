@@ -89,11 +89,11 @@ Partial Module ImageFunctions
                     End If
 
                     If isReduceHR Then 'resize HR image
-                        ' The longer side is scaled to its limit. For example, 10000x4000 gives
+                        ' The side furthest over its limit is scaled to it. For example, 10000x4000 gives
                         ' prop 1.111 and 9000x3600; a portrait 3000x6000 gives prop 1.333 and
                         ' 2250x4500. Integer assignment rounds the results.
                         If img.Width > _maxWidth Or img.Height > _maxHeight Then
-                            If img.Width > img.Height Then
+                            If img.Width / _maxWidth > img.Height / _maxHeight Then
                                 prop = img.Width / _maxWidth
                             Else
                                 prop = img.Height / _maxHeight
@@ -116,9 +116,9 @@ Partial Module ImageFunctions
                     If isReduceHR Then
                         ' The log goes beside the folder that holds \Work: the last "\Work" is cut
                         ' from the file's folder, so C:\Job\Work\a.jpg logs to C:\Job\LowRes.log.
-                        ' A folder path without "\Work" makes Remove throw from inside this
-                        ' handler. Failures are logged only when isReduceHR is set.
-                        writer = File.AppendText((IO.Path.GetDirectoryName(srcFiles(i)).Clone()).Remove(IO.Path.GetDirectoryName(srcFiles(i)).LastIndexOf("\Work"), "\Work".Length) & "\LowRes.log")
+                        ' A folder path without "\Work" logs to that folder itself. Failures are
+                        ' logged only when isReduceHR is set.
+                        writer = File.AppendText(GetLowResLogPath(srcFiles(i)))
                         writer.WriteLine("Can't open the file " & srcFiles(i))
                         writer.Close()
                     End If
@@ -208,7 +208,7 @@ Partial Module ImageFunctions
 
                 If isReduceHR Then 'resize HR image
                     If img.Width > _maxWidth Or img.Height > _maxHeight Then
-                        If img.Width > img.Height Then
+                        If img.Width / _maxWidth > img.Height / _maxHeight Then
                             prop = img.Width / _maxWidth
                         Else
                             prop = img.Height / _maxHeight
@@ -249,6 +249,13 @@ Partial Module ImageFunctions
             End If
         Next
         Return -1
+    End Function
+
+    Private Function GetLowResLogPath(ByVal filePath As String) As String
+        Dim dirPath As String = IO.Path.GetDirectoryName(filePath)
+        Dim workPos As Integer = dirPath.LastIndexOf("\Work")
+        If workPos >= 0 Then dirPath = dirPath.Remove(workPos, "\Work".Length)
+        Return dirPath & "\LowRes.log"
     End Function
 
 #End Region
@@ -293,10 +300,10 @@ Partial Module ImageFunctions
                     If height > aUpload(i).Height * 10 Then
                         height = aUpload(i).Height * 10
                     End If
-                    ' The side that exceeds its limit sets the ratio. A 4000x3000 image against
+                    ' The side furthest over its limit sets the ratio. A 4000x3000 image against
                     ' 2000x1500 gives prop 2 and 2000x1500.
                     If UploadImage.Width > width OrElse UploadImage.Height > height Then 'resize HR image
-                        If UploadImage.Width > width Then
+                        If UploadImage.Width / width > UploadImage.Height / height Then
                             prop = UploadImage.Width / width
                         Else
                             prop = UploadImage.Height / height
@@ -377,6 +384,7 @@ Partial Module ImageFunctions
         GraphicsSettings(grDest)
         grDest.Transform = m1
         grDest.DrawImage(RotBitMap, offsetX, offsetY, RotBitMap.Width, RotBitMap.Height)
+        grDest.Dispose()
         gPath.Dispose()
         gPath = Nothing
         m1.Dispose()
@@ -406,6 +414,7 @@ Partial Module ImageFunctions
         GraphicsSettings(grDest)
         grDest.Transform = m1
         grDest.DrawImage(RotBitMap, 0, 0)
+        grDest.Dispose()
         gPath.Dispose()
         gPath = Nothing
         m1.Dispose()
@@ -443,6 +452,7 @@ Partial Module ImageFunctions
         grDest.Transform = m1
         GraphicsSettings(grDest)
         grDest.DrawImage(RotBitMap, offsetX, offsetY, RotBitMap.Width, RotBitMap.Height)
+        grDest.Dispose()
         gPath.Dispose()
         gPath = Nothing
         m1.Dispose()
@@ -607,18 +617,26 @@ Partial Module ImageFunctions
                     ' Mirrors about the shape's vertical centre line: x goes to 2x+w-x, so with x
                     ' 10 and w 100, 10 maps to 110. Multiply prepends, so points are flipped
                     ' before the rotation about the same centre.
-                    m7.Multiply(New Matrix(-1, 0, 0, 1, newXf + newXf + newWf, 0))
+                    Using flipM As New Matrix(-1, 0, 0, 1, newXf + newXf + newWf, 0)
+                        m7.Multiply(flipM)
+                    End Using
                     grFp.Transform = m7
                 Case TemplatesImageFlip.FlipY
-                    m7.Multiply(New Matrix(1, 0, 0, -1, 0, newYf + newYf + newHf))
+                    Using flipM As New Matrix(1, 0, 0, -1, 0, newYf + newYf + newHf)
+                        m7.Multiply(flipM)
+                    End Using
                     grFp.Transform = m7
                 Case TemplatesImageFlip.FlipXY
-                    m7.Multiply(New Matrix(-1, 0, 0, -1, newXf + newXf + newWf, newYf + newYf + newHf))
+                    Using flipM As New Matrix(-1, 0, 0, -1, newXf + newXf + newWf, newYf + newYf + newHf)
+                        m7.Multiply(flipM)
+                    End Using
                     grFp.Transform = m7
             End Select
             Dim shapePath As System.Drawing.Drawing2D.GraphicsPath
             CreateShapePath(shapePath, tmpProperty.ShapeType, newXf, newYf, newWf, newHf)
             grFp.DrawPath(sPen, shapePath)
+            shapePath.Dispose()
+            sPen.Dispose()
             m7.Dispose()
             m7 = Nothing
             grFp.Dispose()
