@@ -138,6 +138,7 @@ Err_free:
         For j = 0 To BckgrndSize.Height Step gridSize
             g.DrawLine(p, 0, j, BckgrndSize.Width, j)
         Next
+        p.Dispose()
 
     End Sub
 
