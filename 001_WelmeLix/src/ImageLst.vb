@@ -96,8 +96,8 @@ Partial Public Class ImageLst
             myDlg.DoProgress()
             '//zariadenie na posledneho;
             isSpread = IIf(xl = 0 AndAlso xl = dirFileList.Items.Count - 1, False, True)
-            myDlg.UpdateProgress(System.IO.Path.GetFileNameWithoutExtension(tFN))
             tFN = path & "\" & dirFileList.Items(xl)
+            myDlg.UpdateProgress(System.IO.Path.GetFileNameWithoutExtension(tFN))
             If xl >= buttons.Count Then
 
                 'Nie je este zaregistrovane tlacitok
@@ -213,6 +213,9 @@ Partial Public Class ImageLst
         Dim numImgs As Integer
         Dim thumb As Img
 
+        For Each oldThumb As Control In buttons
+            oldThumb.Dispose()
+        Next
         buttons.Clear()
         Controls.Clear()
 
@@ -379,6 +382,9 @@ Partial Public Class ImageLst
         If buttons.Count = 0 Then Exit Sub
         Cursor = Cursors.AppStarting
         Controls.Clear()
+        For Each oldThumb As Control In buttons
+            oldThumb.Dispose()
+        Next
         buttons.Clear()
         Cursor = Cursors.Arrow
     End Sub
@@ -423,7 +429,9 @@ Partial Public Class ImageLst
                 Me.Refresh()
                 Dim graph As System.Drawing.Graphics = Me.CreateGraphics()
 
-                graph.DrawLine(New Pen(Color.Cyan, 2), newLeft - 1, buttons(0).Top - 2, newLeft - 1, buttons(0).Top + buttons(0).Height + 2)
+                Using markerPen As New Pen(Color.Cyan, 2)
+                    graph.DrawLine(markerPen, newLeft - 1, buttons(0).Top - 2, newLeft - 1, buttons(0).Top + buttons(0).Height + 2)
+                End Using
                 graph.Dispose()
                 graph = Nothing
             End If
@@ -442,6 +450,7 @@ Partial Public Class ImageLst
         End If
 
         xIndexLast = ""
+        xLeftLast = -1
         Refresh()
         o = Nothing
     End Sub
@@ -480,6 +489,7 @@ Partial Public Class ImageLst
                     ' Only the folder of the removed template is reloaded. Its single or double
                     ' layout is read from a "\Double\" segment in the path.
                     Call LoadForegrounds(dirPath.Contains("\Double\"), dirPath)
+                    Exit For
                 End If
             Catch ex As Exception
             End Try
