@@ -259,7 +259,9 @@ Public Class ImageLstTempl
         ' The marker sits one pixel left of the target's left edge and spans the first button's
         ' row, with 2 pixels to spare above and below. AddMyTemplates and AddMyLayouts place every
         ' button in that single row.
-        grphs.DrawLine(New Pen(Color.Cyan, 2), xLeftTmp - 1, buttons(0).Top - 2, xLeftTmp - 1, buttons(0).Top + buttons(0).Height + 2)
+        Using pnMarker As New Pen(Color.Cyan, 2)
+            grphs.DrawLine(pnMarker, xLeftTmp - 1, buttons(0).Top - 2, xLeftTmp - 1, buttons(0).Top + buttons(0).Height + 2)
+        End Using
         grphs.Dispose()
         grphs = Nothing
 
@@ -278,6 +280,7 @@ Public Class ImageLstTempl
         End If
 
         Me.Refresh()
+        xLeftLast = -1
 
         If Not System.Windows.Forms.Control.ModifierKeys = Keys.Shift Then Return
 
@@ -457,7 +460,9 @@ Public Class ImageLstTempl
                         ' does not fit. Measuring is done in pixels, and the unit is set back to
                         ' Display before AddString.
                         For idx = 1 To 10000
-                            sz = grphs.MeasureString("w", New Font("Bookshelf Symbol 7", idx, FontStyle.Regular))
+                            Using fnt As New Font("Bookshelf Symbol 7", idx, FontStyle.Regular)
+                                sz = grphs.MeasureString("w", fnt)
+                            End Using
                             If sz.Width > wDraw OrElse sz.Height > hDraw Then
                                 Exit For
                             End If
@@ -527,6 +532,9 @@ Public Class ImageLstTempl
 
         newCount = LoadTemplates(htSet, paths.ToList)
 
+        For Each oldBut As ImgTempl In buttons
+            oldBut.Dispose()
+        Next
         buttons.Clear()
         Me.Controls.Clear()
         cnt = buttons.Count
@@ -649,8 +657,8 @@ Public Class ImageLstTempl
             Next
             'for DragMode
             Me.AutoScrollPosition = New System.Drawing.Point(0, 0)
+            flag = False
         End If
-        flag = False
     End Sub
 
     ''' <summary>
@@ -1008,7 +1016,9 @@ Public Class ImageLstTempl
                 grphs.Clear(Color.Gray)
             Else
 
-                grphs.DrawImage(New Bitmap(bckgrPath), 0, 0, imgSize.Width, imgSize.Height)
+                Using bmpBack As New Bitmap(bckgrPath)
+                    grphs.DrawImage(bmpBack, 0, 0, imgSize.Width, imgSize.Height)
+                End Using
             End If
 
             'Add Layout Area
@@ -1083,7 +1093,11 @@ Public Class ImageLstTempl
                     bckgrPath = htSet.GetForeground(i)
                     If IO.File.Exists(bckgrPath) Then
                         bckgrPath = System.IO.Path.GetDirectoryName(bckgrPath) + "\LOWRESRESIZE\" + System.IO.Path.GetFileName(bckgrPath)
-                        grphs.DrawImage(New Bitmap(bckgrPath), xDraw, yDraw, wDraw, hDraw)
+                        If IO.File.Exists(bckgrPath) Then
+                            Using bmpFore As New Bitmap(bckgrPath)
+                                grphs.DrawImage(bmpFore, xDraw, yDraw, wDraw, hDraw)
+                            End Using
+                        End If
                     End If
                 Else
                     mtrx.Reset()
@@ -1232,6 +1246,7 @@ Public Class ImageLstTempl
                     Me.DeleteSelected()
             End Select
         End If
+        Return MyBase.ProcessCmdKey(msg, keyData)
     End Function
 
 
