@@ -136,7 +136,7 @@ Public Class ImageLstUserBack
         FControl.Pattern = "*.jpg;*.jpeg"
         FControl.Path = path
         count = FControl.Items.Count
-        If count = 0 Then Return
+        If count = 0 Then FControl.Dispose() : Return
 
         Cursor = Cursors.AppStarting
         Application.DoEvents()
@@ -149,9 +149,9 @@ Public Class ImageLstUserBack
             End If
             button.DblPage = dblPage
             button.Top = 4
-            ' Left uses the loop index, while Name uses buttons.Count. The two agree only when the
-            ' strip starts empty.
-            button.Left = 6 + i * (button.Width + 2) + AutoScrollPosition.X
+            ' Left and Name both use buttons.Count, so new thumbnails follow any already in the
+            ' strip.
+            button.Left = 6 + buttons.Count * (button.Width + 2) + AutoScrollPosition.X
             button.Name = "Img" & buttons.Count
             button.Tag = Me.Tag
             button.Visible = True
@@ -178,15 +178,16 @@ Public Class ImageLstUserBack
         If Not path.EndsWith("\") Then path &= "\"
         pathSave = path
         If Not IO.Directory.Exists(path) Then
+            FControl.Dispose()
             Return
         End If
         ' MakeLOWRES redirects "path" into LOWRES, so thumbnails come from the low-res copies.
         ' pathSave keeps the source folder.
-        If Not MakeLOWRES(path, "", "") Then Return
+        If Not MakeLOWRES(path, "", "") Then FControl.Dispose() : Return
         FControl.Pattern = "*.jpg;*.jpeg;*.bmp;*.tif;*.gif;*.png;*.pfx"
         FControl.Path = path
         count = FControl.Items.Count
-        If count = 0 Then Return
+        If count = 0 Then FControl.Dispose() : Return
 
 
         Cursor = Cursors.AppStarting
@@ -220,10 +221,15 @@ Public Class ImageLstUserBack
     Public Sub AddUserBackground(fName As String)
         If Not IO.File.Exists(fName) Then Return
 
-        ' With 5 thumbnails the copy is named "006" plus the source extension, overwriting any
-        ' file of that name. Past 999 the name has four digits and RefreshPhotos' "???" no longer
+        ' With 5 thumbnails the copy is named "006" plus the source extension, or the next free
+        ' number if that file exists. Past 999 the name has four digits and RefreshPhotos' "???" no longer
         ' matches it.
         Dim newFile As String = pathSave & Format(buttons.Count + 1, "000") & IO.Path.GetExtension(fName)
+        Dim n As Integer = buttons.Count + 1
+        Do While IO.File.Exists(newFile)
+            n += 1
+            newFile = pathSave & Format(n, "000") & IO.Path.GetExtension(fName)
+        Loop
         Cursor = Cursors.WaitCursor
         If Not IO.Directory.Exists(pathSave) Then IO.Directory.CreateDirectory(pathSave)
         IO.File.Copy(fName, newFile, True)
