@@ -114,7 +114,7 @@ Partial Public Class ImageSplitForm
                             pbLeft.Top -= pbLeft.Height - pbRight.Height
                             pbRight.Height = pbLeft.Height
                             pbRight.Top = pbLeft.Top
-                            pbTop.Top = pbRight.Top + pbTop.Height
+                            pbTop.Top = pbRight.Top - pbTop.Height
                         End If
 
 
@@ -147,7 +147,7 @@ Partial Public Class ImageSplitForm
                             pbLeft.Top -= pbLeft.Height - pbRight.Height
                             pbRight.Height = pbLeft.Height
                             pbRight.Top = pbLeft.Top
-                            pbTop.Top = pbRight.Top + pbTop.Height
+                            pbTop.Top = pbRight.Top - pbTop.Height
                         End If
 
                     End If
