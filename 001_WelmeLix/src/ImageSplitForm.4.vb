@@ -72,7 +72,7 @@ Partial Public Class ImageSplitForm
         For CurrFrame_Y = 0 To DestNum - 1
             For CurrFrame_X = 0 To DestNum - 1
                 If CurrFrame_Y = 0 Or TemplateLocation(CurrFrame_X).Y > LastFrame_X Then
-                    If LastFrame_X = FrmRightCorner Or TemplateLocation(CurrFrame_X).Y < FrmRightCorner Then
+                    If (CurrFrame_Y = 0 And CurrFrame_X = 0) Or (CurrFrame_Y > 0 And LastFrame_X = FrmRightCorner) Or TemplateLocation(CurrFrame_X).Y < FrmRightCorner Then
                         FrmRightCorner = TemplateLocation(CurrFrame_X).Y
                         FrmLeftCorner = TemplateLocation(CurrFrame_X).X
                     End If
