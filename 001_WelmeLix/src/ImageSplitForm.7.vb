@@ -165,19 +165,19 @@ Partial Public Class ImageSplitForm
             pbTLCorner.Size = New System.Drawing.Size(CornerSize, CornerSize)
             pbTLCorner.BackColor = CornerColor
 
+            pbTRCorner.Size = New System.Drawing.Size(CornerSize, CornerSize)
             pbTRCorner.Top = 0
             pbTRCorner.Left = Me.Width - pbTRCorner.Width
-            pbTRCorner.Size = New System.Drawing.Size(CornerSize, CornerSize)
             pbTRCorner.BackColor = CornerColor
 
+            pbBLCorner.Size = New System.Drawing.Size(CornerSize, CornerSize)
             pbBLCorner.Top = Me.Height - pbBLCorner.Height
             pbBLCorner.Left = 0
-            pbBLCorner.Size = New System.Drawing.Size(CornerSize, CornerSize)
             pbBLCorner.BackColor = CornerColor
 
+            pbBRCorner.Size = New System.Drawing.Size(CornerSize, CornerSize)
             pbBRCorner.Top = Me.Height - pbBRCorner.Height
             pbBRCorner.Left = Me.Width - pbBRCorner.Width
-            pbBRCorner.Size = New System.Drawing.Size(CornerSize, CornerSize)
             pbBRCorner.BackColor = CornerColor
 
             Me.BringToFront()
@@ -285,6 +285,7 @@ Partial Public Class ImageSplitForm
                 ' Keeps the outline so it can be restored after the filled shape has been passed
                 ' to FrGrndTransparentRegio.
                 Dim bm As Bitmap = CType(Me.Image.Clone, Bitmap)
+                g.Dispose()
                 Me.Image.Dispose()
                 Me.Image = New Bitmap(Me.Width, Me.Height)
                 g = Graphics.FromImage(Me.Image)
@@ -310,6 +311,7 @@ Partial Public Class ImageSplitForm
             GraphPath = Nothing
             mPen.Dispose()
             mPen = Nothing
+            MyPen.Dispose()
             TransMtx.Dispose()
             TransMtx = Nothing
             DrawRect = New RectangleF()
