@@ -223,7 +223,7 @@ Partial Public Class ImageSplitForm
                 Me.prev_Y = Control.MousePosition.Y
             End If
         End Sub
-        Private Sub pbBLCorner_MouseUp(sender As Object, e As MouseEventArgs) Handles pbTRCorner.MouseUp, pbBLCorner.MouseUp, pbBRCorner.MouseUp
+        Private Sub pbBLCorner_MouseUp(sender As Object, e As MouseEventArgs) Handles pbTLCorner.MouseUp, pbTRCorner.MouseUp, pbBLCorner.MouseUp, pbBRCorner.MouseUp
             Me.DrawMyTemplateFrm()
         End Sub
         Private Sub MenuItem1_Click(sender As Object, e As EventArgs) Handles MenuItem1.Click
