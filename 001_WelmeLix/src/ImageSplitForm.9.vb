@@ -330,7 +330,7 @@ Partial Public Class ImageSplitForm
                 ' width instead.
                 pbTop.Width = pbLeft.Height * mProp
                 pbBottom.Width = pbTop.Width
-                pbRight.Left = pbLeft.Left + pbTop.Width
+                pbRight.Left = pbLeft.Left + pbTop.Width - pbRight.Width
             End If
             ' Handles are relocated only on a shown frame, so a hidden frame keeps its handles
             ' hidden.
