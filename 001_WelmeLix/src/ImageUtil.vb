@@ -6,8 +6,14 @@ Public Class ImageUtil
             Dim stream As IO.Stream = New IO.FileStream(sourceFileName, IO.FileMode.Open, IO.FileAccess.Read)
             ' The copy lets the stream close next; an image from Image.FromStream needs its stream
             ' open while in use.
-            Dim bitmap As Bitmap = New Bitmap(Image.FromStream(stream))
-            stream.Close()
+            Dim bitmap As Bitmap = Nothing
+            Try
+                Using decoded As Image = Image.FromStream(stream)
+                    bitmap = New Bitmap(decoded)
+                End Using
+            Finally
+                stream.Close()
+            End Try
             stream = Nothing
 
             Dim dpi As Integer = 12
