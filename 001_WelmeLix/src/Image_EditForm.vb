@@ -164,6 +164,7 @@ Public Class Image_EditForm
 
     Protected Overridable Sub LoadImage()
         ' Each load starts a new Undoing.
+        If mUndo IsNot Nothing Then mUndo.Dispose()
         mUndo = New Undoing
 
         pbPicture.Height = pbPictureBckGrnd.Height
