@@ -72,8 +72,11 @@ Public Class ImgBackUser
 
         g.DrawImage(bmp, 2 + mCropX, 2 + mCropY, mCropWidth, mCropHeight)
 
-        g.FillRectangle(New SolidBrush(SystemColors.Info), 2, Me.Height - 20 - 2, Me.Width - 4, 20)
-        g.DrawString(capation, New Font("Microsoft Sans Serif", 7), fontColor, New Rectangle(2, Me.Height - 20 - 2, Me.Width - 4, 20), sf)
+        g.FillRectangle(SystemBrushes.Info, 2, Me.Height - 20 - 2, Me.Width - 4, 20)
+        Using capFont As New Font("Microsoft Sans Serif", 7)
+            g.DrawString(capation, capFont, fontColor, New Rectangle(2, Me.Height - 20 - 2, Me.Width - 4, 20), sf)
+        End Using
+        sf.Dispose()
 
 
     End Sub
@@ -188,6 +191,7 @@ Public Class ImgBackUser
     End Sub
     Private Sub ImgBackUser_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles MyBase.MouseDown
         If e.Button = Windows.Forms.MouseButtons.Right Then
+            If Not IO.File.Exists(m_fName) Then Return
             Dim p As New PictureBox
             p.Tag = "ZoomTemp"
             p.SizeMode = PictureBoxSizeMode.CenterImage
@@ -209,14 +213,17 @@ Public Class ImgBackUser
             Dim capation As String = IO.Path.GetFileName(m_fName)
             Dim f As Integer
             Dim grid As Graphics = Graphics.FromImage(p.Image)
-            Dim upTextSize As SizeF = grid.MeasureString(capation, New Font("Arial", 10))
-            grid.FillRectangle(Brushes.Yellow, 2, p.Image.Height - upTextSize.Height - 2, upTextSize.Width - 2, upTextSize.Height)
-            grid.DrawString(capation, New Font("Arial", 10), Brushes.Black, 2, p.Image.Height - upTextSize.Height - 2)
+            Using previewFont As New Font("Arial", 10)
+                Dim upTextSize As SizeF = grid.MeasureString(capation, previewFont)
+                grid.FillRectangle(Brushes.Yellow, 2, p.Image.Height - upTextSize.Height - 2, upTextSize.Width - 2, upTextSize.Height)
+                grid.DrawString(capation, previewFont, Brushes.Black, 2, p.Image.Height - upTextSize.Height - 2)
+            End Using
             grid.Dispose()
             grid = Nothing
             AddHandler p.Click, AddressOf BigZoomClick
             AddHandler p.MouseUp, AddressOf BigZoomMouse
             AddHandler p.MouseDown, AddressOf BigZoomMouse
+            AddHandler p.Disposed, AddressOf BigZoomDisposed
 
             ' Any earlier preview is disposed before adding the new one, so at most one "ZoomTemp"
             ' control exists.
@@ -255,5 +262,12 @@ Public Class ImgBackUser
         Dim p As PictureBox = CType(sender, PictureBox)
         p.Dispose()
         p = Nothing
+    End Sub
+
+    Private Sub BigZoomDisposed(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        Dim p As PictureBox = CType(sender, PictureBox)
+        If p.Image IsNot Nothing Then
+            p.Image.Dispose()
+        End If
     End Sub
 End Class
