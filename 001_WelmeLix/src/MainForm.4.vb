@@ -280,6 +280,7 @@ Partial Public Class MainForm
             LogoutToolStripMenuItem.Visible = True
             ConnectToolStripMenuItem.Visible = False
         End If
+        login.Dispose()
 
     End Sub
 
@@ -296,6 +297,7 @@ Partial Public Class MainForm
     Private Sub UpdateDetailsToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles UpdateDetailsToolStripMenuItem.Click
         Dim clientDetFrm As New ClientDetailsFrm
         clientDetFrm.ShowDialog()
+        clientDetFrm.Dispose()
 
     End Sub
 
@@ -305,6 +307,7 @@ Partial Public Class MainForm
         orderLFrm.ClientCode = ordrDetails.Client.ClientCode
         orderLFrm.GetOrders()
         orderLFrm.ShowDialog()
+        orderLFrm.Dispose()
 
     End Sub
 
@@ -461,11 +464,13 @@ Partial Public Class MainForm
 
         Dim newVersion As New WhatIsNew
         newVersion.ShowDialog(Me)
+        newVersion.Dispose()
     End Sub
 
     Private Sub MIHelpAbout_Click(sender As Object, e As EventArgs) Handles MIHelpAbout.Click
         Dim aboutFrm As New About
         aboutFrm.ShowDialog(Me)
+        aboutFrm.Dispose()
 
         ' Same enabling as after Register Now, again regardless of how About was closed.
         MIFileSave.Enabled = True
