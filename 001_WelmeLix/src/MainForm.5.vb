@@ -308,7 +308,7 @@ Partial Public Class MainForm
             "Config",
             "ProgramLanguage",
             lang)
-        If MsgBox(TRE("To activate the new language setting you have to restart") + " Photo Room designer" + vbNewLine + vbNewLine + TRE("Do you want to restart now?"), MsgBoxStyle.YesNo + MsgBoxStyle.Question + MsgBoxStyle.Critical, "Photo Room designer") = MsgBoxResult.Yes Then
+        If MsgBox(TRE("To activate the new language setting you have to restart") + " Photo Room designer" + vbNewLine + vbNewLine + TRE("Do you want to restart now?"), MsgBoxStyle.YesNo + MsgBoxStyle.Question, "Photo Room designer") = MsgBoxResult.Yes Then
             Me.Close()
             Process.Start(Application.ExecutablePath)
         End If
