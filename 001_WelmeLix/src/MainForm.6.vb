@@ -137,10 +137,9 @@ Partial Public Class MainForm
             cmbTemplatesGroup.Items.AddRange(New Object() {"Group 1", "Group 2", "Group 3", "Group 5", "Group 6", "Group 9", "Group All"})
             AddHandler cmbTemplatesGroup.SelectedIndexChanged, AddressOf cmbTemplatesGroup_SelectedIndexChanged
             Try
-                ' The stored group is used directly as a list index, capped at 5. For example, a
-                ' stored 7 selects index 5, "Group 9". A negative value throws and falls back to
-                ' index 0.
-                cmbTemplatesGroup.SelectedIndex = If(MainDataManager.AlbumMainProperty.TmplHrzSelectedGroup < 5, MainDataManager.AlbumMainProperty.TmplHrzSelectedGroup, 5)
+                ' The stored group is mapped to its position in the list, mirroring
+                ' GetHorz1SelectedGroup. A group that is not in the list falls back to index 0.
+                cmbTemplatesGroup.SelectedIndex = Math.Max(0, Array.IndexOf(New Groups() {Groups.Group1, Groups.Group2, Groups.Group3, Groups.Group5, Groups.Group6, Groups.Group9, Groups.GroupAll}, CType(MainDataManager.AlbumMainProperty.TmplHrzSelectedGroup, Groups)))
             Catch ex As Exception
                 cmbTemplatesGroup.SelectedIndex = 0
             End Try
@@ -155,7 +154,6 @@ Partial Public Class MainForm
             Catch ex As Exception
                 cmbTemplatesGroup.SelectedIndex = 0
             End Try
-            cmbTemplatesGroup.SelectedIndex = 0
         ElseIf albumProperty.AlbumID = ProductTypeID.Horz5 Then
             cmbTemplatesGroup.Items.Clear()
             cmbTemplatesGroup.Items.AddRange(New Object() {"Group 1", "Group 9", "Group All"})
@@ -165,7 +163,6 @@ Partial Public Class MainForm
             Catch ex As Exception
                 cmbTemplatesGroup.SelectedIndex = 0
             End Try
-            cmbTemplatesGroup.SelectedIndex = 0
         Else
             ' For other product types the combo is hidden and its handler stays detached.
             cmbTemplatesGroup.Visible = False
@@ -198,11 +195,13 @@ Partial Public Class MainForm
                     Me.UseWaitCursor = False
 
                     Task.Factory.StartNew(Sub()
-                                              Me.Cursor = Cursors.Default
+                                              Me.BeginInvoke(New MethodInvoker(Sub() Me.Cursor = Cursors.Default))
 
                                           End Sub)
                 End If
             Catch ex As Exception
+                Me.Cursor = Cursors.Default
+                Me.UseWaitCursor = False
             End Try
         End If
     End Sub
@@ -312,13 +311,15 @@ Partial Public Class MainForm
                     Me.UseWaitCursor = False
 
                     Task.Factory.StartNew(Sub()
-                                              Me.Cursor = Cursors.Default
+                                              Me.BeginInvoke(New MethodInvoker(Sub() Me.Cursor = Cursors.Default))
 
                                           End Sub)
 
 
                 End If
             Catch ex As Exception
+                Me.Cursor = Cursors.Default
+                Me.UseWaitCursor = False
             End Try
         End If
     End Sub
