@@ -49,6 +49,9 @@ Public Class MaskCropControl
         SavePicBMP_LR = pbPicture.Image.Clone
 
 
+        If (Not mUndo Is Nothing) Then
+            mUndo.Dispose()
+        End If
         mUndo = New Undoing
 
         If (Not _Templates Is Nothing) And (_TemplateIndex >= 0) Then
@@ -343,8 +346,13 @@ Public Class MaskCropControl
     Public Sub Undo()
         If isDoneCrop Or isDoneMask Then
             mMask.UnsetPreview()
+            Dim isCropPending As Boolean = isDoneCrop
             isDoneCrop = False
             isDoneMask = False
+            If Not isCropPending Then
+                pbPicture.Invalidate()
+                Exit Sub
+            End If
         End If
 
 
