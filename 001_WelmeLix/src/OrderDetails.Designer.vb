@@ -167,10 +167,10 @@ Partial Class OrderDetails
         Me.AutoScaleBaseSize = New System.Drawing.Size(7, 18)
         Me.CancelButton = Me.btnCancel
         Me.ClientSize = New System.Drawing.Size(380, 472)
-        Me.Controls.Add(Me.pnlMain)
         Me.Controls.Add(Me.GroupBox1)
         Me.Controls.Add(Me.btnCancel)
         Me.Controls.Add(Me.btnOK)
+        Me.Controls.Add(Me.pnlMain)
         Me.Font = New System.Drawing.Font("Arial", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(177, Byte))
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog
         Me.MaximizeBox = False
