@@ -64,6 +64,7 @@ Public Class OrderDetails
 
         Dim i As Int32
         Dim j As Int32
+        Dim k As Int32
         Dim sizeList As ArrayList = CType(cmbSize.DataSource, ArrayList)
         Dim size As ProductData
         Dim order As OrdersBodyData = CType(orderList(0), OrdersBodyData)
@@ -84,14 +85,16 @@ Public Class OrderDetails
 
         For i = 0 To orderList.Count - 1
             order = CType(orderList(i), OrdersBodyData)
-            ' Order line i is matched to group combo i, so orderList must follow the group order.
-            items = CType(groupList(i).DataSource, ArrayList)
-            For j = 0 To items.Count - 1
-                size = CType(items(j), ProductData)
-                ' Option Compare Text makes this item code match case-insensitive.
-                If size.ItemCode = order.ItemCode Then
-                    groupList(i).SelectedIndex = j
-                End If
+            ' Each order line is matched to the group combo whose items share its product index.
+            For k = 0 To groupList.Count - 1
+                items = CType(groupList(k).DataSource, ArrayList)
+                For j = 0 To items.Count - 1
+                    size = CType(items(j), ProductData)
+                    ' Option Compare Text makes this item code match case-insensitive.
+                    If size.ProductIndex = order.ProductIndex AndAlso size.ItemCode = order.ItemCode Then
+                        groupList(k).SelectedIndex = j
+                    End If
+                Next
             Next
         Next
 
