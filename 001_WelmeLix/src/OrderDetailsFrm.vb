@@ -332,6 +332,7 @@ Public Class OrderDetailsFrm
         dgvProducts.DataSource = Nothing
         dgvProducts.DataSource = OrderDetails.OrderDataList
         dgvProducts.ClearSelection()
+        dgvProducts.CurrentCell = Nothing
         ' Cleared last, after any RowEnter from the rebind, so Update and Delete need a row to be
         ' picked again.
         OrderDetails.SelectedOrderData = Nothing
