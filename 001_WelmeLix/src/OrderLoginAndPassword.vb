@@ -3,6 +3,8 @@ Public Class OrderLoginAndPassword
     Public Property RegionList As List(Of WelmeLix.Order.Region)
     Public Property ProductList As List(Of Product)
     Public Property ShippingmethodList As List(Of Shippingmethod)
+    Private _login As String
+    Private _password As String
 
     Sub New(Optional isConnectionForm As Boolean = False)
         ' This call is required by the designer.
@@ -21,6 +23,8 @@ Public Class OrderLoginAndPassword
         Try
             ' The login name is saved before the check, so a rejected name is still remembered.
             SaveSetting("CalvezaPro", "Config", "OrderLoginName", txtLogin.Text)
+            _login = txtLogin.Text
+            _password = txtPassword.Text
             UpdateWaiting(True)
             Task.Factory.StartNew(Sub()
                                       GetClientDataByLoginAndPassword()
@@ -57,6 +61,7 @@ Public Class OrderLoginAndPassword
         pcbWaiting.Visible = isWaiting
         txtLogin.Enabled = Not isWaiting
         txtPassword.Enabled = Not isWaiting
+        btnNext.Enabled = Not isWaiting
         lblMessage.Visible = False
     End Sub
 
@@ -66,7 +71,7 @@ Public Class OrderLoginAndPassword
     Private Function GetClientDataByLoginAndPassword() As Boolean
         Me.Client = Nothing
         Try
-            Dim xml As String = DAL.GetClientDataByLoginAndPassword(txtLogin.Text, txtPassword.Text)
+            Dim xml As String = DAL.GetClientDataByLoginAndPassword(_login, _password)
             ' This empty Client marks "server replied". A reply without a Client element leaves it
             ' unpopulated, which the caller reports as a wrong login.
             Me.Client = New Client
