@@ -102,7 +102,7 @@ Partial Public Class OrderWizard
                         txtPhone.Text = ud.Tel1
                         txtCell.Text = ud.Cell1
                         SaveSetting("CalvezaPro", "Config", "Email", txtEmail.Text)
-                        SaveSetting("CalvezaPro", "Config", "Pwd", EnCodeUTF32(txtPassword.Text))
+                        If flagSavePassword Then SaveSetting("CalvezaPro", "Config", "Pwd", EnCodeUTF32(txtPassword.Text))
                     End If
                 End If
             Case 3
@@ -140,7 +140,7 @@ Partial Public Class OrderWizard
                     con = New DBConnection()
                     con.UpdateClient(ud)
                     SaveSetting("CalvezaPro", "Config", "Email", txtEmail.Text)
-                    SaveSetting("CalvezaPro", "Config", "Pwd", EnCodeUTF32(txtPassword.Text))
+                    If flagSavePassword Then SaveSetting("CalvezaPro", "Config", "Pwd", EnCodeUTF32(txtPassword.Text))
                     CalcPrice()
                 End If
             Case 4
