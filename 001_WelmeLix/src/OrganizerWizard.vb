@@ -50,9 +50,11 @@ Public Class OrganizerWizard
 
         For idx = 0 To m_backgroundsList.GetCount() - 1
             Try
-                ' An image that fails to load is skipped without an error.
+                ' An image that fails to load is replaced by a blank one, so image indices stay
+                ' aligned with the list items.
                 ILBackgrounds.Images.Add(m_backgroundsList.GetImage(idx))
             Catch ex As Exception
+                ILBackgrounds.Images.Add(New Bitmap(ILBackgrounds.ImageSize.Width, ILBackgrounds.ImageSize.Height))
             End Try
         Next
 
@@ -60,6 +62,7 @@ Public Class OrganizerWizard
             Try
                 ILBackgrounds.Images.Add(m_myBackgroundsList.GetImage(idx))
             Catch ex As Exception
+                ILBackgrounds.Images.Add(New Bitmap(ILBackgrounds.ImageSize.Width, ILBackgrounds.ImageSize.Height))
             End Try
         Next
 
