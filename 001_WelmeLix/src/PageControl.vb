@@ -102,7 +102,9 @@ Public Class PageControl
         sFormat.LineAlignment = StringAlignment.Center
         sFormat.Alignment = StringAlignment.Center
         g.TextRenderingHint = System.Drawing.Text.TextRenderingHint.AntiAlias
-        g.DrawString(TRE("Drop Background Here"), New Font("Arial", 17), New SolidBrush(Color.Black), New RectangleF(0, 0, w, h), sFormat)
+        Using f As New Font("Arial", 17), b As New SolidBrush(Color.Black)
+            g.DrawString(TRE("Drop Background Here"), f, b, New RectangleF(0, 0, w, h), sFormat)
+        End Using
         g.Dispose()
         g = Nothing
 
@@ -449,7 +451,7 @@ Public Class PageControl
             item = templateSet(i)
             item.RefreshEffects()
         Next
-        For i = 1 To templateForegroundCount - 1 ' User templates
+        For i = 1 To templateForegroundCount ' User templates
             item = templateForegroundSet(i)
             item.RefreshEffects()
         Next
@@ -606,6 +608,7 @@ Public Class PageControl
             ' pgeSide 2 returns False with nothing added, after the dialog values have been copied
             ' out to the ByRef arguments. A cancelled dialog returns True.
             If pgeSide = 2 Then
+                dlg.Dispose()
                 Return False
             End If
             Dim tw As Single
@@ -928,7 +931,7 @@ Public Class PageControl
             If p.IsSelected AndAlso p.GetID = PageElementsType.TemplateType Then p.TemplatesZoom(z)
 
         Next
-        For i = 1 To templateForegroundCount - 1
+        For i = 1 To templateForegroundCount
             p = templateForegroundSet(i)
             If p.IsSelected AndAlso p.GetID = PageElementsType.ForegroundType Then p.TemplatesZoom(z)
 
@@ -1134,7 +1137,7 @@ Public Class PageControl
             p = templateSet(i)
             p.Selected(True)
         Next
-        For i = 1 To templateForegroundCount - 1
+        For i = 1 To templateForegroundCount
             p = templateForegroundSet(i)
             p.Selected(True)
         Next
@@ -1155,7 +1158,7 @@ Public Class PageControl
             p = templateSet(i)
             If r.IntersectsWith(p.GetRectangle()) Then p.Selected(True) Else p.Selected(False)
         Next
-        For i = 1 To templateForegroundCount - 1
+        For i = 1 To templateForegroundCount
             p = templateForegroundSet(i)
             If r.IntersectsWith(p.GetRectangle()) Then p.Selected(True) Else p.Selected(False)
         Next
@@ -1693,7 +1696,7 @@ Public Class PageControl
                 t.SetEffectsType(e)
             End If
         Next
-        For i = 1 To templateForegroundCount - 1
+        For i = 1 To templateForegroundCount
             t = templateForegroundSet(i)
             If t.IsSelected Then
                 t.SetEffectsType(e)
@@ -1723,7 +1726,7 @@ Public Class PageControl
                 End If
 
             Next
-            For i = 1 To templateForegroundCount - 1
+            For i = 1 To templateForegroundCount
                 t = templateForegroundSet(i)
                 If t.IsSelected Then
                     t.SetImageView(s, True)
@@ -1820,7 +1823,7 @@ Public Class PageControl
                 t = templateSet(i)
                 If t.IsSelected Then t.Set3D(flag)
             Next
-            For i = 1 To templateForegroundCount - 1
+            For i = 1 To templateForegroundCount
                 t = templateForegroundSet(i)
                 If t.IsSelected() Then t.Set3D(flag)
             Next
@@ -1829,7 +1832,7 @@ Public Class PageControl
                 t = templateSet(i)
                 If t.Index = index OrElse (t.Index <> 0 AndAlso t.IsSelected) Then t.Set3D(flag)
             Next
-            For i = 1 To templateForegroundCount - 1
+            For i = 1 To templateForegroundCount
                 t = templateForegroundSet(i)
                 If t.Index = index OrElse t.IsSelected() Then t.Set3D(flag)
             Next
@@ -2007,6 +2010,7 @@ Public Class PageControl
             p = templateSet(i)
             If p.IsSelected Then
                 _ZOrder(i, z)
+                If z = pageOrder.BringForward Then i += 1
             End If
         Next
 
@@ -2022,7 +2026,7 @@ Public Class PageControl
         ' Every element is counted, selected or not: foreground elements when any exist, otherwise
         ' ordinary frames.
         If Me.IsForeground() Then
-            For i = 1 To templateForegroundCount - 1
+            For i = 1 To templateForegroundCount
                 p = templateForegroundSet(i)
                 If p.IsVertical Then
                     vert = vert + 1
