@@ -146,6 +146,7 @@ Public Class PaintControl
             PrevPicBitMap.Dispose()
             PrevPicBitMap = Nothing
         End If
+        Timer1.Enabled = False
         If lblOpening IsNot Nothing Then
             lblOpening.Dispose()
             lblOpening = Nothing
@@ -597,6 +598,7 @@ Public Class PaintControl
     Public Sub ReloadImage()
         ' If no file with the same base name and another extension exists, or the folder cannot be
         ' read, the old path comes back unchanged.
+        If mDstPath Is Nothing Then Return
         Dim NewPath As String = SearchNewPhShFile(mDstPath)
         Dim ext As String = Path.GetExtension(NewPath).ToLower
         If (ext = ".jpg") Or (ext = ".jpeg") Or (ext = ".bmp") Or (ext = ".gif") Or (ext = ".frg") Or (ext = ".tif") Or (ext = ".tiff") Or (ext = ".png") Or (ext = ".pfx") Then
@@ -617,6 +619,11 @@ Public Class PaintControl
     End Sub
 
     Private Sub InitPH()
+        If lblOpening IsNot Nothing Then
+            Dim OldFont As Font = lblOpening.Font
+            lblOpening.Dispose()
+            OldFont.Dispose()
+        End If
         lblOpening = New Label
         lblOpening.Visible = False
         lblOpening.Width = 277
