@@ -88,6 +88,8 @@ Public Class PaintToolForm
             mPaintPicture = Nothing
         End If
 
+        mWacom = Nothing
+
         MyBase.Dispose()
     End Sub
 
