@@ -261,6 +261,9 @@ Partial Module ImageClasses
 
         End Sub
         Public Sub SetCenterVisible()
+            If pbDragCenter.Image IsNot Nothing Then
+                pbDragCenter.Image.Dispose()
+            End If
             pbDragCenter.Image = Nothing
             ' On frames of 20 px or less the handle is still shown and still catches the mouse,
             ' but without its picture.
