@@ -76,9 +76,8 @@ Public Class PropertiesPage
         ' The trailing backslash is ensured first, so choosing C:\Photos gives
         ' C:\Photos\Projects\.
         FBD.SelectedPath = FBD.SelectedPath & "Projects\"
-        projectPath = FBD.SelectedPath
-        txtProjectPath.Text = projectPath
-        ToolTip1.SetToolTip(txtProjectPath, projectPath)
+        txtProjectPath.Text = FBD.SelectedPath
+        ToolTip1.SetToolTip(txtProjectPath, txtProjectPath.Text)
     End Sub
 
     Public Sub New()
