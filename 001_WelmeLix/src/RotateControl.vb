@@ -120,17 +120,17 @@ Public Class RotateControl
     Private Sub cpiTurnLeft_MouseDown() Handles cpiTurnLeft.MouseDown
         ' Adding 360 keeps the sum from going negative before Mod. For example, 30° becomes (30 -
         ' 90 + 360) Mod 360 = 300°.
-        txtAngle.Text = Math.Abs((CInt(txtAngle.Text) - 90 + 360)) Mod 360
+        txtAngle.Text = Math.Abs((CInt(Val(txtAngle.Text)) - 90 + 360)) Mod 360
         cpiTurnLeft.InitLocation(False)
     End Sub
 
     Private Sub cpiTurnRight_MouseDown() Handles cpiTurnRight.MouseDown
-        txtAngle.Text = Math.Abs((CInt(txtAngle.Text) + 90 + 360)) Mod 360
+        txtAngle.Text = Math.Abs((CInt(Val(txtAngle.Text)) + 90 + 360)) Mod 360
         cpiTurnRight.InitLocation(False)
     End Sub
 
     Private Sub cpiTurnOver_MouseDown() Handles cpiTurnOver.MouseDown
-        txtAngle.Text = Math.Abs((CInt(txtAngle.Text) + 180 + 360)) Mod 360
+        txtAngle.Text = Math.Abs((CInt(Val(txtAngle.Text)) + 180 + 360)) Mod 360
         cpiTurnOver.InitLocation(False)
     End Sub
 
@@ -184,7 +184,7 @@ Public Class RotateControl
         mRotation.RotateApply(_PictureBitMap)
         ' Quarter turns keep the source path. Any other angle changes the extension to .pfx
         ' through the ByRef argument.
-        Select Case CInt(txtAngle.Text)
+        Select Case If(IsNumeric(txtAngle.Text), CInt(txtAngle.Text), CInt(mRotation.mAngle))
             Case 0, 90, 180, 270, 360
             Case Else
                 _SrcPath = IO.Path.GetDirectoryName(_SrcPath) & "\" & IO.Path.GetFileNameWithoutExtension(_SrcPath) & ".pfx"
