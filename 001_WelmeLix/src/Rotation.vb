@@ -14,6 +14,8 @@ Partial Module ImageClasses
         Private ifFlipX As Boolean
         Private ifFlipY As Boolean
         Private prev_Ang As Double
+        Private RotateCursor As Cursor
+        Private GrabCursor As Cursor
 
         Private TemplatesArray As ArrayList
         Private isDrawTemplates As Boolean
@@ -159,14 +161,18 @@ L0:
             ' from 359 to 1 gives -358, and mAngle - 358 + 360 is mAngle + 2.
             Dim diffAngle As Double = cur_Ang - prev_Ang
             If e.Button = Windows.Forms.MouseButtons.Left Then
-                Dim strm As New MemoryStream(My.Resources.ROTATE)
-                _cur = New Cursor(strm)
+                If RotateCursor Is Nothing Then
+                    Dim strm As New MemoryStream(My.Resources.ROTATE)
+                    RotateCursor = New Cursor(strm)
+                End If
+                _cur = RotateCursor
                 Rotate(mAngle + Math.Round(diffAngle))
                 ' The previous angle is advanced only while dragging. MouseDown resets it so a new
                 ' drag starts with no jump.
                 prev_Ang = cur_Ang
             Else
-                _cur = New Cursor(Me.GetType, "grab.cur")
+                If GrabCursor Is Nothing Then GrabCursor = New Cursor(Me.GetType, "grab.cur")
+                _cur = GrabCursor
             End If
         End Sub
 
@@ -217,9 +223,9 @@ L0:
             Cords.Y = sender.Height / 2
             If e.X <> Cords.X Then
                 If e.X > Cords.X And e.Y < Cords.Y Then Angle = CSng(Math.Atan((e.X - Cords.X) / (Cords.Y - e.Y)) / (4 * Math.Atan(1) / 180))
-                If e.X > Cords.X And e.Y > Cords.Y Then Angle = CSng(Math.Atan((e.Y - Cords.Y) / (e.X - Cords.X)) / (4 * Math.Atan(1) / 180) + 90)
+                If e.X > Cords.X And e.Y >= Cords.Y Then Angle = CSng(Math.Atan((e.Y - Cords.Y) / (e.X - Cords.X)) / (4 * Math.Atan(1) / 180) + 90)
                 If e.X < Cords.X And e.Y > Cords.Y Then Angle = CSng(Math.Atan((Cords.X - e.X) / (e.Y - Cords.Y)) / (4 * Math.Atan(1) / 180) + 180)
-                If e.X < Cords.X And e.Y < Cords.Y Then Angle = CSng(Math.Atan((Cords.Y - e.Y) / (Cords.X - e.X)) / (4 * Math.Atan(1) / 180) + 270)
+                If e.X < Cords.X And e.Y <= Cords.Y Then Angle = CSng(Math.Atan((Cords.Y - e.Y) / (Cords.X - e.X)) / (4 * Math.Atan(1) / 180) + 270)
             Else
                 If e.Y < Cords.Y Then
                     Angle = 0
