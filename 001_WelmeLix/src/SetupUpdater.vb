@@ -4,6 +4,7 @@ Imports System.Configuration
 Imports System.Net
 Imports System.IO
 Imports System.Reflection
+Imports System.Runtime.InteropServices
 Imports WindowsInstaller
 
 ''' <summary>
@@ -150,8 +151,9 @@ Public Class SetupUpdater
                 Dim filePath As String = GetDownloadMsiPath(srcAddress, workDir)
 
                 Dim localFile = If(Path.GetExtension(srcAddress) = ".zip", Path.Combine(Path.GetDirectoryName(filePath), Path.GetFileNameWithoutExtension(filePath) & ".zip"), filePath)
-                Dim client As New WebClient()
-                client.DownloadFile(srcAddress, localFile)
+                Using client As New WebClient()
+                    client.DownloadFile(srcAddress, localFile)
+                End Using
 
                 filePath = GetDownloadMsiPath(srcAddress, workDir)
                 If File.Exists(filePath) Then
@@ -192,7 +194,8 @@ Public Class SetupUpdater
         If Not String.IsNullOrEmpty(updateFile) Then
             ' If update file had ".msi" extension, reads the "ProductVersion" property in it.
             If Path.GetExtension(updateFile) = ".msi" Then
-                Return GetMsiProperty(updateFile, "ProductVersion") + ".0"
+                Dim productVersion As String = GetMsiProperty(updateFile, "ProductVersion")
+                Return If(String.IsNullOrEmpty(productVersion), String.Empty, productVersion + ".0")
             Else
                 ' Otherwise reads the version string from the ".txt" file of the same name.
                 Dim textPath As String = Path.Combine(Path.GetDirectoryName(updateFile), Path.GetFileNameWithoutExtension(updateFile) + ".txt")
@@ -211,14 +214,16 @@ Public Class SetupUpdater
 
     Private Shared Function GetMsiProperty(ByVal msiFile As String, ByVal [property] As String) As String ' Reads a property value from the *.msi file.
         Dim result As String = String.Empty
+        Dim database As WindowsInstaller.Database = Nothing
+        Dim view As WindowsInstaller.View = Nothing
         Try
             Dim installerType As Type
             installerType = Type.GetTypeFromProgID("WindowsInstaller.Installer")
             Dim installerObject As Object = Activator.CreateInstance(installerType)
             Dim installer As Installer = TryCast(installerObject, Installer)
-            Dim database As WindowsInstaller.Database = installer.OpenDatabase(msiFile, 0) 'msiOpenRor: Read-only is 0 according to Microsoft doc
+            database = installer.OpenDatabase(msiFile, 0) 'msiOpenRor: Read-only is 0 according to Microsoft doc
             Dim sql As String = "SELECT Value FROM Property WHERE Property=?"
-            Dim view = database.OpenView(sql)
+            view = database.OpenView(sql)
             Dim parameters As WindowsInstaller.Record = installer.CreateRecord(1)
             parameters.StringData(1) = [property]
             view.Execute(parameters)
@@ -227,6 +232,17 @@ Public Class SetupUpdater
                 result = record.StringData(1)
             End If
         Catch ex As Exception
+        Finally
+            If view IsNot Nothing Then
+                Try
+                    view.Close()
+                Catch
+                End Try
+                Marshal.ReleaseComObject(view)
+            End If
+            If database IsNot Nothing Then
+                Marshal.ReleaseComObject(database)
+            End If
         End Try
         Return result
     End Function
@@ -265,7 +281,7 @@ Public Class SetupUpdater
             If parts.Length > 1 Then minorVersion = Integer.Parse(parts(1))
             If parts.Length > 2 Then buildNumber = Integer.Parse(parts(2))
             If parts.Length > 3 Then revisionNumber = Integer.Parse(parts(3))
-            result = Long.Parse(((majorVersion * 1000).ToString() + (minorVersion * 100).ToString()) + (buildNumber * 10).ToString() + revisionNumber.ToString())
+            result = ((CLng(majorVersion) * 100000L + minorVersion) * 100000L + buildNumber) * 100000L + revisionNumber
         Catch
         End Try
         Return result
