@@ -59,7 +59,9 @@ Public Class Splash
     Private Sub Splash_Paint(ByVal sender As System.Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Me.Paint
         If logo Is Nothing Then Exit Sub
         e.Graphics.DrawImage(logo, 0, 0, Me.Width, Me.Height)
-        e.Graphics.DrawString(TRE(msg), New Font("Arial", 9.75!, FontStyle.Bold), b, x1, y1)
-        e.Graphics.DrawString(TRE("Version") & " " & Reflection.Assembly.GetExecutingAssembly().GetName().Version.ToString(), New Font("Arial", 9.75!, FontStyle.Bold), b, x2, y2)
+        Using f As New Font("Arial", 9.75!, FontStyle.Bold)
+            e.Graphics.DrawString(TRE(msg), f, b, x1, y1)
+            e.Graphics.DrawString(TRE("Version") & " " & Reflection.Assembly.GetExecutingAssembly().GetName().Version.ToString(), f, b, x2, y2)
+        End Using
     End Sub
 End Class
