@@ -106,17 +106,20 @@ Public Class TemplateControl
         ' Alt is masked out, so Alt+C, Alt+M and Alt+R also match. Shift or Control make the keys
         ' unequal. C and M are tested before the index check, so they apply to index 0 as well.
         If (k And (Not Keys.Alt)) = Keys.C Then
-            c.Cursor = New Cursor(Me.GetType(), "ChangeImages.CUR")
+            Static mChangeCursor As New Cursor(Me.GetType(), "ChangeImages.CUR")
+            c.Cursor = mChangeCursor
             Return 12
         End If
         If (k And (Not Keys.Alt)) = Keys.M Then
-            c.Cursor = New Cursor(Me.GetType(), "grabbing.cur")
+            Static mGrabCursor As New Cursor(Me.GetType(), "grabbing.cur")
+            c.Cursor = mGrabCursor
             Return 9
         End If
 
         If Index > 0 Then
             If (k And (Not Keys.Alt)) = Keys.R Then
-                c.Cursor = New Cursor(Me.GetType(), "ROTATE.CUR")
+                Static mRotateCursor As New Cursor(Me.GetType(), "ROTATE.CUR")
+                c.Cursor = mRotateCursor
                 ' rotateManualFlag makes DrawTemplateRotatedAroundCenter draw the rotate marker
                 ' instead of the corner handles.
                 rotateManualFlag = True
@@ -280,7 +283,10 @@ Public Class TemplateControl
                 ' The heart is a glyph from this symbol font. The FontFamily constructor throws if
                 ' the font is not installed.
                 Dim ff As New FontFamily("Bookshelf Symbol 7")
-                mShape.AddString("w", ff, CInt(FontStyle.Regular), 1.0F, New PointF(0, 0), New StringFormat())
+                Dim sf As New StringFormat()
+                mShape.AddString("w", ff, CInt(FontStyle.Regular), 1.0F, New PointF(0, 0), sf)
+                sf.Dispose()
+                ff.Dispose()
                 'Scale to fit drawing rectangle
                 Dim mScaleMatrix As New Drawing2D.Matrix()
                 Dim bounds As RectangleF = mShape.GetBounds()
@@ -290,6 +296,7 @@ Public Class TemplateControl
                 mScaleMatrix.Scale(tW / bounds.Width, tH / bounds.Height, MatrixOrder.Append)
                 mScaleMatrix.Translate(tX, tY, MatrixOrder.Append)
                 mShape.Transform(mScaleMatrix)
+                mScaleMatrix.Dispose()
             Case TemplatesShape.Diamond
                 ' The \ operator converts its Single operands to Long first, so the diamond's
                 ' midpoints fall on whole units. For example, tH = 101.6 gives 102 \ 2 = 51.
@@ -730,7 +737,7 @@ Public Class TemplateControl
         End If
         If flagGrid Then
             ' The grid spacing of 15 model units is converted to screen units by the zoom.
-            Dim g = New Rectangle(CInt(shift), 0, CInt(shift + tW), CInt(tH))
+            Dim g = New Rectangle(CInt(shift), 0, CInt(tW), CInt(tH))
             ControlPaint.DrawGrid(e.Graphics, g, New Size(CInt(15 / zx), CInt(15 / zy)), Color.FromArgb(250, 250, 250, 250))
         End If
         e.Graphics.ResetTransform()
@@ -1231,6 +1238,8 @@ Public Class TemplateControl
                         If resY < m_fileNameBMPSave.Height Then resX = -1
                     End If
                 Catch ex As Exception
+                    resX = -1
+                    flagLowres = -1
                 End Try
                 RefreshCropSize()
                 RefreshEffects()
