@@ -14,6 +14,7 @@ Public Class TextControl
     Private WithEvents pbPicture As PictureBox
     Private isGrid As Boolean, isGridStep As Boolean
     Private isInitializing As Boolean, isSampleColor As Boolean
+    Private mPointCursor As Cursor = Nothing
 
 
     Private lblLoading As Label = Nothing
@@ -73,11 +74,13 @@ Public Class TextControl
                 OriginalSize.Height = PictureBitMap.Height
             End If
 
-            rbPicture.Checked = True
+            If Not (OriginlBitMap Is Nothing) Then OriginlBitMap.Dispose()
             OriginlBitMap = PictureBitMap.Clone()
             ' Keeps a copy of the displayed image, which SetOriginal restores when the Picture
             ' background is chosen again.
+            If Not (LROrignBitMap Is Nothing) Then LROrignBitMap.Dispose()
             LROrignBitMap = pbPicture.Image.Clone()
+            rbPicture.Checked = True
 
         Else
             If TemplatesArray Is Nothing Then
@@ -539,7 +542,7 @@ Public Class TextControl
                 ' Folds any typed angle into 0..359. For example, -90 becomes 270 and 450 becomes
                 ' 90. Writing the folded text re-enters this handler. The second pass gets the
                 ' same value back, so the recursion stops there.
-                txbTextAngle.Text = Math.Abs(CInt(txbTextAngle.Text) + 360) Mod 360
+                txbTextAngle.Text = ((CInt(txbTextAngle.Text) Mod 360) + 360) Mod 360
                 ' The scroll bar runs opposite to the angle (value = 359 - angle), so angle 0 is
                 ' bar value 359 and angle 359 is bar value 0. Both stay inside the bar's -1..360
                 ' range.
@@ -783,10 +786,14 @@ L0:
                     chbOutLine.Checked = True
                     _value = CInt(mTextImage.OutlineWidth / 5)
                     If _value >= trbOutlineWidth.Minimum And _value <= trbOutlineWidth.Maximum Then trbOutlineWidth.Value = _value
+                Else
+                    chbOutLine.Checked = False
                 End If
 
                 If mTextImage.isEmboss = True Then
                     chbEmboss.Checked = True
+                Else
+                    chbEmboss.Checked = False
                 End If
 
                 ' Record(17) holds the font colour as an ARGB integer. Its alpha is turned back
@@ -800,6 +807,9 @@ L0:
                     cbContourColor.Enabled = True
                     _value = CInt(mTextImage.ContourLineWidth / 5)
                     If _value >= trbContourlineWidth.Minimum And _value <= trbContourlineWidth.Maximum Then trbContourlineWidth.Value = _value
+                Else
+                    chbContourLine.Checked = False
+                    cbContourColor.Enabled = False
                 End If
 
                 ' An angle of 0 is not written, so the box keeps its current text in that case.
@@ -1122,6 +1132,7 @@ L0:
             ' restores the copy.
             g = Graphics.FromImage(pbPicture.Image)
             g.Clear(BackGrndColor)
+            g.Dispose()
             pbPicture.Refresh()
         End If
 
@@ -1135,6 +1146,7 @@ L0:
 
         g = Graphics.FromImage(PictureBitMap)
         g.Clear(BackGrndColor)
+        g.Dispose()
 
         Application.DoEvents()
 
@@ -1252,7 +1264,8 @@ L0:
                 If mTextRuler.isOnVGuide = False And mTextRuler.isOnHGuide = False Then
                     If isSampleColor = True Then
                         ' Loads POINT.ICO as a resource stored next to this type.
-                        pbPicture.Cursor = New Cursor(Me.GetType(), "POINT.ICO")
+                        If mPointCursor Is Nothing Then mPointCursor = New Cursor(Me.GetType(), "POINT.ICO")
+                        pbPicture.Cursor = mPointCursor
                     Else
                         If Not (mTextImage.InRotateZone) Then
                             pbPicture.Cursor = Cursors.Default
