@@ -25,6 +25,7 @@ Public Class TextEditControl
     End Sub
 
     Private ifInitializing As Boolean = False
+    Private lastFont As Font = Nothing
     Private Sub TextEditForm_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         ifInitializing = True
         txtText.Text = Scription
@@ -44,7 +45,7 @@ Public Class TextEditControl
     Private Sub InitializeFont()
         With cbxFont
             .ReloadFonts()
-            .Text = "Arial"
+            .Text = FontName
         End With
     End Sub
 
@@ -70,6 +71,8 @@ Public Class TextEditControl
 
         FontStyles = myFontStyle
         txtText.Font = myFont
+        If lastFont IsNot Nothing Then lastFont.Dispose()
+        lastFont = myFont
         FontName = cbxFont.Text
         Scription = txtText.Text
         isRightToLeft = txtText.RightToLeft = RightToLeft.Yes
@@ -224,6 +227,7 @@ Public Class TextEditControl
 
         tsbLTR.Checked = Not isRightToLeft
         tsbRTL.Checked = isRightToLeft
+        txtText.RightToLeft = If(isRightToLeft, RightToLeft.Yes, RightToLeft.No)
 
         If StringAlign = StringAlignment.Center Then
             tsbAlignCenter.Checked = True
