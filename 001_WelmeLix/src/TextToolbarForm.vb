@@ -134,7 +134,9 @@ Public Class TextToolbarForm
         If tsbItalic.Checked Then fontstl = fontstl Or FontStyle.Italic
         If tsbUnderline.Checked Then fontstl = fontstl Or FontStyle.Underline
         Dim newFont As Font = New Font(cbxFont.Text, txtText.Font.Size, fontstl, GraphicsUnit.Point)
+        Dim oldFont As Font = txtText.Font
         txtText.Font = newFont
+        If txtText.Parent IsNot Nothing AndAlso oldFont IsNot txtText.Parent.Font Then oldFont.Dispose()
     End Sub
     Private Sub cbxFont_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cbxFont.SelectedIndexChanged
         UpdateData()
