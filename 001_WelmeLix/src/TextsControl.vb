@@ -28,6 +28,7 @@ Public Class TextsControl
     Private stringFormat As New StringFormat
     Private mPen As New Pen(Color.Blue, 1)
     Private mFontBrush As Brush = Brushes.Black
+    Private Shared mRotateCursor As Cursor = Nothing
 
     Sub New(ByVal t As TextProperty)
 
@@ -81,7 +82,8 @@ Public Class TextsControl
             ' Alt is masked off, so R and Alt+R both enter rotate mode, but Ctrl+R or Shift+R do
             ' not. Rotate mode returns 11 wherever the pointer is, without hit testing.
             If (k And Not Keys.Alt) = Keys.R Then
-                c.Cursor = New Cursor(Me.GetType(), "ROTATE.CUR")
+                If mRotateCursor Is Nothing Then mRotateCursor = New Cursor(Me.GetType(), "ROTATE.CUR")
+                c.Cursor = mRotateCursor
                 rotateManualFlag = True
                 Return 11
             End If
@@ -195,20 +197,21 @@ Public Class TextsControl
         Else
             ' Marks are 20 long to match the 20-unit hit squares in SetCursor.
             If m_selected Then
-                g.DrawLine(New Pen(Color.ForestGreen, 5), tX, tY + 20, tX, tY)
-                g.DrawLine(New Pen(Color.ForestGreen, 5), tX, tY, tX + 20, tY)
-                g.DrawLine(New Pen(Color.ForestGreen, 5), tX + tW - 20, tY, tX + tW, tY)
-                g.DrawLine(New Pen(Color.ForestGreen, 5), tX + tW, tY, tX + tW, tY + 20)
+                Static markPen As New Pen(Color.ForestGreen, 5)
+                g.DrawLine(markPen, tX, tY + 20, tX, tY)
+                g.DrawLine(markPen, tX, tY, tX + 20, tY)
+                g.DrawLine(markPen, tX + tW - 20, tY, tX + tW, tY)
+                g.DrawLine(markPen, tX + tW, tY, tX + tW, tY + 20)
 
-                g.DrawLine(New Pen(Color.ForestGreen, 5), tX + tW, tY + tH - 20, tX + tW, tY + tH)
-                g.DrawLine(New Pen(Color.ForestGreen, 5), tX + tW, tY + tH, tX + tW - 20, tY + tH)
-                g.DrawLine(New Pen(Color.ForestGreen, 5), tX + 20, tY + tH, tX, tY + tH)
-                g.DrawLine(New Pen(Color.ForestGreen, 5), tX, tY + tH, tX, tY + tH - 20)
+                g.DrawLine(markPen, tX + tW, tY + tH - 20, tX + tW, tY + tH)
+                g.DrawLine(markPen, tX + tW, tY + tH, tX + tW - 20, tY + tH)
+                g.DrawLine(markPen, tX + 20, tY + tH, tX, tY + tH)
+                g.DrawLine(markPen, tX, tY + tH, tX, tY + tH - 20)
 
-                g.DrawLine(New Pen(Color.ForestGreen, 5), tX + tW / 2 - 10, tY, tX + tW / 2 + 10, tY)
-                g.DrawLine(New Pen(Color.ForestGreen, 5), tX + tW, tY + tH / 2 - 10, tX + tW, tY + tH / 2 + 10)
-                g.DrawLine(New Pen(Color.ForestGreen, 5), tX + tW / 2 - 10, tY + tH, tX + tW / 2 + 10, tY + tH)
-                g.DrawLine(New Pen(Color.ForestGreen, 5), tX, tY + tH / 2 - 10, tX, tY + tH / 2 + 10)
+                g.DrawLine(markPen, tX + tW / 2 - 10, tY, tX + tW / 2 + 10, tY)
+                g.DrawLine(markPen, tX + tW, tY + tH / 2 - 10, tX + tW, tY + tH / 2 + 10)
+                g.DrawLine(markPen, tX + tW / 2 - 10, tY + tH, tX + tW / 2 + 10, tY + tH)
+                g.DrawLine(markPen, tX, tY + tH / 2 - 10, tX, tY + tH / 2 + 10)
             End If
         End If
         m.Dispose()
@@ -271,6 +274,7 @@ Public Class TextsControl
                     dy -= (m_fontSize * 0.05 / sX)
             End Select
             g.DrawString(tString, font, mShadowBrush, New RectangleF(dx, dy, tW, tH), stringFormat)
+            mShadowBrush.Dispose()
         End If
         g.DrawString(tString, font, mFontBrush, New RectangleF(tX, tY, tW, tH), stringFormat)
         font.Dispose()
