@@ -46,6 +46,7 @@ Public Class Undoing
          If Ind >= 0 Then
             Dim ResBMP As Bitmap = Me.SaveBMPArray(Ind).Clone()
             Me.SaveBMPArray(Ind).Dispose()
+            If (Me.isLastActionSaving) Then Me.SaveBMPArray(Ind + 1).Dispose()
             ' The returned entry and everything above it are dropped. For example, [A,B,C] after a
             ' save returns B and leaves [A].
             If (Ind > 0) And (Me.SaveBMPArray.Length > 1) Then
