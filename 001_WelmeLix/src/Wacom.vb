@@ -123,7 +123,7 @@ Public Class Wacom
 		Return Tablet.Context.CursorIsInverted
 	End Function					'...end IsInverted
 	Private Function ChoseFunction(ByVal X As Integer, ByVal Y As Integer) As Functions
-		' A zero-size zone makes the division overflow on the Integer assignment; any error yields
+		' A zero-size zone makes the division fail; any error yields
 		' None.
 		On Error GoTo ERR_HANDLER
 		Dim i, j, n, m As Integer
@@ -131,18 +131,18 @@ Public Class Wacom
 		If (X > LeftMatrixLocation.X) And (Y > LeftMatrixLocation.Y) Then
 			m = TabletMatrix_Left.GetLength(1)
 			n = TabletMatrix_Left.GetLength(0)
-			' The quotient is rounded when assigned to Integer, so points near the far edge can
+			' The quotient is truncated, so points on the far edge can
 			' reach m or n; the bounds check then leaves None.
-			i = (m * (X - LeftMatrixLocation.X)) / LeftMatrixSize.Width
+			i = (m * (X - LeftMatrixLocation.X)) \ LeftMatrixSize.Width
 			' Rows count down from the top, so Y equal to OutputExtentY is row 0.
-			j = (n * (Tablet.Context.OutputExtentY - Y - LeftMatrixLocation.Y)) / LeftMatrixSize.Height
+			j = (n * (Tablet.Context.OutputExtentY - Y - LeftMatrixLocation.Y)) \ LeftMatrixSize.Height
 			If (i < m) And (j < n) Then ChoseFunction = TabletMatrix_Left(j, i)
 		ElseIf (X < LeftMatrixLocation.X) And (X > BottomMatrixLocation.X) And (Y < BottomMatrixLocation.Y) Then
 			m = TabletMatrix_Bottom.GetLength(1)
 			n = TabletMatrix_Bottom.GetLength(0)
-			i = (m * (X - BottomMatrixLocation.X)) / BottomMatrixSize.Width
+			i = (m * (X - BottomMatrixLocation.X)) \ BottomMatrixSize.Width
 			' Rows count down from Y equal to BottomMatrixLocation.Y.
-			j = (n * (BottomMatrixLocation.Y - Y)) / BottomMatrixSize.Height
+			j = (n * (BottomMatrixLocation.Y - Y)) \ BottomMatrixSize.Height
 			If (i < m) And (j < n) Then ChoseFunction = TabletMatrix_Bottom(j, i)
 		End If
 		Exit Function
