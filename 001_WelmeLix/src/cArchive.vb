@@ -44,6 +44,7 @@ Public Class cArchive
         ' Get file information from the main archive file, and 
         ' populate the collection of file information objects
         Dim fFileStream As New System.IO.FileStream(sArchivePath, IO.FileMode.Open, IO.FileAccess.Read)
+        Try
         Dim aBinaryReader As New System.IO.BinaryReader(fFileStream)
         Dim sBuffer As String
         Dim iIndex As System.IO.StreamReader
@@ -94,6 +95,9 @@ Public Class cArchive
         iIndex.Close()
         iIndex = Nothing
         aBinaryReader = Nothing
+        Finally
+            fFileStream.Close()
+        End Try
         fFileStream = Nothing
     End Sub
 
@@ -104,7 +108,7 @@ Public Class cArchive
         Dim aBinaryWriter As System.IO.BinaryWriter
         Dim iIndex As IO.StreamWriter
         Dim lIndexStart As Integer = -1
-        Dim lFileIn As System.IO.FileStream
+        Dim lFileIn As System.IO.FileStream = Nothing
         Dim aBinaryReaderIn As System.IO.BinaryReader
         Dim lResult As Integer
         Dim i As Integer
@@ -118,6 +122,7 @@ Public Class cArchive
         ' byte 4.
         lFileOffset = 4
         fFileStream = New System.IO.FileStream(sArchivePath, IO.FileMode.Create)
+        Try
         aBinaryWriter = New System.IO.BinaryWriter(fFileStream)
         aBinaryWriter.Write(lFileOffset)
 
@@ -160,6 +165,10 @@ Public Class cArchive
         aBinaryWriter.Write(lFileOffset)
         aBinaryWriter.Flush()
         aBinaryWriter.Close()
+        Finally
+            If lFileIn IsNot Nothing Then lFileIn.Close()
+            fFileStream.Close()
+        End Try
 
         'Positionned at the end of the content file, write the index.
         WriteIndex(sArchivePath)
