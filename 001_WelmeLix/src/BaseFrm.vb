@@ -465,12 +465,12 @@ Public Class BaseFrm
         Else
             fn = Me.ActiveObject.FileName
         End If
-        ' The style flags combine to Yes/No/Cancel buttons with the exclamation icon:
-        ' AbortRetryIgnore (2) Or OkCancel (1) gives 3, and Critical (16) Or Question (32) gives
-        ' 48. So Yes, No and Cancel are the only answers to handle.
+        ' The style flags combine to Yes/No/Cancel buttons with the question icon:
+        ' AbortRetryIgnore (2) Or OkCancel (1) gives 3. So Yes, No and Cancel are the only answers
+        ' to handle.
         Dim ans As MsgBoxResult = MsgBox(modTranslate.TRE("The Project") & " " & fn & " " & _
          modTranslate.TRE("has changed.") & vbCrLf & vbCrLf & _
-         modTranslate.TRE("Do you want to save the changes?"), MsgBoxStyle.Critical Or MsgBoxStyle.AbortRetryIgnore Or MsgBoxStyle.OkCancel Or MsgBoxStyle.Question, "Photo Room designer")
+         modTranslate.TRE("Do you want to save the changes?"), MsgBoxStyle.AbortRetryIgnore Or MsgBoxStyle.OkCancel Or MsgBoxStyle.Question, "Photo Room designer")
 
         If ans = MsgBoxResult.Cancel Then Return MsgBoxResult.Cancel
         If ans = MsgBoxResult.No Then Return MsgBoxResult.No
