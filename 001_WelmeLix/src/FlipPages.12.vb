@@ -350,13 +350,21 @@ Partial Public Class FlipPages
 
         Next
 
-        ' Renumbers every page and its background template (key 0) so PageIndex matches the page's
-        ' new position.
+        ' Renumbers every page and its templates and foreground items so PageIndex matches the
+        ' page's new position.
+        Dim j As Integer
         For i = 0 To altemp.Count - 1
             pageTemp = CType(altemp(i), PageProperty)
-            mainTempInit = pageTemp.TemplateList(0)
-            mainTempInit.PageIndex = i + 1
-            pageTemp.TemplateList.Item(0) = mainTempInit
+            For j = 0 To pageTemp.TemplateCount
+                mainTempInit = pageTemp.TemplateList(j)
+                mainTempInit.PageIndex = i + 1
+                pageTemp.TemplateList.Item(j) = mainTempInit
+            Next
+            For j = 1 To pageTemp.TemplateForegroundCount
+                mainTempInit = pageTemp.TemplateForegroundList(j)
+                mainTempInit.PageIndex = i + 1
+                pageTemp.TemplateForegroundList.Item(j) = mainTempInit
+            Next
             pageTemp.PageIndex = i + 1
             altemp(i) = pageTemp
         Next
