@@ -235,9 +235,9 @@ Inherits System.Windows.Forms.PictureBox
 
             myReader.Close()
             For i = 0 To myList.Count - 1
-                ' A line kept here occurs exactly once. A line that occurs more than once is
-                ' skipped in every occurrence.
-                If myList.IndexOf(myList(i)) = myList.LastIndexOf(myList(i)) Then
+                ' Only the first occurrence of a line is kept, so a line listed more than once
+                ' gives one row.
+                If myList.IndexOf(myList(i)) = i Then
                     Try
                         myRow = ds.Tables("Recent").NewRow
                         myRow("FileName") = myList(i)
