@@ -145,8 +145,8 @@ Public Class OpenWizard
         End While
         myFile.Close()
         For n = 0 To myList.Count - 1
-            ' A line that occurs more than once is dropped entirely, not kept once.
-            If myList.IndexOf(myList(n)) = myList.LastIndexOf(myList(n)) Then
+            ' A line that occurs more than once is kept once, at its first occurrence.
+            If myList.IndexOf(myList(n)) = n Then
                 Try
                     dRow = dSet1.Tables("Recent").NewRow
                     dRow("FileName") = myList(n)
