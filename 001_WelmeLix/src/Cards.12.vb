@@ -8,8 +8,8 @@ Partial Public Class Cards
     Inherits PictureBox
 
     ''' <summary>
-    ''' Always returns True, so every key that reaches this method is consumed and never passes on
-    ''' to the base class or to a focused child control. Control is tested before Shift and Alt, so
+    ''' Keys listed in a case, including cases with no body, are consumed here; any other key is
+    ''' passed on to default processing. Control is tested before Shift and Alt, so
     ''' any chord that contains Control is handled only in the first branch.
     ''' </summary>
     Protected Overrides Function ProcessCmdKey(ByRef msg As Message, keyData As Keys) As Boolean
@@ -38,14 +38,18 @@ Partial Public Class Cards
 
                 Case Keys.X
 
+                Case Else
+                    Return MyBase.ProcessCmdKey(msg, keyData)
             End Select
         ElseIf ((keyData And Keys.Shift) <> 0) Then
-            ' Repaints after any Shift key, even one with no case.
+            ' Repaints after a listed Shift key, even though its cases do nothing.
             Select Case keyData And Not Keys.Shift ' Фильтр Shift
                 Case Keys.A
 
                 Case Keys.Escape
 
+                Case Else
+                    Return MyBase.ProcessCmdKey(msg, keyData)
             End Select
             Invalidate()
         ElseIf ((keyData And Keys.Alt) <> 0) Then
@@ -63,6 +67,8 @@ Partial Public Class Cards
                 Case Keys.Down
                     pgeLeft.SetTemplatesLocateOffset(0, 1, 1, 1)
                     Me.Invalidate()
+                Case Else
+                    Return MyBase.ProcessCmdKey(msg, keyData)
             End Select
         Else
             ' Matched on the full key value, so only keys without a modifier arrive here.
@@ -139,7 +145,8 @@ Partial Public Class Cards
                 Case Keys.F10 ' effects
                     CMTemplateOpenEffects_Click(Nothing, Nothing)
 
-
+                Case Else
+                    Return MyBase.ProcessCmdKey(msg, keyData)
             End Select
         End If
 
