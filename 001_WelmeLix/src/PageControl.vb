@@ -123,11 +123,13 @@ Public Class PageControl
 
         Dim stringSize As SizeF
         ' The text is measured within 200 by 200 and centred on the background template's size.
-        stringSize = g.MeasureString(TRE("This is the back side of the transparency page!") & vbCrLf & vbCrLf & TRE("Please do not drag anything here!"), New Font("Arial", 17), New SizeF(200, 200))
+        Using f As New Font("Arial", 17), b As New SolidBrush(Color.Black)
+            stringSize = g.MeasureString(TRE("This is the back side of the transparency page!") & vbCrLf & vbCrLf & TRE("Please do not drag anything here!"), f, New SizeF(200, 200))
 
 
-        g.TextRenderingHint = System.Drawing.Text.TextRenderingHint.AntiAlias
-        g.DrawString(TRE("This is the back side of the transparency page!") & vbCrLf & vbCrLf & TRE("Please do not drag anything here!"), New Font("Arial", 17), New SolidBrush(Color.Black), New RectangleF((GetBackgoundTemplate.Width - stringSize.Width) / 2, (GetBackgoundTemplate.Height - stringSize.Height) / 2, 200, 200))
+            g.TextRenderingHint = System.Drawing.Text.TextRenderingHint.AntiAlias
+            g.DrawString(TRE("This is the back side of the transparency page!") & vbCrLf & vbCrLf & TRE("Please do not drag anything here!"), f, b, New RectangleF((GetBackgoundTemplate.Width - stringSize.Width) / 2, (GetBackgoundTemplate.Height - stringSize.Height) / 2, 200, 200))
+        End Using
         g.Dispose()
         g = Nothing
 
