@@ -879,7 +879,7 @@ Public Class TemplateControl
             e.Graphics.ResetClip()
         End If
         If flagGrid Then
-            Dim g = New Rectangle(CInt(shift), 0, CInt(shift + tW), CInt(tH))
+            Dim g = New Rectangle(CInt(shift), 0, CInt(tW), CInt(tH))
             ControlPaint.DrawGrid(e.Graphics, g, New Size(CInt(15 / zx), CInt(15 / zy)), Color.FromArgb(250, 250, 250, 250))
         End If
         e.Graphics.ResetTransform()
@@ -1284,6 +1284,8 @@ Public Class TemplateControl
                         If resY < m_fileNameBMPSave.Height Then resX = -1
                     End If
                 Catch ex As Exception
+                    resX = -1
+                    flagLowres = -1
                 End Try
                 ' Unlike SetImage, this does not call RefreshCropSize. The crop values already
                 ' set, for example by the constructor or SetCropSize, are kept.
