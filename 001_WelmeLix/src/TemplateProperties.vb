@@ -329,10 +329,10 @@ Public Class TemplateProperties
             If Me.txtWidth.TextLength > 0 Then Me.txtWidth.Text = Format(Val(Me.txtWidth.Text) * 2.54, "0.###")
             If Me.txtHeight.TextLength > 0 Then Me.txtHeight.Text = Format(Val(Me.txtHeight.Text) * 2.54, "0.###")
 
-            Me.nudX.Value = Convert.ToDouble(Me.nudX.Value) * 2.54
-            Me.nudY.Value = Convert.ToDouble(Me.nudY.Value) * 2.54
-            Me.nudWidth.Value = Convert.ToDouble(Me.nudWidth.Value) * 2.54
-            Me.nudHeight.Value = Convert.ToDouble(Me.nudHeight.Value) * 2.54
+            Me.nudX.Value = Math.Max(Me.nudX.Minimum, Math.Min(Me.nudX.Maximum, Convert.ToDouble(Me.nudX.Value) * 2.54))
+            Me.nudY.Value = Math.Max(Me.nudY.Minimum, Math.Min(Me.nudY.Maximum, Convert.ToDouble(Me.nudY.Value) * 2.54))
+            Me.nudWidth.Value = Math.Max(Me.nudWidth.Minimum, Math.Min(Me.nudWidth.Maximum, Convert.ToDouble(Me.nudWidth.Value) * 2.54))
+            Me.nudHeight.Value = Math.Max(Me.nudHeight.Minimum, Math.Min(Me.nudHeight.Maximum, Convert.ToDouble(Me.nudHeight.Value) * 2.54))
         End If
     End Sub
 
