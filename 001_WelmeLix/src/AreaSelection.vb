@@ -20,6 +20,7 @@ Public Class AreaSelection
    Private mPenS As Pen = New Pen(Color.LightYellow, 2)
    Private mPenU As Pen = New Pen(Color.WhiteSmoke, 2)
    Private mPenB As Pen = New Pen(Color.Black)
+   Private DrawCursor, SelectCursor As Cursor
    'Redraw Event--------------------------------------------------------------------------
    Public Event Redraw()
 
@@ -39,6 +40,8 @@ Public Class AreaSelection
       Me.mPenS.Dispose()
       Me.mPenB.Dispose()
       Me.mPenU.Dispose()
+      If DrawCursor IsNot Nothing Then DrawCursor.Dispose()
+      If SelectCursor IsNot Nothing Then SelectCursor.Dispose()
       ReDim AreaSelMatrix(0, 0)
       ReDim OutLineMatrix(0, 0)
 
@@ -141,9 +144,11 @@ Err_:
    Public Sub MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs, ByRef _cur As Cursor, ByVal _SelMode As SelectMode)
       Me.SelMode = _SelMode
       If (Me.SelMode = SelectMode.Lasso Or Me.SelMode = SelectMode.Delete) Then
-         _cur = New Cursor(New MemoryStream(My.Resources.draw))
+         If DrawCursor Is Nothing Then DrawCursor = New Cursor(New MemoryStream(My.Resources.draw))
+         _cur = DrawCursor
       ElseIf (Me.SelMode = SelectMode.ObjSelect Or Me.SelMode = SelectMode.ClrSelect) Then
-         _cur = New Cursor(New MemoryStream(My.Resources.ObjSelect))
+         If SelectCursor Is Nothing Then SelectCursor = New Cursor(New MemoryStream(My.Resources.ObjSelect))
+         _cur = SelectCursor
       End If
 
       If e.Button = Windows.Forms.MouseButtons.Left Then
