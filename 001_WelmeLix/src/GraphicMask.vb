@@ -47,6 +47,8 @@ Public Class GraphicMask
     Private CursorNESW As Cursor
     Private CursorNS As Cursor
     Private CursorWE As Cursor
+    Private CursorRotate As Cursor
+    Private CursorMove As Cursor
 
     Public RotateAngle As Integer
     ''' <summary>
@@ -130,6 +132,8 @@ Public Class GraphicMask
         If Not RotArCursBL Is Nothing Then RotArCursBL.Dispose()
         If Not RotArCursTL Is Nothing Then RotArCursTL.Dispose()
         If Not RotArCursTR Is Nothing Then RotArCursTR.Dispose()
+        If Not CursorRotate Is Nothing Then CursorRotate.Dispose()
+        If Not CursorMove Is Nothing Then CursorMove.Dispose()
 
         mBrushT.Dispose()
 
@@ -445,11 +449,13 @@ L0:
                 cur_Ang = GetAngleManualRotate(pC, pA, pB)
                 delta_Ang = cur_Ang - prev_Ang
 
-                _cur = New Cursor(New IO.MemoryStream(My.Resources.ROTATE))
+                If CursorRotate Is Nothing Then CursorRotate = New Cursor(New IO.MemoryStream(My.Resources.ROTATE))
+                _cur = CursorRotate
 
             ElseIf isNowInFrame Then
                 If e.Button = Windows.Forms.MouseButtons.None Then
-                    _cur = New Cursor(New IO.MemoryStream(My.Resources._move_l))
+                    If CursorMove Is Nothing Then CursorMove = New Cursor(New IO.MemoryStream(My.Resources._move_l))
+                    _cur = CursorMove
                 End If
             Else
                 If Not isInRotateZone(e.X, e.Y, _cur) Then
