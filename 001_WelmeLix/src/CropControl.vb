@@ -36,6 +36,7 @@ Public Class CropControl
         ' The control keeps its own copy and disposes it in ResetImage, Init and Close. The
         ' caller's bitmap is never disposed here.
         PictureBitMap = CType(_PictureBitMap.Clone(), Bitmap)
+        If mUndo IsNot Nothing Then mUndo.Dispose()
         mUndo = New Undoing
         ' Without both a template list and an index of 0 or more, the frame ratio comes from the
         ' picture.
