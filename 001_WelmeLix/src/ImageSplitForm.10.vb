@@ -94,7 +94,7 @@ Partial Public Class ImageSplitForm
                         If Not NoProp Then
                             pbTop.Width = pbLeft.Height * dProp
                             pbBottom.Width = pbTop.Width
-                            pbRight.Left = pbLeft.Left + pbTop.Width
+                            pbRight.Left = pbLeft.Left + pbTop.Width - pbRight.Width
                         End If
 
                     End If
@@ -129,7 +129,7 @@ Partial Public Class ImageSplitForm
                         If Not NoProp Then
                             pbTop.Width = pbLeft.Height * dProp
                             pbBottom.Width = pbTop.Width
-                            pbRight.Left = pbLeft.Left + pbTop.Width
+                            pbRight.Left = pbLeft.Left + pbTop.Width - pbRight.Width
                         End If
                     End If
                 ElseIf aPictureBox.Name = "pbCornerTL" Then
