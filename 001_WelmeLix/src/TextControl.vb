@@ -222,6 +222,10 @@ Public Class TextControl
         ' Errors are ignored, so a failure in the loading label never stops Init.
         On Error Resume Next
 
+        If Not (lblLoading Is Nothing) Then
+            lblLoading.Dispose()
+            lblLoading.Font.Dispose()
+        End If
         lblLoading = New Label
         lblLoading.Width = 277
         lblLoading.Height = 40
