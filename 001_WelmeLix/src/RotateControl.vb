@@ -118,19 +118,19 @@ Public Class RotateControl
     End Sub
 
     Private Sub cpiTurnLeft_MouseDown() Handles cpiTurnLeft.MouseDown
-        ' Adding 360 keeps the sum from going negative before Mod. For example, 30° becomes (30 -
-        ' 90 + 360) Mod 360 = 300°.
-        txtAngle.Text = Math.Abs((CInt(Val(txtAngle.Text)) - 90 + 360)) Mod 360
+        ' Adding 360 after the first Mod keeps the result from going negative. For example, 30°
+        ' becomes ((30 - 90) Mod 360 + 360) Mod 360 = 300°.
+        txtAngle.Text = ((CInt(Val(txtAngle.Text)) - 90) Mod 360 + 360) Mod 360
         cpiTurnLeft.InitLocation(False)
     End Sub
 
     Private Sub cpiTurnRight_MouseDown() Handles cpiTurnRight.MouseDown
-        txtAngle.Text = Math.Abs((CInt(Val(txtAngle.Text)) + 90 + 360)) Mod 360
+        txtAngle.Text = ((CInt(Val(txtAngle.Text)) + 90) Mod 360 + 360) Mod 360
         cpiTurnRight.InitLocation(False)
     End Sub
 
     Private Sub cpiTurnOver_MouseDown() Handles cpiTurnOver.MouseDown
-        txtAngle.Text = Math.Abs((CInt(Val(txtAngle.Text)) + 180 + 360)) Mod 360
+        txtAngle.Text = ((CInt(Val(txtAngle.Text)) + 180) Mod 360 + 360) Mod 360
         cpiTurnOver.InitLocation(False)
     End Sub
 
