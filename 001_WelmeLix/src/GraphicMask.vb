@@ -1545,8 +1545,7 @@ L0:
     Private Sub UpdateRotateCursors()
         On Error GoTo L0
 
-        ' At angle 0 the cursors from InitRotateCursors already match.
-        If RotateAngle = 0 OrElse RotArrow Is Nothing Then Exit Sub
+        If RotArrow Is Nothing Then Exit Sub
 
         If Not RotArCursTR Is Nothing Then RotArCursTR.Dispose() : RotArCursTR = Nothing
         If Not RotArCursBR Is Nothing Then RotArCursBR.Dispose() : RotArCursBR = Nothing
