@@ -1501,6 +1501,7 @@ L0:
         GraphicsSettings(g)
 
         crNS.DrawStretched(g, New Drawing.Rectangle(0, 0, crsrImg.Width, crsrImg.Height))
+        If Not RotArrow Is Nothing Then RotArrow.Dispose()
         RotArrow = CType(crsrImg.Clone(), Drawing.Bitmap)
 
         If Not RotArCursTR Is Nothing Then RotArCursTR.Dispose() : RotArCursTR = Nothing
@@ -1508,11 +1509,12 @@ L0:
         If Not RotArCursBL Is Nothing Then RotArCursBL.Dispose() : RotArCursBL = Nothing
         If Not RotArCursTL Is Nothing Then RotArCursTL.Dispose() : RotArCursTL = Nothing
 
-        RotArCursTR = New Cursor(GetRotatedImage(crsrImg, 45).GetHicon)
-        RotArCursBR = New Cursor(GetRotatedImage(crsrImg, 45 + 90).GetHicon)
-        RotArCursBL = New Cursor(GetRotatedImage(crsrImg, 45 + 180).GetHicon)
-        RotArCursTL = New Cursor(GetRotatedImage(crsrImg, 45 + 270).GetHicon)
+        RotArCursTR = CursorFromBitmap(GetRotatedImage(crsrImg, 45))
+        RotArCursBR = CursorFromBitmap(GetRotatedImage(crsrImg, 45 + 90))
+        RotArCursBL = CursorFromBitmap(GetRotatedImage(crsrImg, 45 + 180))
+        RotArCursTL = CursorFromBitmap(GetRotatedImage(crsrImg, 45 + 270))
 
+        g.Dispose()
         crsrImg.Dispose()
         crsrImg = Nothing
         crNS.Dispose()
@@ -1527,11 +1529,16 @@ L0:
 
         crNS.DrawStretched(g, New Drawing.Rectangle(0, 0, crsrImg.Width, crsrImg.Height))
 
+        If Not CursorNS Is Nothing Then CursorNS.Dispose()
+        If Not CursorWE Is Nothing Then CursorWE.Dispose()
+        If Not CursorNESW Is Nothing Then CursorNESW.Dispose()
+        If Not CursorNWSE Is Nothing Then CursorNWSE.Dispose()
         CursorNS = New Cursor(crsrImg.GetHicon)
-        CursorWE = New Cursor(GetRotatedImage(crsrImg, 90).GetHicon)
-        CursorNESW = New Cursor(GetRotatedImage(crsrImg, 45).GetHicon)
-        CursorNWSE = New Cursor(GetRotatedImage(crsrImg, 45 + 90).GetHicon)
+        CursorWE = CursorFromBitmap(GetRotatedImage(crsrImg, 90))
+        CursorNESW = CursorFromBitmap(GetRotatedImage(crsrImg, 45))
+        CursorNWSE = CursorFromBitmap(GetRotatedImage(crsrImg, 45 + 90))
 
+        g.Dispose()
         crsrImg.Dispose()
         crsrImg = Nothing
         crNS.Dispose()
@@ -1545,6 +1552,7 @@ L0:
     Private Sub UpdateRotateCursors()
         On Error GoTo L0
 
+        ' At angle 0 the unturned set is rebuilt, as a frame turned back to 0 still has turned cursors.
         If RotArrow Is Nothing Then Exit Sub
 
         If Not RotArCursTR Is Nothing Then RotArCursTR.Dispose() : RotArCursTR = Nothing
@@ -1553,10 +1561,10 @@ L0:
         If Not RotArCursTL Is Nothing Then RotArCursTL.Dispose() : RotArCursTL = Nothing
 
         ' The cursors turn with the frame, so they follow its rotated corners and edges.
-        RotArCursTR = New Cursor(GetRotatedImage(RotArrow, RotateAngle + 45).GetHicon)
-        RotArCursBR = New Cursor(GetRotatedImage(RotArrow, RotateAngle + 45 + 90).GetHicon)
-        RotArCursBL = New Cursor(GetRotatedImage(RotArrow, RotateAngle + 45 + 180).GetHicon)
-        RotArCursTL = New Cursor(GetRotatedImage(RotArrow, RotateAngle + 45 + 270).GetHicon)
+        RotArCursTR = CursorFromBitmap(GetRotatedImage(RotArrow, RotateAngle + 45))
+        RotArCursBR = CursorFromBitmap(GetRotatedImage(RotArrow, RotateAngle + 45 + 90))
+        RotArCursBL = CursorFromBitmap(GetRotatedImage(RotArrow, RotateAngle + 45 + 180))
+        RotArCursTL = CursorFromBitmap(GetRotatedImage(RotArrow, RotateAngle + 45 + 270))
 
         Dim crNS As Cursor = New Cursor(New IO.MemoryStream(My.Resources._ns_l))
 
@@ -1565,11 +1573,16 @@ L0:
         GraphicsSettings(g)
         crNS.DrawStretched(g, New Drawing.Rectangle(0, 0, crsrImg.Width, crsrImg.Height))
 
-        CursorNS = New Cursor(GetRotatedImage(crsrImg, RotateAngle).GetHicon)
-        CursorWE = New Cursor(GetRotatedImage(crsrImg, RotateAngle + 90).GetHicon)
-        CursorNESW = New Cursor(GetRotatedImage(crsrImg, RotateAngle + 45).GetHicon)
-        CursorNWSE = New Cursor(GetRotatedImage(crsrImg, RotateAngle + 45 + 90).GetHicon)
+        If Not CursorNS Is Nothing Then CursorNS.Dispose()
+        If Not CursorWE Is Nothing Then CursorWE.Dispose()
+        If Not CursorNESW Is Nothing Then CursorNESW.Dispose()
+        If Not CursorNWSE Is Nothing Then CursorNWSE.Dispose()
+        CursorNS = CursorFromBitmap(GetRotatedImage(crsrImg, RotateAngle))
+        CursorWE = CursorFromBitmap(GetRotatedImage(crsrImg, RotateAngle + 90))
+        CursorNESW = CursorFromBitmap(GetRotatedImage(crsrImg, RotateAngle + 45))
+        CursorNWSE = CursorFromBitmap(GetRotatedImage(crsrImg, RotateAngle + 45 + 90))
 
+        g.Dispose()
         crsrImg.Dispose()
         crsrImg = Nothing
         crNS.Dispose()
@@ -1579,6 +1592,15 @@ L0:
 
 L0:
     End Sub
+
+    ' Builds a cursor from a temporary image and frees the image.
+    Private Function CursorFromBitmap(ByVal bmp As Drawing.Bitmap) As Cursor
+        Try
+            Return New Cursor(bmp.GetHicon)
+        Finally
+            bmp.Dispose()
+        End Try
+    End Function
 
     Private Function isInRotateZone(ByVal _x As Integer, ByVal _y As Integer, ByRef _cur As Cursor) As Boolean
 
