@@ -17,6 +17,14 @@ Public Class ComandPressImageSquare
         pnlBasis.Height = Me.Height - 2 * PercentMargin
         pnlBasis.Left = PercentMargin
         pnlBasis.Top = PercentMargin
+        If ifMouseEnter Then
+            pnlBasis.Left -= 1
+            pnlBasis.Top -= 1
+        End If
+        If ifMousePress And Not ifMouseUp Then
+            pnlBasis.Left += 2
+            pnlBasis.Top += 2
+        End If
         pbImage.Top = DefaultBordSize
         pbImage.Left = DefaultBordSize
         pbImage.Width = pnlBasis.Width - DefaultBordSize * 2
