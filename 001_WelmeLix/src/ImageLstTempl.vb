@@ -827,7 +827,9 @@ Public Class ImageLstTempl
                         Dim sz As SizeF
                         grphs.PageUnit = GraphicsUnit.Pixel
                         For idx = 1 To 10000
-                            sz = grphs.MeasureString("w", New Font("Bookshelf Symbol 7", idx, FontStyle.Regular))
+                            Using fnt As New Font("Bookshelf Symbol 7", idx, FontStyle.Regular)
+                                sz = grphs.MeasureString("w", fnt)
+                            End Using
                             If sz.Width > wDraw OrElse sz.Height > hDraw Then
                                 Exit For
                             End If
@@ -1056,7 +1058,9 @@ Public Class ImageLstTempl
                         Dim sz As SizeF
                         grphs.PageUnit = GraphicsUnit.Pixel
                         For idx = 1 To 10000
-                            sz = grphs.MeasureString("w", New Font("Bookshelf Symbol 7", idx, FontStyle.Regular))
+                            Using fnt As New Font("Bookshelf Symbol 7", idx, FontStyle.Regular)
+                                sz = grphs.MeasureString("w", fnt)
+                            End Using
                             If sz.Width > wDraw OrElse sz.Height > hDraw Then
                                 Exit For
                             End If
