@@ -149,11 +149,14 @@ Public Class Img
 
             ' In Advanced mode the caption strip is always reset to SystemColors.Info, whatever
             ' BackgroundColor was set to.
-            If MainDataManager.AlbumMainProperty.AlbumOption = AlbumOption.Advanced OrElse BackgroundColor Is Nothing Then BackgroundColor = New SolidBrush(SystemColors.Info)
+            If MainDataManager.AlbumMainProperty.AlbumOption = AlbumOption.Advanced OrElse BackgroundColor Is Nothing Then BackgroundColor = SystemBrushes.Info
 
             g.FillRectangle(BackgroundColor, 2, Me.Height - 20 - 2, Me.Width - 4, 20)
 
-            g.DrawString(text, New Font("Microsoft Sans Serif", 7), fontColor, New Rectangle(2, Me.Height - 20 - 2, Me.Width - 4, 20), format)
+            Using capFont As New Font("Microsoft Sans Serif", 7)
+                g.DrawString(text, capFont, fontColor, New Rectangle(2, Me.Height - 20 - 2, Me.Width - 4, 20), format)
+            End Using
+            format.Dispose()
         End If
     End Sub
     Public Sub RefreshImageSize()
