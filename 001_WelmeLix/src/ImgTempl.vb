@@ -46,9 +46,12 @@ Public Class ImgTempl
         format.FormatFlags = format.FormatFlags Or StringFormatFlags.NoWrap
         g.FillRectangle(If(IsSelected(), Brushes.DeepSkyBlue, Brushes.Silver), 0, 0, Me.Width, Me.Height)
         If layoutBmp IsNot Nothing Then g.DrawImageUnscaled(layoutBmp, 2, 2)
-        If MainDataManager.AlbumMainProperty.AlbumOption = AlbumOption.Advanced OrElse BackgroundColor Is Nothing Then BackgroundColor = New SolidBrush(SystemColors.Info)
+        If MainDataManager.AlbumMainProperty.AlbumOption = AlbumOption.Advanced OrElse BackgroundColor Is Nothing Then BackgroundColor = SystemBrushes.Info
         g.FillRectangle(BackgroundColor, 2, Me.Height - 20 - 2, Me.Width - 4, 20)
-        g.DrawString(caption, New Font("Microsoft Sans Serif", 7), Brushes.Blue, New Rectangle(2, Me.Height - 20 - 2, Me.Width - 4, 20), format)
+        Using capFont As New Font("Microsoft Sans Serif", 7)
+            g.DrawString(caption, capFont, Brushes.Blue, New Rectangle(2, Me.Height - 20 - 2, Me.Width - 4, 20), format)
+        End Using
+        format.Dispose()
     End Sub
 
     ''' <summary>
