@@ -113,6 +113,46 @@ Public Class AlbumJobTests
         Directory.Delete(dir, True)
     End Sub
     <Fact>
+    Public Sub PagesAddedAfterTheLeftPageLeaveTheAlbumUnsaved()
+        ' Job 14: Pages > Add after the left page changes the album as Add before does, so closing
+        ' it asks to save.
+        Dim album As New FlipPages()
+        Dim main As New Windows.Forms.Form With {.IsMdiContainer = True}
+        Dim child As New Windows.Forms.Form With {.MdiParent = main}
+        child.Controls.Add(album) : main.Show() : child.Show()
+        album.InitPagesManagement()
+        album.AddPages(4, 2)
+        album.SetPage(3, False)
+        album.IsSaved = True
+        album.AddLeftPage()
+        Assert.Equal(8, album.PageCount)
+        Assert.False(album.IsSaved)
+        main.Close()
+    End Sub
+    <Fact>
+    Public Sub ACenterfoldMovesTheFramesOfTheLaterPagesWithTheirPages()
+        ' Job 14: a centerfold goes in at the left page (2), so page 5 becomes page 7, and its frame
+        ' carries the new number that the editors' album-wide changes write back to.
+        Dim album As New FlipPages()
+        Dim main As New Windows.Forms.Form With {.IsMdiContainer = True}
+        Dim child As New Windows.Forms.Form With {.MdiParent = main}
+        child.Controls.Add(album) : main.Show() : child.Show()
+        album.InitPagesManagement()
+        album.AddPages(4, 2)
+        Dim pages As HT.HTPageSet = GetType(FlipPages).GetField("pagesSet", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(album)
+        Dim page As PageProperty = pages(5)
+        Dim frame As TemplateProperty = pages.GetTemplateData(5, 0)
+        frame.Index = 1 : frame.FileName = "/photos/land1.jpg"
+        page.TemplateList.Add(1, frame) : page.TemplateCount = 1
+        pages(5) = page
+        album.SetPage(3, False)
+        album.AddCenterfoldPage()
+        Assert.Equal(8, album.PageCount)
+        Assert.Equal("/photos/land1.jpg", pages.GetTemplate(7, 1))
+        Assert.Equal(7, pages.GetTemplateData(7, 1).PageIndex)
+        main.Close()
+    End Sub
+    <Fact>
     Public Sub RecentListStartsAnewWhenItsFileIsMissing()
         ' Job 3: after Reset the list's file is gone; the next album put on it (as Browse All does) starts it.
         Dim recent As String = CommonUtil.GetSaveAppDir() & "/RecentAlbums.dat"
@@ -140,5 +180,14 @@ Public Class AlbumJobTests
             End Using
         Next
         Directory.Delete(dir, True)
+    End Sub
+    <Fact>
+    Public Sub DateButtonOnAnEmptyDateOpensTheCalendarOnToday()
+        ' Album Properties: with no date given, the date button shows the calendar set to today.
+        Dim frm As New AlbumProperties()
+        frm.Show()
+        CType(frm.Controls.Find("btnDate", True)(0), Windows.Forms.Button).PerformClick()
+        Assert.Equal(Date.Today, CType(frm.Controls.Find("mncDate", True)(0), Windows.Forms.MonthCalendar).SelectionStart)
+        frm.Close()
     End Sub
 End Class

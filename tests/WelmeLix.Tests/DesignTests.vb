@@ -171,4 +171,55 @@ Public Class DesignTests
         Assert.Equal(150.0F, back.X)
         Assert.Equal(2, back.Index)
     End Sub
+
+    ''' <summary>
+    ''' The toolbar's Bring Forward moves each selected frame one step up the stacking order.
+    ''' </summary>
+    <Fact>
+    Public Sub BringForwardMovesTheSelectedFrameOneStep()
+        NewAlbum()
+        Dim page = NewPage()
+        Dim first = page.AddTemplate(Frame(10))
+        page.AddTemplate(Frame(150))
+        page.AddTemplate(Frame(250))
+        first.Selected(True)
+
+        page.SelectedZOrder(PageControl.pageOrder.BringForward)
+        Assert.Equal(10.0F, page.GetPageData().TemplateList(2).X)
+        Assert.Equal(250.0F, page.GetPageData().TemplateList(3).X)
+    End Sub
+
+    ''' <summary>
+    ''' The frame properties' offset boxes hold -1000 to 1000; a unit switch that multiplies past
+    ''' that keeps the limit.
+    ''' </summary>
+    <Fact>
+    Public Sub UnitSwitchToMillimetresKeepsALargeOffsetInItsBox()
+        Using dlg As New TemplateProperties
+            dlg.rdbCM.Checked = True
+            dlg.nudX.Value = 150
+            dlg.rdbMM.Checked = True
+            Assert.Equal(1000D, dlg.nudX.Value)
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' The image editors take an element's entry from GetTemplates by the element's Index. Foregrounds
+    ''' count from 1, so the foreground list, like the frames' list, holds the background at 0.
+    ''' </summary>
+    <Fact>
+    Public Sub ForegroundListGivesTheForegroundAtItsIndex()
+        Dim pages = NewAlbum()
+        Dim page = NewPage()
+        Dim fg = Frame(40)
+        fg.FileName = Path.Combine(Path.GetTempPath(), "DesignTestsForeground-missing.png")
+        page.AddForegroundTemplate(fg)
+        pages(1) = page.GetPageData()
+
+        Dim lst As ArrayList = pages.GetTemplates(1, True)
+        Assert.Equal(2, lst.Count)
+        Dim got As TemplateProperty = lst(fg.Index)
+        Assert.Equal(fg.FileName, got.FileName)
+        Assert.Equal(40.0F, got.X)
+    End Sub
 End Class

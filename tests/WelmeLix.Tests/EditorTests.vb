@@ -66,6 +66,14 @@ Public Class EditorTests
     End Sub
 
     <Fact>
+    Public Sub LowresWithReduceLogsAFileThatWontOpenOutsideAWorkFolder()
+        Dim dir As String = Path.GetDirectoryName(NewPhoto("effects", 10, 10))
+        File.WriteAllText(Path.Combine(dir, "broken.png"), "not a picture")
+        Assert.True(ImageFunctions.MakeLowResDir(dir, True, 900, 900, False, False))
+        Assert.Contains("broken.png", File.ReadAllText(Path.Combine(dir, "LowRes.log")))
+    End Sub
+
+    <Fact>
     Public Sub SplitWritesOneImagePerFrame()
         Dim src As String = NewPhoto("split", 1200, 600)
         Dim page, left, right As New TemplateProperty
@@ -106,6 +114,41 @@ Public Class EditorTests
             Application.DoEvents()
         End While
         Assert.Equal(Functions.AddFrame, chosen)
+    End Sub
+
+    <Fact>
+    Public Sub TabletPressInsideACellPicksThatCellsFunction()
+        Dim wac As New Wacom
+        wac.Initialize(New Form)
+        Dim tablet As VBTablet.Tablet = CType(GetType(Wacom).GetField("_Tablet", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(wac), VBTablet.Tablet)
+        Dim chosen As Functions = Functions.None
+        AddHandler wac.PerformFunction, Sub(f) chosen = f
+        wac.SetSplit()
+        ' A fifth into the left zone is 60% across its first column, which is still Frame.
+        Dim zoneX As Integer = tablet.Context.OutputExtentX \ 2
+        Assert.True(tablet.RaisePacket(zoneX + (tablet.Context.OutputExtentX - zoneX) \ 5, tablet.Context.OutputExtentY - 10, 512))
+        Dim until As Date = Now.AddSeconds(3)
+        While chosen = Functions.None AndAlso Now < until
+            Application.DoEvents()
+        End While
+        Assert.Equal(Functions.AddFrame, chosen)
+    End Sub
+
+    <Fact>
+    Public Sub RotateOkWithTheAngleBoxClearedAppliesTheShownTurn()
+        ' Job 17: a turn of 90, then the angle box is emptied before OK; the shown turn is applied.
+        Dim pb As New PictureBox With {.Size = New Size(200, 100), .Image = New Bitmap(200, 100)}
+        Dim bg As New Panel With {.Size = New Size(200, 100)}
+        Dim rc As New RotateControl
+        rc.Init(pb, bg, New Bitmap(400, 200))
+        Dim angle As Control = rc.Controls.Find("txtAngle", True)(0)
+        angle.Text = "90"
+        angle.Text = ""
+        Dim bmp As New Bitmap(400, 200)
+        Dim src As String = "C:\album\photo.jpg"
+        rc.RotateApply(bmp, src)
+        Assert.Equal(New Size(200, 400), bmp.Size)
+        Assert.Equal("C:\album\photo.jpg", src)
     End Sub
 
     <Fact>
@@ -186,5 +229,21 @@ Public Class EditorTests
         text.CreateNewXMLTable("Title")
         text.SaveTxtSettings("Title")
         Assert.Contains("Title", text.GetTablesList())
+    End Sub
+
+    ''' <summary>
+    ''' A click beside the crop frame starts a new frame there, also for a 7:1 panorama, whose
+    ''' proportion gives a starting height below 1.
+    ''' </summary>
+    <Fact>
+    Public Sub CropFrameStartsAtTheClickOnAWidePanorama()
+        Dim pb As New PictureBox()
+        pb.Size = New Size(700, 100)
+        Dim frame As New GraphicFrame()
+        frame.SetFrame(pb, 300, 10, 70, 10, 7.0)
+        Dim cur As Cursor = pb.Cursor
+        frame.MouseDown(pb, New MouseEventArgs(MouseButtons.Left, 1, 20, 80, 0), 7.0, cur)
+        Assert.Equal(New Point(20, 80), New Point(frame.Left, frame.Top))
+        frame.Dispose()
     End Sub
 End Class

@@ -83,6 +83,27 @@ Public Class OrderTests
     End Sub
 
     ''' <summary>
+    ''' The same payment where amounts have cents and the user's culture writes a decimal comma (Italian).
+    ''' </summary>
+    <Fact>
+    Public Sub PrepaidCardPaysCentsUnderACommaCulture()
+        Exec("UPDATE Orders SET Pay = 50 WHERE OrderID = 1")
+        Exec("UPDATE PrepayCards SET MoneyBag = 30.5 WHERE CardNumber = '5000'")
+        Exec("DELETE FROM OrderPays WHERE OrderID = 1")
+        Dim culture = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("it-IT")
+        Try
+            Assert.Equal(19.5F, New DBConnection().UpdatePrepayCardPay(1, "5000", "pass1"))
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = culture
+        End Try
+        Assert.Equal(0.0, CDbl(Scalar("SELECT MoneyBag FROM PrepayCards WHERE CardNumber = '5000'")))
+        Assert.Equal(19.5, CDbl(Scalar("SELECT Pay FROM Orders WHERE OrderID = 1")))
+        Assert.Equal(30.5, CDbl(Scalar("SELECT Paid FROM OrderPays WHERE OrderID = 1")))
+        Exec("UPDATE Orders SET Pay = 50 WHERE OrderID = 1")
+    End Sub
+
+    ''' <summary>
     ''' Register Now (job 33): UserRegister creates the client in the order database; a distributor code left empty is stored as 0.
     ''' </summary>
     <Fact>
@@ -206,5 +227,34 @@ Public Class OrderTests
         Assert.Equal({"1", "2", "1", "2", "3"}, header.Select(Function(r) CStr(r("QuantityIndex"))))
         Dim body = sent("Ordersbody").Rows.Cast(Of Data.DataRow)()
         Assert.Equal({"0|1|CV1|2", "1|1|CV1|3"}, body.Select(Function(r) String.Join("|", r("ItemIndex"), r("ProductIndex"), r("ItemCode"), r("Quantity"))))
+    End Sub
+
+    ''' <summary>
+    ''' Job 32, the order dialog: after Add, a click on the one order line picks it, and Delete removes it.
+    ''' </summary>
+    <Fact>
+    Public Sub TheOnlyOrderLineCanBePickedAndDeleted()
+        MainDataManager.AlbumMainProperty = New AlbumProperty With {.AlbumID = ProductTypeID.Horz1}
+        Dim details As New WelmeLix.Order.OrderDetails With {.Client = Client.CreateClient(LoginReply)}
+        details.Client.Distributor = Distributor.CreateDistributor(LoginReply)
+        details.RegionList = WelmeLix.Order.Region.CreateRegionList(LoginReply)
+        details.ProductList = New List(Of Product) From {
+            New Product With {.AlbumID = 10, .RegionID = 2, .SizeID = 1, .ProductIndex = 0, .ItemCode = "", .ProductName = "30x20 album", .IsActive = 1},
+            New Product With {.AlbumID = 10, .RegionID = 2, .SizeID = 1, .ProductIndex = 1, .ItemCode = "", .ProductName = "Cover", .IsActive = 1},
+            New Product With {.AlbumID = 10, .RegionID = 2, .SizeID = 1, .ProductIndex = 1, .ItemCode = "CV1", .ProductName = "Leather cover", .IsActive = 1}}
+        details.ShippingmethodList = Shippingmethod.CreateShippingmethodList(LoginReply)
+        Using f As New OrderDetailsFrm With {.OrderDetails = details}
+            f.Show()
+            Dim find = Function(name As String) f.Controls.Find(name, True)(0)
+            CType(find("cmbSizeProduct"), System.Windows.Forms.ComboBox).SelectedIndex = 0
+            details.ProductListBySelectedSize(0).SelectedSubProduct = details.ProductListBySelectedSize(0).SubProductList(0)
+            CType(find("btnAddProduct"), System.Windows.Forms.Button).PerformClick()
+            Dim grid = CType(find("dgvProducts"), System.Windows.Forms.DataGridView)
+            ' What a click on the first line's first cell does.
+            grid.CurrentCell = grid.Rows(0).Cells(0)
+            Assert.Same(details.OrderDataList(0), details.SelectedOrderData)
+            CType(find("btnDeleteProduct"), System.Windows.Forms.Button).PerformClick()
+            Assert.Empty(details.OrderDataList)
+        End Using
     End Sub
 End Class
