@@ -153,6 +153,8 @@ Partial Public Class Cards
         index = pg.Index
         ' rect is in client pixels.
         rect = New Rectangle(pg.Left / pgwidth, pg.Top / pgheight, pg.Width / pgwidth, pg.Height / pgheight)
+        xx.Dispose()
+        reg.Dispose()
         Return pg
     End Function
 
