@@ -101,6 +101,7 @@ Partial Public Class FlipPages
             ' PageWidth * 2 wide.
             If System.IO.File.Exists(projectDir & "Paint" & nPage + i & ".pfx") = True Then
                 'Pridat 
+                t = New TemplateProperty()
                 t.ImageView = TemplatesImageView.Crop
                 t.RotateAngle = 0
                 t.Flip = TemplatesImageFlip.None
