@@ -148,6 +148,7 @@ Partial Public Class FlipPages
 
             For j = 0 To 1
                 If System.IO.File.Exists(Me.projectDir + "Paint" + CStr(i + j) + ".pfx") Then
+                    templateData = New TemplateProperty()
                     templateData.ImageView = TemplatesImageView.Crop
                     templateData.RotateAngle = 0
                     templateData.Flip = TemplatesImageFlip.None
