@@ -232,19 +232,25 @@ Partial Public Class FlipPages
         ' its last image.
         If CMTemplateColorCustom.Checked Then
             g2.Clear(ControlObject.GetBackColor)
-            CMTemplateColorCustom.Image = TmpBitmap.Clone
+            ReplaceSwatch(CMTemplateColorCustom, TmpBitmap.Clone)
         End If
-        g2.Clear(Color.Black) : CMTemplateColorBlack.Image = TmpBitmap.Clone
-        g2.Clear(Color.Blue) : CMTemplateColorBlue.Image = TmpBitmap.Clone
-        g2.Clear(Color.Green) : CMTemplateColorGreen.Image = TmpBitmap.Clone
-        g2.Clear(Color.Aqua) : CMTemplateColorAqua.Image = TmpBitmap.Clone
-        g2.Clear(Color.Red) : CMTemplateColorRed.Image = TmpBitmap.Clone
-        g2.Clear(Color.Yellow) : CMTemplateColorYellow.Image = TmpBitmap.Clone
-        g2.Clear(Color.White) : CMTemplateColorWhite.Image = TmpBitmap.Clone
-        g2.Clear(Color.Gray) : CMTemplateColorGray.Image = TmpBitmap.Clone
-        ' The clones belong to the menu items, so only the shared bitmap and its graphics are released here.
+        g2.Clear(Color.Black) : ReplaceSwatch(CMTemplateColorBlack, TmpBitmap.Clone)
+        g2.Clear(Color.Blue) : ReplaceSwatch(CMTemplateColorBlue, TmpBitmap.Clone)
+        g2.Clear(Color.Green) : ReplaceSwatch(CMTemplateColorGreen, TmpBitmap.Clone)
+        g2.Clear(Color.Aqua) : ReplaceSwatch(CMTemplateColorAqua, TmpBitmap.Clone)
+        g2.Clear(Color.Red) : ReplaceSwatch(CMTemplateColorRed, TmpBitmap.Clone)
+        g2.Clear(Color.Yellow) : ReplaceSwatch(CMTemplateColorYellow, TmpBitmap.Clone)
+        g2.Clear(Color.White) : ReplaceSwatch(CMTemplateColorWhite, TmpBitmap.Clone)
+        g2.Clear(Color.Gray) : ReplaceSwatch(CMTemplateColorGray, TmpBitmap.Clone)
+        ' The clones belong to the menu items; ReplaceSwatch releases the clone each one held before.
         g2.Dispose() : g2 = Nothing
         TmpBitmap.Dispose() : TmpBitmap = Nothing
+    End Sub
+
+    Private Sub ReplaceSwatch(ByVal item As ToolStripItem, ByVal newImage As Image)
+        Dim oldImage As Image = item.Image
+        item.Image = newImage
+        If oldImage IsNot Nothing Then oldImage.Dispose()
     End Sub
 
     Private Sub CMTemplateColorClick(ByVal sender As Object, ByVal e As System.EventArgs) _
