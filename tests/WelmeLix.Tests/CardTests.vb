@@ -65,6 +65,43 @@ Public Class CardTests
         Assert.Equal("", back.GetBackground(2))
         Directory.Delete(work, True)
     End Sub
+    <Fact>
+    Public Sub PaintedPageWithTextShowsItsPaintInTheProof()
+        Dim work As String = Path.Combine(Path.GetTempPath(), "wlx-card-" & Guid.NewGuid().ToString("N")) & "\"
+        MainInit.projectPath = work
+        Dim card As Cards = NewSavedCard()
+        Dim ps As New HT.HTPageSet
+        ps.Load(card.FileName)
+        ' Page 1 gets a text box, and the paint tool's layer for it is a red sheet.
+        Dim page As New PageControl()
+        page.PageIndex = 1
+        page.SetPageSize(152.4!, 203.2!)
+        page.AddNewText()
+        Dim pd As PageProperty = ps(1)
+        pd.TemplateTextList.Add(1, page.GetPageData().TemplateTextList(1))
+        pd.TemplateTextCount = 1
+        ps(1) = pd
+        ps.Save(card.FileName)
+        Using bmp As New Drawing.Bitmap(40, 50)
+            Using g As Drawing.Graphics = Drawing.Graphics.FromImage(bmp)
+                g.Clear(Drawing.Color.Red)
+            End Using
+            bmp.Save(Path.Combine(Path.GetDirectoryName(card.FileName), "Paint1.pfx"), Drawing.Imaging.ImageFormat.Png)
+        End Using
+        Dim designed As New Cards
+        designed.SetAlbumType(CardSize())
+        Assert.True(designed.LoadAlbum(New Form, card.FileName))
+
+        designed.CreatePdfAlbum(work & "Greeting.pdf", Enums.PreviewQuality.Low)
+
+        ' The first proof spread is the card's front, page 1, on its right half.
+        Using proof As New Drawing.Bitmap(Path.Combine(CommonUtil.GetTempDir(), "CH", "img001.png"))
+            Dim c As Drawing.Color = proof.GetPixel(proof.Width * 3 \ 4, proof.Height \ 2)
+            Assert.True(c.R > 200 AndAlso c.G < 50 AndAlso c.B < 50, c.ToString())
+        End Using
+        Directory.Delete(work, True)
+    End Sub
+
     ''' <summary>
     ''' A two-page 152.4 x 203.2 mm card, saved as Greeting.pan into MainInit.projectPath.
     ''' </summary>
