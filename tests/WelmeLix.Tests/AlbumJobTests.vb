@@ -73,7 +73,7 @@ Public Class AlbumJobTests
     End Sub
     <Fact>
     Public Sub PagesGoInAndOutAsLeavesAndAThumbnailDragMovesItsSpread()
-        ' Job 14: Pages > Insert adds blank pages after the given one; Delete takes a whole leaf (the
+        ' Pages > Insert adds blank pages after the given one; Delete takes a whole leaf (the
         ' odd page and its back); a Shift+drag of thumbnail 4-5 onto 8-9 puts that spread in front of 8-9,
         ' in the album of the active window only, and leaves it unsaved.
         Dim dir As String = Path.Combine(Path.GetTempPath(), "wlx-pg-" & Guid.NewGuid().ToString("N"))
@@ -114,7 +114,7 @@ Public Class AlbumJobTests
     End Sub
     <Fact>
     Public Sub PagesAddedAfterTheLeftPageLeaveTheAlbumUnsaved()
-        ' Job 14: Pages > Add after the left page changes the album as Add before does, so closing
+        ' Pages > Add after the left page changes the album as Add before does, so closing
         ' it asks to save.
         Dim album As New FlipPages()
         Dim main As New Windows.Forms.Form With {.IsMdiContainer = True}
@@ -131,7 +131,7 @@ Public Class AlbumJobTests
     End Sub
     <Fact>
     Public Sub ACenterfoldMovesTheFramesOfTheLaterPagesWithTheirPages()
-        ' Job 14: a centerfold goes in at the left page (2), so page 5 becomes page 7, and its frame
+        ' A centerfold goes in at the left page (2), so page 5 becomes page 7, and its frame
         ' carries the new number that the editors' album-wide changes write back to.
         Dim album As New FlipPages()
         Dim main As New Windows.Forms.Form With {.IsMdiContainer = True}
@@ -154,7 +154,7 @@ Public Class AlbumJobTests
     End Sub
     <Fact>
     Public Sub RecentListStartsAnewWhenItsFileIsMissing()
-        ' Job 3: after Reset the list's file is gone; the next album put on it (as Browse All does) starts it.
+        ' After Reset the list's file is gone; the next album put on it (as Browse All does) starts it.
         Dim recent As String = CommonUtil.GetSaveAppDir() & "/RecentAlbums.dat"
         If File.Exists(recent) Then File.Move(recent, recent & ".test")
         Dim wizard As Object = Runtime.Serialization.FormatterServices.GetUninitializedObject(GetType(OpenWizard))
@@ -167,7 +167,7 @@ Public Class AlbumJobTests
     End Sub
     <Fact>
     Public Sub AGreyPhotoKeepsItsGreysInItsLowresCopies()
-        ' Job 7: Add Photos writes LOWRES and LOWRESRESIZE copies; a grey (one-channel) JPEG loads as an
+        ' Add Photos writes LOWRES and LOWRESRESIZE copies; a grey (one-channel) JPEG loads as an
         ' indexed picture, and its copies must not come out black.
         Dim dir As String = Path.Combine(Path.GetTempPath(), "wlx-grey-" & Guid.NewGuid().ToString("N"))
         Directory.CreateDirectory(dir)

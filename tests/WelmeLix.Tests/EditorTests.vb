@@ -3,7 +3,7 @@ Imports System.Windows.Forms
 Imports WelmeLix
 
 ''' <summary>
-''' The image editor's work on a photo beside which the edited copies are written (jobs 17, 18).
+''' The image editor's work on a photo beside which the edited copies are written.
 ''' </summary>
 Public Class EditorTests
 
@@ -136,7 +136,7 @@ Public Class EditorTests
 
     <Fact>
     Public Sub RotateOkWithTheAngleBoxClearedAppliesTheShownTurn()
-        ' Job 17: a turn of 90, then the angle box is emptied before OK; the shown turn is applied.
+        ' A turn of 90, then the angle box is emptied before OK; the shown turn is applied.
         Dim pb As New PictureBox With {.Size = New Size(200, 100), .Image = New Bitmap(200, 100)}
         Dim bg As New Panel With {.Size = New Size(200, 100)}
         Dim rc As New RotateControl
@@ -224,7 +224,7 @@ Public Class EditorTests
 
     <Fact>
     Public Sub TextTabListsTheSavedTextSettingsByName()
-        ' Job 17: the Text tab lists the settings saved in TxtImgData.xml by their names.
+        ' The Text tab lists the settings saved in TxtImgData.xml by their names.
         Dim text As New ImageClasses.TextImage
         text.CreateNewXMLTable("Title")
         text.SaveTxtSettings("Title")

@@ -104,7 +104,7 @@ Public Class OrderTests
     End Sub
 
     ''' <summary>
-    ''' Register Now (job 33): UserRegister creates the client in the order database; a distributor code left empty is stored as 0.
+    ''' Register Now: UserRegister creates the client in the order database; a distributor code left empty is stored as 0.
     ''' </summary>
     <Fact>
     Public Sub RegisteringCreatesTheClient()
@@ -121,7 +121,7 @@ Public Class OrderTests
     End Sub
 
     ''' <summary>
-    ''' Job 32 through the program's classes: log in at the order service, choose the size, a cover and two copies,
+    ''' An order through the program's classes: log in at the order service, choose the size, a cover and two copies,
     ''' upload the album's files and insert the order. Runs in an AppDomain with the program's own config (the service endpoint).
     ''' </summary>
     <Fact>
@@ -230,7 +230,7 @@ Public Class OrderTests
     End Sub
 
     ''' <summary>
-    ''' Job 32, the order dialog: after Add, a click on the one order line picks it, and Delete removes it.
+    ''' The order dialog: after Add, a click on the one order line picks it, and Delete removes it.
     ''' </summary>
     <Fact>
     Public Sub TheOnlyOrderLineCanBePickedAndDeleted()

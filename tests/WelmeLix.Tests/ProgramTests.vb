@@ -2,7 +2,7 @@ Imports System.Drawing
 Imports WelmeLix
 
 ''' <summary>
-''' Program jobs: the interface language (job 35) and the Organizer that fills an album from the
+''' Program jobs: the interface language and the Organizer that fills an album from the
 ''' photo strip.
 ''' </summary>
 Public Class ProgramTests
@@ -56,7 +56,7 @@ Public Class ProgramTests
     End Sub
 
     ''' <summary>
-    ''' Job 36's rule: the update is downloaded only when the server file's Last-Modified is newer than the
+    ''' The update rule: the update is downloaded only when the server file's Last-Modified is newer than the
     ''' running exe. Runs in an AppDomain with its own config (UpdateUriAdress); CheckUpdate dates the exe
     ''' through Assembly.GetEntryAssembly, which a child domain has only once it ran an exe, so it runs an
     ''' empty one whose date the test sets.
