@@ -1929,15 +1929,6 @@ L0:
 
     End Sub
 
-    ' Builds a cursor from a temporary image and frees the image.
-    Private Function CursorFromBitmap(ByVal bmp As Bitmap) As Cursor
-        Try
-            Return New Cursor(bmp.GetHicon)
-        Finally
-            bmp.Dispose()
-        End Try
-    End Function
-
     ''' <summary>
     ''' Corners are tried in the order BR, BL, TR, TL, and the first hit sets the cursor. MouseDown
     ''' checks isInFrame first, so the part of a zone inside the frame moves rather than rotates.

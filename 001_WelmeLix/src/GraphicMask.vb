@@ -1593,15 +1593,6 @@ L0:
 L0:
     End Sub
 
-    ' Builds a cursor from a temporary image and frees the image.
-    Private Function CursorFromBitmap(ByVal bmp As Drawing.Bitmap) As Cursor
-        Try
-            Return New Cursor(bmp.GetHicon)
-        Finally
-            bmp.Dispose()
-        End Try
-    End Function
-
     Private Function isInRotateZone(ByVal _x As Integer, ByVal _y As Integer, ByRef _cur As Cursor) As Boolean
 
         On Error GoTo L0

@@ -203,10 +203,10 @@ ErrHandl:
             If RotArCursBL IsNot Nothing Then RotArCursBL.Dispose() : RotArCursBL = Nothing
             If RotArCursTL IsNot Nothing Then RotArCursTL.Dispose() : RotArCursTL = Nothing
             ' The corner cursors are 90 degrees apart, starting at 45 for top-right.
-            RotArCursTR = CursorFromImage(GetRotatedImage(_img, 45))
-            RotArCursBR = CursorFromImage(GetRotatedImage(_img, 135))
-            RotArCursBL = CursorFromImage(GetRotatedImage(_img, 225))
-            RotArCursTL = CursorFromImage(GetRotatedImage(_img, 315))
+            RotArCursTR = CursorFromBitmap(GetRotatedImage(_img, 45))
+            RotArCursBR = CursorFromBitmap(GetRotatedImage(_img, 135))
+            RotArCursBL = CursorFromBitmap(GetRotatedImage(_img, 225))
+            RotArCursTL = CursorFromBitmap(GetRotatedImage(_img, 315))
             _img.Dispose() : _img = Nothing
             rotCursor.Dispose() : rotCursor = Nothing
 
@@ -220,9 +220,9 @@ ErrHandl:
 
             gr.Dispose() : gr = Nothing
             CursorNS = New Cursor(_img.GetHicon)
-            CursorWE = CursorFromImage(GetRotatedImage(_img, 90))
-            CursorNESW = CursorFromImage(GetRotatedImage(_img, 45))
-            CursorNWSE = CursorFromImage(GetRotatedImage(_img, 135))
+            CursorWE = CursorFromBitmap(GetRotatedImage(_img, 90))
+            CursorNESW = CursorFromBitmap(GetRotatedImage(_img, 45))
+            CursorNWSE = CursorFromBitmap(GetRotatedImage(_img, 135))
             _img.Dispose() : _img = Nothing
             rotCursor.Dispose() : rotCursor = Nothing
             GC.Collect()
@@ -242,10 +242,10 @@ ErrHandl:
 
             ' These are the same offsets as InitRotateCursors plus the current angle, so the
             ' cursors turn with the caption.
-            RotArCursTR = CursorFromImage(GetRotatedImage(RotArrow, TextDataSet.RotateAngle + 45))
-            RotArCursBR = CursorFromImage(GetRotatedImage(RotArrow, TextDataSet.RotateAngle + 45 + 90))
-            RotArCursBL = CursorFromImage(GetRotatedImage(RotArrow, TextDataSet.RotateAngle + 45 + 180))
-            RotArCursTL = CursorFromImage(GetRotatedImage(RotArrow, TextDataSet.RotateAngle + 45 + 270))
+            RotArCursTR = CursorFromBitmap(GetRotatedImage(RotArrow, TextDataSet.RotateAngle + 45))
+            RotArCursBR = CursorFromBitmap(GetRotatedImage(RotArrow, TextDataSet.RotateAngle + 45 + 90))
+            RotArCursBL = CursorFromBitmap(GetRotatedImage(RotArrow, TextDataSet.RotateAngle + 45 + 180))
+            RotArCursTL = CursorFromBitmap(GetRotatedImage(RotArrow, TextDataSet.RotateAngle + 45 + 270))
 
             rotCursor = New Cursor(New IO.MemoryStream(My.Resources._ns_l))
             _img = New Bitmap(32, 32, System.Drawing.Imaging.PixelFormat.Format32bppPArgb)
@@ -254,10 +254,10 @@ ErrHandl:
             rotCursor.DrawStretched(gr, New Rectangle(0, 0, _img.Width, _img.Height))
 
             gr.Dispose() : gr = Nothing
-            CursorNS = CursorFromImage(GetRotatedImage(_img, TextDataSet.RotateAngle))
-            CursorWE = CursorFromImage(GetRotatedImage(_img, TextDataSet.RotateAngle + 90))
-            CursorNESW = CursorFromImage(GetRotatedImage(_img, TextDataSet.RotateAngle + 45))
-            CursorNWSE = CursorFromImage(GetRotatedImage(_img, TextDataSet.RotateAngle + 45 + 90))
+            CursorNS = CursorFromBitmap(GetRotatedImage(_img, TextDataSet.RotateAngle))
+            CursorWE = CursorFromBitmap(GetRotatedImage(_img, TextDataSet.RotateAngle + 90))
+            CursorNESW = CursorFromBitmap(GetRotatedImage(_img, TextDataSet.RotateAngle + 45))
+            CursorNWSE = CursorFromBitmap(GetRotatedImage(_img, TextDataSet.RotateAngle + 45 + 90))
 
             _img.Dispose() : _img = Nothing
             rotCursor.Dispose() : rotCursor = Nothing
@@ -265,12 +265,6 @@ ErrHandl:
             GC.Collect()
 ErrHandl:
         End Sub
-
-        Private Function CursorFromImage(ByVal _bmp As Bitmap) As Cursor
-            Dim hIcon As IntPtr = _bmp.GetHicon
-            _bmp.Dispose()
-            Return New Cursor(hIcon)
-        End Function
 
         Public Sub RotateText(ByVal _Angle As Integer)
             ' This keeps the angle in 0..359 for inputs from -360 upward. For example, -90 gives

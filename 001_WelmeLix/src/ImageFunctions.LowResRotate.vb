@@ -461,6 +461,17 @@ Partial Module ImageFunctions
         GC.Collect()
         Return dest
     End Function
+
+    ''' <summary>
+    ''' Builds a cursor from a temporary image, such as a GetRotatedImage result, and frees the image.
+    ''' </summary>
+    Public Function CursorFromBitmap(ByVal bmp As Bitmap) As Cursor
+        Try
+            Return New Cursor(bmp.GetHicon)
+        Finally
+            bmp.Dispose()
+        End Try
+    End Function
 #End Region
 
 #Region "Make image effect"
