@@ -409,10 +409,4 @@ Partial Public Class Cards
         Bitmap = Nothing
     End Sub
 
-    Private Sub ReplaceSwatch(Item As ToolStripItem, NewImage As Image)
-        Dim OldImage As Image = Item.Image
-        Item.Image = NewImage
-        If OldImage IsNot Nothing Then OldImage.Dispose()
-    End Sub
-
 End Class

@@ -247,12 +247,6 @@ Partial Public Class FlipPages
         TmpBitmap.Dispose() : TmpBitmap = Nothing
     End Sub
 
-    Private Sub ReplaceSwatch(ByVal item As ToolStripItem, ByVal newImage As Image)
-        Dim oldImage As Image = item.Image
-        item.Image = newImage
-        If oldImage IsNot Nothing Then oldImage.Dispose()
-    End Sub
-
     Private Sub CMTemplateColorClick(ByVal sender As Object, ByVal e As System.EventArgs) _
         Handles CMTemplateColorCustom.Click, _
             CMTemplateColorNone.Click, CMTemplateColorBlack.Click, _

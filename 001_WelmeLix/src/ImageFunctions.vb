@@ -680,5 +680,14 @@ Partial Module ImageFunctions
 
 #End Region
 
+    ''' <summary>
+    ''' Gives a menu item a new image and frees the one it held, as the colour menus redraw their
+    ''' swatches on each opening.
+    ''' </summary>
+    Public Sub ReplaceSwatch(ByVal item As ToolStripItem, ByVal newImage As Image)
+        Dim oldImage As Image = item.Image
+        item.Image = newImage
+        If oldImage IsNot Nothing Then oldImage.Dispose()
+    End Sub
 
 End Module
