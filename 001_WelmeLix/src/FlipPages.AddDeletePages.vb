@@ -306,20 +306,9 @@ Partial Public Class FlipPages
 
         ' Every page after the insertion point has shifted, so each page and its templates are
         ' renumbered 1..n from list order.
-        Dim j As Integer
         For i = 0 To pages.Count - 1
             page = pages(i)
-            For j = 0 To page.TemplateCount
-                template = page.TemplateList(j)
-                template.PageIndex = i + 1
-                page.TemplateList(j) = template
-            Next
-            For j = 1 To page.TemplateForegroundCount
-                template = page.TemplateForegroundList(j)
-                template.PageIndex = i + 1
-                page.TemplateForegroundList(j) = template
-            Next
-            page.PageIndex = i + 1
+            SetPageIndex(page, i + 1)
             pages(i) = page
         Next
 
@@ -505,10 +494,9 @@ Partial Public Class FlipPages
         If CurentRightPage > 0 AndAlso CurentRightPage <= m_pageCount Then pagesSet(CurentRightPage) = pgeRight.GetPageData()
         If CurentLeftPage > 0 AndAlso CurentLeftPage <= m_pageCount Then pagesSet(CurentLeftPage) = pgeLeft.GetPageData()
 
-        Dim i, j As Integer
+        Dim i As Integer
         Dim pages As New ArrayList
         Dim page As PageProperty
-        Dim template As TemplateProperty
         ' These guards run after the visible pages were stored, so leaving here still keeps the
         ' edits on screen.
         If m_pageCount <= 2 Then Exit Sub
@@ -529,19 +517,7 @@ Partial Public Class FlipPages
 
         For i = 0 To pages.Count - 1
             page = pages(i)
-            page.PageIndex = i + 1
-            ' Starts at 0 so the background template also takes the new page number; the
-            ' foreground list starts at 1.
-            For j = 0 To page.TemplateCount
-                template = page.TemplateList(j)
-                template.PageIndex = page.PageIndex
-                page.TemplateList(j) = template
-            Next
-            For j = 1 To page.TemplateForegroundCount
-                template = page.TemplateForegroundList(j)
-                template.PageIndex = page.PageIndex
-                page.TemplateForegroundList(j) = template
-            Next
+            SetPageIndex(page, i + 1)
             pages(i) = page
         Next
 

@@ -352,20 +352,9 @@ Partial Public Class FlipPages
 
         ' Renumbers every page and its templates and foreground items so PageIndex matches the
         ' page's new position.
-        Dim j As Integer
         For i = 0 To altemp.Count - 1
             pageTemp = CType(altemp(i), PageProperty)
-            For j = 0 To pageTemp.TemplateCount
-                mainTempInit = pageTemp.TemplateList(j)
-                mainTempInit.PageIndex = i + 1
-                pageTemp.TemplateList.Item(j) = mainTempInit
-            Next
-            For j = 1 To pageTemp.TemplateForegroundCount
-                mainTempInit = pageTemp.TemplateForegroundList(j)
-                mainTempInit.PageIndex = i + 1
-                pageTemp.TemplateForegroundList.Item(j) = mainTempInit
-            Next
-            pageTemp.PageIndex = i + 1
+            SetPageIndex(pageTemp, i + 1)
             altemp(i) = pageTemp
         Next
 
@@ -382,6 +371,27 @@ Partial Public Class FlipPages
 
 
     End Sub
+
+    ''' <summary>
+    ''' Gives a page, its templates and its foreground items the page number. The template list
+    ''' starts at 0, so the background template takes it too; the foreground list starts at 1.
+    ''' </summary>
+    Private Sub SetPageIndex(ByRef page As PageProperty, ByVal pageIndex As Integer)
+        Dim template As TemplateProperty
+        Dim j As Integer
+        page.PageIndex = pageIndex
+        For j = 0 To page.TemplateCount
+            template = page.TemplateList(j)
+            template.PageIndex = pageIndex
+            page.TemplateList(j) = template
+        Next
+        For j = 1 To page.TemplateForegroundCount
+            template = page.TemplateForegroundList(j)
+            template.PageIndex = pageIndex
+            page.TemplateForegroundList(j) = template
+        Next
+    End Sub
+
     'Purpose   : Xoa n trang bat dau tu vi tri pos
     'Inputs    : + n: So trang xoa
     '            + pos: Vi tri bat dau xoa
