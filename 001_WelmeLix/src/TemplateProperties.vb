@@ -286,10 +286,10 @@ Public Class TemplateProperties
             ' The offset boxes accept only values from -1000 to 1000, and a value outside that
             ' range is rejected by NumericUpDown. Multiplying on a switch to a smaller unit can
             ' pass that limit, e.g. 150 cm would become 1500 mm, so the result is held at the limit.
-            Me.nudX.Value = Math.Max(Me.nudX.Minimum, Math.Min(Me.nudX.Maximum, Me.nudX.Value * 10))
-            Me.nudY.Value = Math.Max(Me.nudY.Minimum, Math.Min(Me.nudY.Maximum, Me.nudY.Value * 10))
-            Me.nudWidth.Value = Math.Max(Me.nudWidth.Minimum, Math.Min(Me.nudWidth.Maximum, Me.nudWidth.Value * 10))
-            Me.nudHeight.Value = Math.Max(Me.nudHeight.Minimum, Math.Min(Me.nudHeight.Maximum, Me.nudHeight.Value * 10))
+            SetInRange(Me.nudX, Me.nudX.Value * 10)
+            SetInRange(Me.nudY, Me.nudY.Value * 10)
+            SetInRange(Me.nudWidth, Me.nudWidth.Value * 10)
+            SetInRange(Me.nudHeight, Me.nudHeight.Value * 10)
         ElseIf Me.rdbIN.Checked Then
             txtAlbumW.Text = Format(AW / 25.4, "0.###")
             txtAlbumH.Text = Format(AH / 25.4, "0.###")
@@ -316,10 +316,10 @@ Public Class TemplateProperties
             If Me.txtWidth.TextLength > 0 Then Me.txtWidth.Text = Format(Val(Me.txtWidth.Text) * 25.4, "0.###")
             If Me.txtHeight.TextLength > 0 Then Me.txtHeight.Text = Format(Val(Me.txtHeight.Text) * 25.4, "0.###")
 
-            Me.nudX.Value = Math.Max(Me.nudX.Minimum, Math.Min(Me.nudX.Maximum, Convert.ToDouble(Me.nudX.Value) * 25.4))
-            Me.nudY.Value = Math.Max(Me.nudY.Minimum, Math.Min(Me.nudY.Maximum, Convert.ToDouble(Me.nudY.Value) * 25.4))
-            Me.nudWidth.Value = Math.Max(Me.nudWidth.Minimum, Math.Min(Me.nudWidth.Maximum, Convert.ToDouble(Me.nudWidth.Value) * 25.4))
-            Me.nudHeight.Value = Math.Max(Me.nudHeight.Minimum, Math.Min(Me.nudHeight.Maximum, Convert.ToDouble(Me.nudHeight.Value) * 25.4))
+            SetInRange(Me.nudX, Convert.ToDouble(Me.nudX.Value) * 25.4)
+            SetInRange(Me.nudY, Convert.ToDouble(Me.nudY.Value) * 25.4)
+            SetInRange(Me.nudWidth, Convert.ToDouble(Me.nudWidth.Value) * 25.4)
+            SetInRange(Me.nudHeight, Convert.ToDouble(Me.nudHeight.Value) * 25.4)
         ElseIf Me.rdbCM.Checked Then
             txtAlbumW.Text = Format(AW / 10, "0.###")
             txtAlbumH.Text = Format(AH / 10, "0.###")
@@ -329,11 +329,18 @@ Public Class TemplateProperties
             If Me.txtWidth.TextLength > 0 Then Me.txtWidth.Text = Format(Val(Me.txtWidth.Text) * 2.54, "0.###")
             If Me.txtHeight.TextLength > 0 Then Me.txtHeight.Text = Format(Val(Me.txtHeight.Text) * 2.54, "0.###")
 
-            Me.nudX.Value = Math.Max(Me.nudX.Minimum, Math.Min(Me.nudX.Maximum, Convert.ToDouble(Me.nudX.Value) * 2.54))
-            Me.nudY.Value = Math.Max(Me.nudY.Minimum, Math.Min(Me.nudY.Maximum, Convert.ToDouble(Me.nudY.Value) * 2.54))
-            Me.nudWidth.Value = Math.Max(Me.nudWidth.Minimum, Math.Min(Me.nudWidth.Maximum, Convert.ToDouble(Me.nudWidth.Value) * 2.54))
-            Me.nudHeight.Value = Math.Max(Me.nudHeight.Minimum, Math.Min(Me.nudHeight.Maximum, Convert.ToDouble(Me.nudHeight.Value) * 2.54))
+            SetInRange(Me.nudX, Convert.ToDouble(Me.nudX.Value) * 2.54)
+            SetInRange(Me.nudY, Convert.ToDouble(Me.nudY.Value) * 2.54)
+            SetInRange(Me.nudWidth, Convert.ToDouble(Me.nudWidth.Value) * 2.54)
+            SetInRange(Me.nudHeight, Convert.ToDouble(Me.nudHeight.Value) * 2.54)
         End If
+    End Sub
+
+    ''' <summary>
+    ''' Sets a box to the value, held within the box's Minimum and Maximum.
+    ''' </summary>
+    Private Sub SetInRange(ByVal box As NumericUpDown, ByVal value As Decimal)
+        box.Value = Math.Max(box.Minimum, Math.Min(box.Maximum, value))
     End Sub
 
     ''' <summary>
