@@ -397,6 +397,9 @@ Err_:
       If (MainG = 0) Then MainG = 1
       If (MainR = 0) Then MainR = 1
 
+      ' A click on the outer row or column starts one pixel in, so the eight neighbours stay in range.
+      PixX = Math.Min(Math.Max(PixX, 1), Me.BitMapMatrix.GetLength(0) - 2)
+      PixY = Math.Min(Math.Max(PixY, 1), Me.BitMapMatrix.GetLength(1) - 2)
       inX = PixX
       inY = PixY
       Select Case QuaterNum

@@ -246,4 +246,17 @@ Public Class EditorTests
         Assert.Equal(New Point(20, 80), New Point(frame.Left, frame.Top))
         frame.Dispose()
     End Sub
+
+    <Fact>
+    Public Sub ObjectSelectClickOnTheFirstColumnGrowsFromTheClick()
+        Dim pb As New PictureBox With {.Size = New Size(40, 30)}
+        Dim info As New AreaSelectInfo()
+        Using b As New Bitmap(40, 30), g As Graphics = Graphics.FromImage(b)
+            g.Clear(Color.FromArgb(100, 120, 140))
+            info.CreateBitMapMatrix(b)
+        End Using
+        Dim sel As New AreaSelection()
+        sel.MouseDown(pb, New MouseEventArgs(MouseButtons.Left, 1, 0, 10, 0), AreaSelection.SelectMode.ObjSelect, info.EffectMatrix, info.BitMapMatrix, 0, 1, 10)
+        Assert.True(info.EffectMatrix(5, 10) > 0)
+    End Sub
 End Class
