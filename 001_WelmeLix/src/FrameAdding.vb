@@ -221,7 +221,8 @@ Partial Module ImageClasses
         Private Sub CreateResizeEffectDir()
             ImageFunctions.MakeLowResDir(EffectsPath, True, 900, 900, False, True)
             ' The resized copies are produced under LOWRES\LOWRESRESIZE and then moved to
-            ' ResizeEffects. That is the folder LoadEffectList reads.
+            ' ResizeEffects, in place of an older one. That is the folder LoadEffectList reads.
+            If Directory.Exists(EffectsPath & "\LOWRES\LOWRESRESIZE") AndAlso Directory.Exists(EffectsPath & "\ResizeEffects") Then Directory.Delete(EffectsPath & "\ResizeEffects", True)
             If Directory.Exists(EffectsPath & "\LOWRES\LOWRESRESIZE") Then Directory.Move(EffectsPath & "\LOWRES\LOWRESRESIZE", EffectsPath & "\ResizeEffects")
         End Sub
 

@@ -259,4 +259,14 @@ Public Class EditorTests
         sel.MouseDown(pb, New MouseEventArgs(MouseButtons.Left, 1, 0, 10, 0), AreaSelection.SelectMode.ObjSelect, info.EffectMatrix, info.BitMapMatrix, 0, 1, 10)
         Assert.True(info.EffectMatrix(5, 10) > 0)
     End Sub
+
+    <Fact>
+    Public Sub EffectFolderRebuildReplacesAnOlderResizeEffectsFolder()
+        Dim dir As String = Path.GetDirectoryName(NewPhoto("effects", 60, 40)) & Path.DirectorySeparatorChar
+        Directory.CreateDirectory(dir & "ResizeEffects")
+        Dim adding As New ImageClasses.FrameAdding(dir, dir)
+        ' LoadEffects shows a message and then runs this rebuild when LOWRES is missing.
+        GetType(ImageClasses.FrameAdding).GetMethod("CreateResizeEffectDir", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(adding, Nothing)
+        Assert.True(File.Exists(dir & "ResizeEffects" & Path.DirectorySeparatorChar & "effects.jpg"))
+    End Sub
 End Class
