@@ -629,13 +629,13 @@ Partial Public Class ImageSplitForm
             ' though only joined frames move.
             If Not SplitFrm(i_Index).ifDeleted Then
                 If SplitFrm(i_Index).Left + move_X < 0 Then
-                    move_X = SplitFrm(i_Index).Left - 0
+                    move_X = 0 - SplitFrm(i_Index).Left
                 End If
                 If SplitFrm(i_Index).Left + move_X + SplitFrm(i_Index).Width >= pbPicture.Width Then
                     move_X = pbPicture.Width - (SplitFrm(i_Index).Left + SplitFrm(i_Index).Width)
                 End If
                 If SplitFrm(i_Index).Top + move_Y < 0 Then
-                    move_Y = SplitFrm(i_Index).Top - 0
+                    move_Y = 0 - SplitFrm(i_Index).Top
                 End If
                 If SplitFrm(i_Index).Top + move_Y + SplitFrm(i_Index).Height >= pbPicture.Height Then
                     move_Y = pbPicture.Height - (SplitFrm(i_Index).Top + SplitFrm(i_Index).Height)
@@ -693,13 +693,13 @@ Partial Public Class ImageSplitForm
             ' Only selected frames constrain and take the move; the mask stays where it is.
             If SplitFrm(i_Index).ifSelected Then
                 If SplitFrm(i_Index).Left + move_X < 0 Then
-                    move_X = SplitFrm(i_Index).Left - 0
+                    move_X = 0 - SplitFrm(i_Index).Left
                 End If
                 If SplitFrm(i_Index).Left + move_X + SplitFrm(i_Index).Width >= pbPicture.Width Then
                     move_X = pbPicture.Width - (SplitFrm(i_Index).Left + SplitFrm(i_Index).Width)
                 End If
                 If SplitFrm(i_Index).Top + move_Y < 0 Then
-                    move_Y = SplitFrm(i_Index).Top - 0
+                    move_Y = 0 - SplitFrm(i_Index).Top
                 End If
                 If SplitFrm(i_Index).Top + move_Y + SplitFrm(i_Index).Height >= pbPicture.Height Then
                     move_Y = pbPicture.Height - (SplitFrm(i_Index).Top + SplitFrm(i_Index).Height)

@@ -269,4 +269,26 @@ Public Class EditorTests
         GetType(ImageClasses.FrameAdding).GetMethod("CreateResizeEffectDir", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(adding, Nothing)
         Assert.True(File.Exists(dir & "ResizeEffects" & Path.DirectorySeparatorChar & "effects.jpg"))
     End Sub
+
+    <Fact>
+    Public Sub DraggingTheJoinedFramesPastTheLeftEdgeStopsThemAtTheEdge()
+        Dim page, left, right As New TemplateProperty
+        page.Width = 400 : page.Height = 200
+        left.FileName = NewPhoto("drag", 1200, 600) : left.Width = 190 : left.Height = 200
+        right.X = 210 : right.Width = 190 : right.Height = 200
+        Dim frm As New ImageSplitForm
+        frm.SetImage(New ArrayList From {page, left, right}, 1, True)
+        frm.Show()
+        GetType(Form).GetMethod("OnActivated", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(frm, {EventArgs.Empty})
+        Application.DoEvents()
+        Dim flags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+        Dim frames = CType(GetType(ImageSplitForm).GetField("SplitFrm", flags).GetValue(frm), Array)
+        Dim first = frames.GetValue(0)
+        Cursor.Position = New Point(first.Left + 1000, 500)
+        GetType(ImageSplitForm).GetMethod("SplitFrm_MouseDown", flags).Invoke(frm, Nothing)
+        Cursor.Position = New Point(first.Left + 10, 500)
+        GetType(ImageSplitForm).GetMethod("SplitFrm_MouseMove", flags).Invoke(frm, Nothing)
+        Assert.Equal(0, CInt(first.Left))
+        frm.Dispose()
+    End Sub
 End Class
