@@ -389,7 +389,7 @@ Partial Public Class FlipPages
                         lst.Add(td)
                         c += 1
                     Else
-                        prps.SetBackground(i, "(PANORAMA)" & srcFile.Replace(CommonUtil.GetSaveAppDir() & "\Backgrounds\", ""))
+                        prps.SetTemplate(i, n, "(PANORAMA)" & srcFile.Replace(CommonUtil.GetSaveAppDir() & "\Backgrounds\", ""))
                     End If
                 Else
                     If srcFile.IndexOf(":\") > 0 OrElse srcFile.IndexOf("\\") = 0 Then

@@ -257,4 +257,34 @@ Public Class OrderTests
             Assert.Empty(details.OrderDataList)
         End Using
     End Sub
+
+    <Fact>
+    Public Sub UploadExportKeepsTheBackgroundWhenAFramesPhotoIsAStockPicture()
+        ' Pictures under the program's folder aren't copied; each element names its own stock picture.
+        Dim stock As String = CommonUtil.GetSaveAppDir() & "\Backgrounds\"
+        Directory.CreateDirectory(stock)
+        For Each name In {"sea.jpg", "sand.jpg"}
+            Using b As New Drawing.Bitmap(8, 8) : b.Save((stock & name).Replace("\", "/")) : End Using
+        Next
+        Dim album As New FlipPages()
+        Dim main As New Windows.Forms.Form With {.IsMdiContainer = True}
+        Dim child As New Windows.Forms.Form With {.MdiParent = main}
+        child.Controls.Add(album) : main.Show() : child.Show()
+        album.InitPagesManagement()
+        album.AddPages(2, 2)
+        Dim pages As HT.HTPageSet = GetType(FlipPages).GetField("pagesSet", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(album)
+        Dim page As PageProperty = pages(2)
+        Dim frame As TemplateProperty = pages.GetTemplateData(2, 0)
+        frame.Index = 1 : frame.FileName = stock & "sand.jpg"
+        page.TemplateList.Add(1, frame) : page.TemplateCount = 1
+        pages(2) = page
+        pages.SetBackground(2, stock & "sea.jpg")
+        album.ExportUploadAlbum(New Windows.Forms.ProgressBar(), False, New OrderData())
+        main.Close()
+        For Each name In {"sea.jpg", "sand.jpg"} : File.Delete(stock & name) : Next
+        Dim upload As New HT.HTPageSet
+        Assert.True(upload.Load(CommonUtil.GetSaveAppDir() & "/Upload/upload.dat"))
+        Assert.Equal("(PANORAMA)sea.jpg", upload.GetBackground(2))
+        Assert.Equal("(PANORAMA)sand.jpg", upload.GetTemplate(2, 1))
+    End Sub
 End Class
