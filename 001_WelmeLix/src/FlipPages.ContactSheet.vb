@@ -126,11 +126,12 @@ Partial Public Class FlipPages
                     Next
                 End If
             Next
-            ' The paint layer reuses the last item object and resets it to cover the whole spread:
-            ' PageWidth * 2 wide, no effects, crop equal to its own size.
+            ' Each paint layer is a new item that covers the whole spread: PageWidth * 2 wide, no
+            ' effects, crop equal to its own size.
             For leftOrRight = 0 To 1
 
                 If System.IO.File.Exists(projectDir & "Paint" & (currentPage + leftOrRight) & ".pfx") Then
+                    item = New TemplateProperty()
                     item.ImageView = TemplatesImageView.Crop
                     item.RotateAngle = 0
                     item.Flip = TemplatesImageFlip.None
