@@ -331,7 +331,7 @@ L0:
             If Not prvRotateAngle = RotateAngle Then
                 Return True
             Else
-                isChangedPosition = True
+                isChangedPosition = False
             End If
         End If
     End Function
