@@ -80,7 +80,7 @@ Public Class SlipInDesigner
                 Case Else
                     TSLeftBack.SelectedIndex = CInt(GetSetting("CalvezaPro", "Config", "SlipInDesignerLeftBack", 0))
             End Select
-            Select Case rightFrameColor
+            Select Case leftFrameColor
                 Case Color.Black
                     TSLeftFrame.SelectedIndex = 1
                 Case Color.White
@@ -91,7 +91,7 @@ Public Class SlipInDesigner
                 Case Else
                     TSLeftFrame.SelectedIndex = CInt(GetSetting("CalvezaPro", "Config", "SlipInDesignerRightFrame", 1))
             End Select
-            Select Case leftFrameColor
+            Select Case rightFrameColor
                 Case Color.Black
                     TSRightFrame.SelectedIndex = 1
                 Case Color.White
