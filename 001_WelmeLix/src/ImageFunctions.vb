@@ -197,11 +197,11 @@ Partial Module ImageFunctions
         Dim BitmapStream As System.IO.StreamReader
         BitmapStream = New StreamReader(ImagePath)
         PictureBitMap = New Bitmap(BitmapStream.BaseStream)
+        ' A bitmap reads its stream while it is drawn, so the stream closes after the drawing.
+        tmpGFX.DrawImage(PictureBitMap, X, Y, W, H)
         BitmapStream.Close()
         BitmapStream.Dispose()
         BitmapStream = Nothing
-
-        tmpGFX.DrawImage(PictureBitMap, X, Y, W, H)
 
         tmpGFX.ResetClip()
 
@@ -360,8 +360,10 @@ Partial Module ImageFunctions
         Dim AllowSpace As Integer = -3
         Dim tmpFS As Stream
 
-        Dim toDelta As Single
-        Dim X1 As Single
+        ' Both start at -1, as Y3 and ChkLabelLoc1 do below, so a first row at Y = 0 still counts
+        ' as found.
+        Dim toDelta As Single = -1
+        Dim X1 As Single = -1
         Dim X2 As Single
         Dim Y3 As Single
         Dim CurrLabel As Single
