@@ -123,7 +123,7 @@ Partial Public Class MainForm
         Try
             Dim results As String
             Dim client As System.Net.WebClient = New System.Net.WebClient
-            results = client.DownloadString(New Uri("http://files.example/Update/AlbumDesignerPro/db.txt"))
+            results = client.DownloadString(New Uri("https://files.example/Update/AlbumDesignerPro/db.txt"))
             client.Dispose()
             If Val(results) > Val(MainInit.AlbumVersion) Then
                 Dim res As DialogResult = MsgBox(TRE("New Updates are available!") + vbCrLf + vbCrLf + TRE("Run Update?"), MsgBoxStyle.YesNo + MsgBoxStyle.Information)
@@ -132,7 +132,7 @@ Partial Public Class MainForm
 
                     client = New System.Net.WebClient
                     splashDlg.SetMessage(TRE("Downloading New Updates..."))
-                    client.DownloadFile(New Uri("http://files.example/Update/AlbumDesignerPro/Update.exe"), CommonUtil.GetSaveAppDir() & "\Update.exe")
+                    client.DownloadFile(New Uri("https://files.example/Update/AlbumDesignerPro/Update.exe"), CommonUtil.GetSaveAppDir() & "\Update.exe")
                     client.Dispose()
 
                     Dim myDB As New MYSQLDBConnection()
