@@ -6,6 +6,30 @@ Imports WelmeLix
 ''' </summary>
 Public Class AlbumJobTests
 
+    ''' <summary>
+    ''' Opens the album in a window inside a main window, as File > New does. Close the main window when done.
+    ''' </summary>
+    Friend Shared Function OpenInAWindow(album As FlipPages) As Windows.Forms.Form
+        Dim main As New Windows.Forms.Form With {.IsMdiContainer = True}
+        Dim child As New Windows.Forms.Form With {.MdiParent = main}
+        child.Controls.Add(album) : main.Show() : child.Show()
+        album.InitPagesManagement()
+        Return main
+    End Function
+
+    ''' <summary>
+    ''' Puts one frame holding the photo on the page, and returns the album's page set.
+    ''' </summary>
+    Friend Shared Function PutPhotoInAFrame(album As FlipPages, pageNo As Integer, photo As String) As HT.HTPageSet
+        Dim pages As HT.HTPageSet = GetType(FlipPages).GetField("pagesSet", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(album)
+        Dim page As PageProperty = pages(pageNo)
+        Dim frame As TemplateProperty = pages.GetTemplateData(pageNo, 0)
+        frame.Index = 1 : frame.FileName = photo
+        page.TemplateList.Add(1, frame) : page.TemplateCount = 1
+        pages(pageNo) = page
+        Return pages
+    End Function
+
     <Fact>
     Public Sub AlbumTypeComesFromTheMainRowAndNonAlbumsGetNone()
         Dim work As String = Path.Combine(Path.GetTempPath(), "wlx-" & Guid.NewGuid().ToString("N"))
@@ -117,10 +141,7 @@ Public Class AlbumJobTests
         ' Pages > Add after the left page changes the album as Add before does, so closing
         ' it asks to save.
         Dim album As New FlipPages()
-        Dim main As New Windows.Forms.Form With {.IsMdiContainer = True}
-        Dim child As New Windows.Forms.Form With {.MdiParent = main}
-        child.Controls.Add(album) : main.Show() : child.Show()
-        album.InitPagesManagement()
+        Dim main As Windows.Forms.Form = OpenInAWindow(album)
         album.AddPages(4, 2)
         album.SetPage(3, False)
         album.IsSaved = True
@@ -134,17 +155,9 @@ Public Class AlbumJobTests
         ' A centerfold goes in at the left page (2), so page 5 becomes page 7, and its frame
         ' carries the new number that the editors' album-wide changes write back to.
         Dim album As New FlipPages()
-        Dim main As New Windows.Forms.Form With {.IsMdiContainer = True}
-        Dim child As New Windows.Forms.Form With {.MdiParent = main}
-        child.Controls.Add(album) : main.Show() : child.Show()
-        album.InitPagesManagement()
+        Dim main As Windows.Forms.Form = OpenInAWindow(album)
         album.AddPages(4, 2)
-        Dim pages As HT.HTPageSet = GetType(FlipPages).GetField("pagesSet", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(album)
-        Dim page As PageProperty = pages(5)
-        Dim frame As TemplateProperty = pages.GetTemplateData(5, 0)
-        frame.Index = 1 : frame.FileName = "/photos/land1.jpg"
-        page.TemplateList.Add(1, frame) : page.TemplateCount = 1
-        pages(5) = page
+        Dim pages As HT.HTPageSet = PutPhotoInAFrame(album, 5, "/photos/land1.jpg")
         album.SetPage(3, False)
         album.AddCenterfoldPage()
         Assert.Equal(8, album.PageCount)

@@ -19,6 +19,23 @@ Public Class EditorTests
         Return p
     End Function
 
+    ''' <summary>
+    ''' Shows the split window for the photo, cut by two frames side by side on a 400 x 200 page.
+    ''' </summary>
+    Private Shared Function ShowSplitForm(photo As String) As ImageSplitForm
+        Dim page, left, right As New TemplateProperty
+        page.Width = 400 : page.Height = 200
+        left.FileName = photo : left.X = 0 : left.Y = 0 : left.Width = 190 : left.Height = 200
+        right.X = 210 : right.Y = 0 : right.Width = 190 : right.Height = 200
+        Dim frm As New ImageSplitForm
+        frm.SetImage(New ArrayList From {page, left, right}, 1, True)
+        frm.Show()
+        ' With no window manager the form is never activated; raise what activation raises.
+        GetType(Form).GetMethod("OnActivated", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(frm, {EventArgs.Empty})
+        Application.DoEvents()
+        Return frm
+    End Function
+
     <Fact>
     Public Sub CropSavesTheCutBesideTheSourceWithLowresCopies()
         Dim src As String = NewPhoto("crop", 800, 600)
@@ -76,16 +93,7 @@ Public Class EditorTests
     <Fact>
     Public Sub SplitWritesOneImagePerFrame()
         Dim src As String = NewPhoto("split", 1200, 600)
-        Dim page, left, right As New TemplateProperty
-        page.Width = 400 : page.Height = 200
-        left.FileName = src : left.X = 0 : left.Y = 0 : left.Width = 190 : left.Height = 200
-        right.X = 210 : right.Y = 0 : right.Width = 190 : right.Height = 200
-        Dim frm As New ImageSplitForm
-        frm.SetImage(New ArrayList From {page, left, right}, 1, True)
-        frm.Show()
-        ' With no window manager the form is never activated; raise what activation raises.
-        GetType(Form).GetMethod("OnActivated", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(frm, {EventArgs.Empty})
-        Application.DoEvents()
+        Dim frm As ImageSplitForm = ShowSplitForm(src)
         CType(frm.Controls.Find("cbOK", True)(0), Button).PerformClick()
         Application.DoEvents()
 
@@ -272,15 +280,7 @@ Public Class EditorTests
 
     <Fact>
     Public Sub DraggingTheJoinedFramesPastTheLeftEdgeStopsThemAtTheEdge()
-        Dim page, left, right As New TemplateProperty
-        page.Width = 400 : page.Height = 200
-        left.FileName = NewPhoto("drag", 1200, 600) : left.Width = 190 : left.Height = 200
-        right.X = 210 : right.Width = 190 : right.Height = 200
-        Dim frm As New ImageSplitForm
-        frm.SetImage(New ArrayList From {page, left, right}, 1, True)
-        frm.Show()
-        GetType(Form).GetMethod("OnActivated", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(frm, {EventArgs.Empty})
-        Application.DoEvents()
+        Dim frm As ImageSplitForm = ShowSplitForm(NewPhoto("drag", 1200, 600))
         Dim flags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
         Dim frames = CType(GetType(ImageSplitForm).GetField("SplitFrm", flags).GetValue(frm), Array)
         Dim first = frames.GetValue(0)

@@ -267,17 +267,9 @@ Public Class OrderTests
             Using b As New Drawing.Bitmap(8, 8) : b.Save((stock & name).Replace("\", "/")) : End Using
         Next
         Dim album As New FlipPages()
-        Dim main As New Windows.Forms.Form With {.IsMdiContainer = True}
-        Dim child As New Windows.Forms.Form With {.MdiParent = main}
-        child.Controls.Add(album) : main.Show() : child.Show()
-        album.InitPagesManagement()
+        Dim main As Windows.Forms.Form = AlbumJobTests.OpenInAWindow(album)
         album.AddPages(2, 2)
-        Dim pages As HT.HTPageSet = GetType(FlipPages).GetField("pagesSet", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(album)
-        Dim page As PageProperty = pages(2)
-        Dim frame As TemplateProperty = pages.GetTemplateData(2, 0)
-        frame.Index = 1 : frame.FileName = stock & "sand.jpg"
-        page.TemplateList.Add(1, frame) : page.TemplateCount = 1
-        pages(2) = page
+        Dim pages As HT.HTPageSet = AlbumJobTests.PutPhotoInAFrame(album, 2, stock & "sand.jpg")
         pages.SetBackground(2, stock & "sea.jpg")
         album.ExportUploadAlbum(New Windows.Forms.ProgressBar(), False, New OrderData())
         main.Close()
