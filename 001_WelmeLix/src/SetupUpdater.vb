@@ -154,6 +154,7 @@ Public Class SetupUpdater
                 Using client As New WebClient()
                     client.DownloadFile(srcAddress, localFile)
                 End Using
+                If localFile <> filePath Then CommonUtil.IonicUnzip(localFile, workDir)
 
                 filePath = GetDownloadMsiPath(srcAddress, workDir)
                 If File.Exists(filePath) Then

@@ -88,7 +88,8 @@ Public Class ProgramTests
                                                    Do
                                                        Dim ctx = listener.GetContext()
                                                        ctx.Response.Headers.Add("Last-Modified", served.ToString("R"))
-                                                       ctx.Response.OutputStream.Write({77, 83, 73}, 0, 3)
+                                                       Dim body As Byte() = If(ctx.Request.Url.AbsolutePath.EndsWith(".zip"), File.ReadAllBytes(Path.Combine(dir, "pkg.zip")), {77, 83, 73})
+                                                       ctx.Response.OutputStream.Write(body, 0, body.Length)
                                                        ctx.Response.Close()
                                                    Loop
                                                Catch
@@ -112,6 +113,19 @@ Public Class ProgramTests
             domain.DoCallBack(AddressOf CheckForUpdate)
             Assert.Equal("MSI", File.ReadAllText(Path.Combine(dir, "newer", "WelmeLixSetup.msi")))
             Assert.Equal(served.ToLocalTime(), Date.Parse(File.ReadAllLines(Path.Combine(dir, "newer", "urlFileLastModifiedTime.txt"))(0)))
+            ' A zip package is unpacked where the update is looked for.
+            Using zip As New Ionic.Zip.ZipFile()
+                zip.AddEntry("WelmeLixSetup.msi", "MSI")
+                zip.Save(Path.Combine(dir, "pkg.zip"))
+            End Using
+            Dim zipConfig As String = Path.Combine(dir, "zip.config")
+            File.WriteAllText(zipConfig, File.ReadAllText(config).Replace(".msi", ".zip"))
+            Dim zipDomain = AppDomain.CreateDomain("zip", Nothing, New AppDomainSetup With {.ApplicationBase = bin, .ConfigurationFile = zipConfig})
+            zipDomain.ExecuteAssembly(Path.Combine(dir, "app.exe"))
+            zipDomain.SetData("workDir", Path.Combine(dir, "zip"))
+            zipDomain.DoCallBack(AddressOf CheckForUpdate)
+            AppDomain.Unload(zipDomain)
+            Assert.Equal("MSI", File.ReadAllText(Path.Combine(dir, "zip", "WelmeLixSetup.msi")))
         Finally
             AppDomain.Unload(domain)
             listener.Stop()
