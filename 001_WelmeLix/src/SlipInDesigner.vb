@@ -104,7 +104,7 @@ Public Class SlipInDesigner
             ' A value of -1 means use the saved default. IIf evaluates both branches, so the
             ' setting is read even when a size is given.
             cmbFrameSize.Text = CStr(IIf(frameSize = -1, GetSetting("CalvezaPro", "Config", "SlipInDesignerFrameSize", 2), frameSize))
-            chkShadow.Checked = CBool(IIf(shadowType = -1, GetSetting("CalvezaPro", "Config", "SlipInDesignerShadow", False), WelmeLix.TemplatesShadow.BottomRight))
+            chkShadow.Checked = CBool(IIf(shadowType = -1, GetSetting("CalvezaPro", "Config", "SlipInDesignerShadow", False), shadowType <> WelmeLix.TemplatesShadow.None))
         Catch ex As Exception
         End Try
         ' This runs outside the Try, so a failed conversion above never leaves events suppressed.
