@@ -20,9 +20,11 @@ Public Class cArchive
     Public m_albumAudioFileName As String = ""
 
     ''' <summary>
-    ''' FileStart is an absolute byte offset in the archive; FileSize is a length in bytes.
+    ''' FileStart is an absolute byte offset in the archive; FileSize is a length in bytes. FileName
+    ''' is known only while the archive is written: the index does not store it.
     ''' </summary>
     Protected Class indexEntryClass
+        Public FileName As String
         Public FileType As String
         Public FileStart As Long
         Public FileSize As Long
@@ -140,6 +142,7 @@ Public Class cArchive
                 Else
                     .FileType = "AUD"
                 End If
+                .FileName = System.IO.Path.GetFileName(arrItems(i))
                 ' Offsets accumulate: a first file of 1000 bytes sits at 4, and the next one at
                 ' 1004.
                 .FileStart = lFileOffset
