@@ -901,15 +901,6 @@ L0:
 
         Dim _angle As Integer = RotateAngle
         If Not _angle = 0 Then
-            ' Angles between 90 and 180 lose 90, and angles between 180 and 270 gain 90. Others,
-            ' including exactly 90, 180 and 270, pass unchanged. Example: 120 becomes 30 and 200
-            ' becomes 290.
-            If _angle > 90 And _angle < 180 Then
-                _angle -= 90
-            ElseIf _angle > 180 And _angle < 270 Then
-                _angle += 90
-            End If
-
             ' The picture is turned by the negative angle about the frame center in picture
             ' pixels, so the frame becomes an axis-aligned rectangle for the loop below.
             RotateImageAroundPoint(_PictureBitMap, -_angle, New Point((Left + Width / 2) * rx, (Top + Height / 2) * ry))

@@ -228,6 +228,17 @@ Public Class EditorTests
         Assert.True(bmp.GetPixel(40, 50).A > 240)
         Assert.True(bmp.GetPixel(160, 50).A < 15)
         Assert.Equal(120, CInt(bmp.GetPixel(40, 50).G))
+
+        ' Turned 120 degrees, the frame's white half lies up and right of its center: red there, blue elsewhere.
+        bmp = New Bitmap(400, 200, Imaging.PixelFormat.Format32bppArgb)
+        Using g As Graphics = Graphics.FromImage(bmp)
+            g.Clear(Color.Blue)
+            g.FillRectangle(Brushes.Red, 200, 0, 200, 100)
+        End Using
+        mask.SetMask(pb, 50, 25, 100, 50)
+        mask.RotateAngle = 120
+        mask.DoMaskCrop(bmp, pb, dir, False)
+        Assert.True(bmp.GetPixel(50, 50).R > 200 AndAlso bmp.GetPixel(50, 50).B < 60)
     End Sub
 
     <Fact>
