@@ -767,11 +767,11 @@ L0:
             If Not last_mask < _lvwMaskList.Items.Count Then last_mask = 0
             _lvwMaskList.Items(last_mask).Selected = True
             _lvwMaskList.Items(last_mask).EnsureVisible()
-        End If
 
-        ' The selected mask is read from the LOWRES subfolder, and the full-size file is loaded
-        ' only when the mask is applied. MasksPath must end with a separator for this path.
-        ReadShapeMask(MasksPath & "LOWRES\" & _lvwMaskList.Items(last_mask).Text & ".jpg")
+            ' The selected mask is read from the LOWRES subfolder, and the full-size file is loaded
+            ' only when the mask is applied. MasksPath must end with a separator for this path.
+            ReadShapeMask(MasksPath & "LOWRES\" & _lvwMaskList.Items(last_mask).Text & ".jpg")
+        End If
     End Sub
 
     Public Sub MaskType_SelectedIndexChanged(ByRef cmbMaskType As System.Windows.Forms.ComboBox, ByRef _ImageListMask As ImageList, ByRef _lvwMaskList As ListView, ByVal MasksPath As String)

@@ -212,9 +212,15 @@ Public Class EditorTests
         End Using
         Dim lv As New ListView
         ' Mono's ListView reports selected items only once its handle exists.
-        lv.CreateControl() : lv.Items.Add("m").Selected = True
+        lv.CreateControl()
         Dim pb As New PictureBox With {.Size = New Size(200, 100)}
         Dim mask As New GraphicMask
+        ' A masks folder with no masks lists none.
+        Dim empty As String = Path.Combine(dir, "none") & "/"
+        Directory.CreateDirectory(empty)
+        mask.LoadMasks(New ComboBox, New ImageList, lv, empty)
+        Assert.Empty(lv.Items)
+        lv.Items.Add("m").Selected = True
         mask.lvwMaskList_Click(lv, dir)
         mask.SetMask(pb, 50, 25, 100, 50)
         Dim bmp As New Bitmap(400, 200, Imaging.PixelFormat.Format32bppArgb)
