@@ -1084,9 +1084,7 @@ Module HT
                         If sd.Width > maxW Then maxW = sd.Width
                     End If
                 Next
-                ' The loop stops at count-1, so the last foreground, the one GetForeground
-                ' returns, is never renamed.
-                c = Me(i).TemplateForegroundCount - 1
+                c = Me(i).TemplateForegroundCount
                 For j = 1 To c
                     sd = Me(i).TemplateForegroundList(j)
                     fName = sd.FileName

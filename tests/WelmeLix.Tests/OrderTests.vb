@@ -271,12 +271,22 @@ Public Class OrderTests
         album.AddPages(2, 2)
         Dim pages As HT.HTPageSet = AlbumJobTests.PutPhotoInAFrame(album, 2, stock & "sand.jpg")
         pages.SetBackground(2, stock & "sea.jpg")
+        ' A foreground of the user's own is copied under a number, and the page names the copy.
+        Dim own As String = Path.Combine(Path.GetTempPath(), "wlx-fg-" & Guid.NewGuid().ToString("N") & ".png")
+        Using b As New Drawing.Bitmap(8, 8) : b.Save(own) : End Using
+        Dim page As PageProperty = pages(2)
+        Dim foreground As TemplateProperty = pages.GetTemplateData(2, 0)
+        foreground.ID = PageElementsType.ForegroundType : foreground.Index = 1 : foreground.FileName = own
+        page.TemplateForegroundList.Add(1, foreground) : page.TemplateForegroundCount = 1
+        pages(2) = page
         album.ExportUploadAlbum(New Windows.Forms.ProgressBar(), False, New OrderData())
         main.Close()
         For Each name In {"sea.jpg", "sand.jpg"} : File.Delete(stock & name) : Next
+        File.Delete(own)
         Dim upload As New HT.HTPageSet
         Assert.True(upload.Load(CommonUtil.GetSaveAppDir() & "/Upload/upload.dat"))
         Assert.Equal("(PANORAMA)sea.jpg", upload.GetBackground(2))
         Assert.Equal("(PANORAMA)sand.jpg", upload.GetTemplate(2, 1))
+        Assert.Equal("0001.png", upload.GetTemplateForeground(2, 1))
     End Sub
 End Class
