@@ -725,9 +725,7 @@ Public Class Img
             Case Keys.Escape
                 RaiseEvent UnSelectAll()
         End Select
-        ' Returning True marks every command key as handled, so base processing never runs for any
-        ' of them.
-        Return True
+        Return MyBase.ProcessCmdKey(msg, keyData)
     End Function
 
 #End Region

@@ -195,6 +195,12 @@ Public Class AlbumJobTests
         Directory.Delete(dir, True)
     End Sub
     <Fact>
+    Public Sub APhotoTilePassesOnTheKeysItDoesNotUse()
+        ' Escape clears the strip's selection; Tab and the window's shortcuts go on past the tile.
+        Dim tile As New Img("p.jpg", False, Drawing.Color.White, 0)
+        Assert.False(tile.PreProcessMessage(Windows.Forms.Message.Create(tile.Handle, &H100, New IntPtr(Windows.Forms.Keys.Tab), IntPtr.Zero)))
+    End Sub
+    <Fact>
     Public Sub DateButtonOnAnEmptyDateOpensTheCalendarOnToday()
         ' Album Properties: with no date given, the date button shows the calendar set to today.
         Dim frm As New AlbumProperties()
