@@ -423,8 +423,6 @@ Public Class Img
         FS = New IO.FileStream(ImgF, IO.FileMode.Open, IO.FileAccess.Read)
         Dim mTB As Drawing.Image
         mTB = Drawing.Image.FromStream(FS)
-        FS.Close()
-        FS = Nothing
 
         Dim txtimg As Drawing.Image
         Dim OriginalWidth As Long = mTB.Width
@@ -443,6 +441,8 @@ Public Class Img
             NewWidth = NewHeight / RatioY
         End If
         txtimg = New Drawing.Bitmap(mTB, NewWidth, NewHeight)
+        FS.Close()
+        FS = Nothing
         mTB.Dispose()
         mTB = Nothing
         Return txtimg
