@@ -368,9 +368,9 @@ Public Class Img
     End Sub
 
     ''' <summary>
-    ''' This handles both CM.MouseMove and each alternate's MouseDown.
+    ''' This handles each alternate's MouseDown.
     ''' </summary>
-    Private Sub CMMouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles CM.MouseMove
+    Private Sub CMMouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
         If Not m_zoom Then Exit Sub
         If e.Button = Windows.Forms.MouseButtons.Left Then
 
