@@ -84,7 +84,7 @@ Partial Module ImageFunctions
 
         GraphicsSettings(grph)
 
-        grph.DrawPath(New Pen(frameColor, 3), grphPath)
+        grph.DrawPath(New Pen(frameColor, frameSize), grphPath)
 
         grph.Dispose()
         grph = Nothing
