@@ -301,7 +301,9 @@ Partial Public Class FlipPages
 
         ' .exalb is zipped and the temp source is deleted. Any other name is moved into a folder
         ' beside savePath named without its extension.
-        If Path.GetExtension(savePath) = ".exalb" Then
+        If ProgressDlgIsExit(BackgroundRunner.RunActionType.ExportTransferAlbum) Then
+            ' Cancelled: the target keeps what it held.
+        ElseIf Path.GetExtension(savePath) = ".exalb" Then
             CommonUtil.CreateZipAndDeleteSource(savePath, Path.GetDirectoryName(albumDir))
         Else
             Dim directoryPath As String = Path.Combine(Path.GetDirectoryName(savePath), Path.GetFileNameWithoutExtension(savePath))

@@ -113,6 +113,14 @@ Public Class OutputTests
         Assert.Equal(back, epan.GetBackground(1))
         Assert.Equal(fore, epan.GetTemplateForeground(1, 1))
         Assert.Equal(work & "out\Trip\LOWRES\gone.jpg", epan.GetTemplate(1, 1))
+        ' A cancelled export leaves the package it would replace as it was.
+        flip.ExportTransferAlbum(work & "out\Trip.exalb", String.Empty)
+        Dim exalb As New FileInfo(work & "out/Trip.exalb")
+        Dim written As Long = exalb.Length
+        flip.IsExportBackgroundRun = True : flip.IsExportExitProgress = True
+        flip.ExportTransferAlbum(work & "out\Trip.exalb", String.Empty)
+        exalb.Refresh()
+        Assert.Equal(written, exalb.Length)
         For Each f As String In {back, fore, work}
             Directory.Delete(Path.GetDirectoryName(f.Replace("\", Path.DirectorySeparatorChar)), True)
         Next
