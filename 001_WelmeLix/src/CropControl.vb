@@ -263,12 +263,6 @@ Public Class CropControl
         mUndo.SaveLastBMP(PictureBitMap)
         res = mCropFrame.RotateAngle
         If res Then
-
-            ' Angles strictly between 90 and 180 lose 90, and angles strictly between 180 and 270
-            ' gain 90. So 120 becomes 30 and 200 becomes 290. 0, 90, 180 and 270 pass unchanged,
-            ' and 0 skips rotation.
-            If (res > 90) And (res < 180) Then res = res - 90
-            If (res > 180) And (res < 270) Then res = res + 90
             ImageFunctions.RotateImageAroundPoint(PictureBitMap, -res, CType(New Point(CInt((mCropFrame.Left + mCropFrame.Width / 2) * cWidthCoeff), CInt((mCropFrame.Top + mCropFrame.Height / 2) * cHeightCoeff)), PointF))
         End If
         X1 = CInt(mCropFrame.Left * cWidthCoeff)

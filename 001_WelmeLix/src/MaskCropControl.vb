@@ -247,14 +247,7 @@ Public Class MaskCropControl
         mUndo.SaveLastBMP(PictureBitMap)
 
         Ang = mMask.RotateAngle
-        ' Angles 91 to 179 drop by 90 and angles 181 to 269 rise by 90. For example, 120 becomes
-        ' 30 and 200 becomes 290. Other angles are used as they are.
         If Ang <> 0 Then
-            If (Ang > 90) And (Ang < 180) Then
-                Ang = Ang - 90
-            ElseIf (Ang > 180) And (Ang < 270) Then
-                Ang = Ang + 90
-            End If
             ImageFunctions.RotateImageAroundPoint(PictureBitMap, -Ang, New Point((mMask.Left + mMask.Width / 2) * dRatio, (mMask.Top + mMask.Height / 2) * hRatio))
         End If
 
