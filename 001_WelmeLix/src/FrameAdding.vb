@@ -222,8 +222,10 @@ Partial Module ImageClasses
             ImageFunctions.MakeLowResDir(EffectsPath, True, 900, 900, False, True)
             ' The resized copies are produced under LOWRES\LOWRESRESIZE and then moved to
             ' ResizeEffects, in place of an older one. That is the folder LoadEffectList reads.
-            If Directory.Exists(EffectsPath & "\LOWRES\LOWRESRESIZE") AndAlso Directory.Exists(EffectsPath & "\ResizeEffects") Then Directory.Delete(EffectsPath & "\ResizeEffects", True)
-            If Directory.Exists(EffectsPath & "\LOWRES\LOWRESRESIZE") Then Directory.Move(EffectsPath & "\LOWRES\LOWRESRESIZE", EffectsPath & "\ResizeEffects")
+            If Directory.Exists(EffectsPath & "\LOWRES\LOWRESRESIZE") Then
+                If Directory.Exists(EffectsPath & "\ResizeEffects") Then Directory.Delete(EffectsPath & "\ResizeEffects", True)
+                Directory.Move(EffectsPath & "\LOWRES\LOWRESRESIZE", EffectsPath & "\ResizeEffects")
+            End If
         End Sub
 
         ''' <summary>
