@@ -137,12 +137,12 @@ Public Class cArchive
             With j
                 'the indexEntryClass contains information
                 'about all slides in the album   
-                If System.IO.Path.GetFileName(arrItems(i)).StartsWith("Slide") Then
+                .FileName = System.IO.Path.GetFileName(arrItems(i))
+                If .FileName.StartsWith("Slide") Then
                     .FileType = "IMG"
                 Else
                     .FileType = "AUD"
                 End If
-                .FileName = System.IO.Path.GetFileName(arrItems(i))
                 ' Offsets accumulate: a first file of 1000 bytes sits at 4, and the next one at
                 ' 1004.
                 .FileStart = lFileOffset
